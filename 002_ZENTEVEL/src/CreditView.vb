@@ -1,0 +1,6 @@
+''' <summary>
+''' Has no members of its own, so it adds no behavior.
+''' </summary>
+Public Class CreditView
+
+End Class

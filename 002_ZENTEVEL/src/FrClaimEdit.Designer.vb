@@ -1,0 +1,52 @@
+Partial Class FrClaimEdit
+    Inherits ZENTEVEL.bsFormRf
+
+    Friend WithEvents TxCurIllnes As ZENTEVEL.bsMask.bsDateTextBox
+    Friend WithEvents TxHospTo As ZENTEVEL.bsMask.bsDateTextBox
+    Friend WithEvents TxHospFrom As ZENTEVEL.bsMask.bsDateTextBox
+    Friend WithEvents TxUnableFrom As ZENTEVEL.bsMask.bsDateTextBox
+    Friend WithEvents Label9 As ZENTEVEL.BsLabel
+    Friend WithEvents TxPAN As ZENTEVEL.spLookUpPatientControl
+    Friend WithEvents TxUnableTo As ZENTEVEL.bsMask.bsDateTextBox
+    Friend WithEvents Label20 As ZENTEVEL.BsLabel
+    Friend WithEvents Label19 As ZENTEVEL.BsLabel
+    Friend WithEvents Label17 As ZENTEVEL.BsLabel
+    Friend WithEvents Label16 As ZENTEVEL.BsLabel
+    Friend WithEvents Label15 As ZENTEVEL.BsLabel
+    Friend WithEvents Label4 As ZENTEVEL.BsLabel
+    Friend WithEvents Label3 As ZENTEVEL.BsLabel
+    Friend WithEvents LbName As ZENTEVEL.BsLabel
+    Friend WithEvents SpBox1 As ZENTEVEL.spBox
+    Friend WithEvents SpBox2 As ZENTEVEL.spBox
+    Friend WithEvents SpBox3 As ZENTEVEL.spBox
+    Friend WithEvents SpBox4 As ZENTEVEL.spBox
+    Friend WithEvents LbTotalCharge As ZENTEVEL.BsLabel
+    Friend WithEvents LbLastSeen As ZENTEVEL.BsLabel
+    Friend WithEvents TxLastSeen As ZENTEVEL.bsMask.bsDateTextBox
+    Friend WithEvents TxPANValue As ZENTEVEL.bsTextbox
+    Friend WithEvents TxTotalMinutes As ZENTEVEL.bsMask.bsDecimalTextBox
+    Friend WithEvents BsLabel5 As ZENTEVEL.BsLabel
+    Friend WithEvents TxAnesTo As ZENTEVEL.bsMask.bsTimeTextBox
+    Friend WithEvents TxAnesFrom As ZENTEVEL.bsMask.bsTimeTextBox
+    Friend WithEvents TxMinutesDlr As ZENTEVEL.bsMask.bsDecimalTextBox
+    Friend WithEvents TxMinutesIntoUnits As ZENTEVEL.bsMask.bsDecimalTextBox
+    Friend WithEvents BsLabel6 As ZENTEVEL.BsLabel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TxTotalCharge As ZENTEVEL.bsTextbox
+    Friend WithEvents BtSmPatient As ZENTEVEL.BtSmPatient
+    Friend WithEvents Bx1 As ZENTEVEL.spBox
+    Friend WithEvents BxGrid1 As ZENTEVEL.spBox
+    Friend WithEvents DataGridTableStyle1 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents LbIsNotBill As System.Windows.Forms.Label
+    Friend WithEvents DataGridTableStyle2 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents LbInsurance As ZENTEVEL.BsLabel
+    Friend WithEvents BsLabel8 As ZENTEVEL.BsLabel
+    Friend WithEvents DataGridTableStyle3 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle4 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents CmProvider As ZENTEVEL.spCmbProvider2
+    Friend WithEvents DataGridTableStyle5 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle6 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle7 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle8 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle9 As System.Windows.Forms.DataGridTableStyle
+End Class

@@ -1,0 +1,115 @@
+Partial Class FrLabels4Patient
+    Inherits bsFormRf
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    Friend WithEvents DataGridTableStyle1 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents PcUgol As System.Windows.Forms.PictureBox
+    Friend WithEvents BxGrid As ZENTEVEL.spBox
+    Friend WithEvents BtClose As ZENTEVEL.bsBtClose
+    Friend WithEvents Grid1 As ZENTEVEL.bsDataGrid
+    Friend WithEvents BtPrint As BtPrint
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrLabels4Patient))
+        Me.PcUgol = New System.Windows.Forms.PictureBox
+        Me.BxGrid = New ZENTEVEL.spBox
+        Me.Grid1 = New ZENTEVEL.bsDataGrid
+        Me.DataGridTableStyle1 = New System.Windows.Forms.DataGridTableStyle
+        Me.BtClose = New ZENTEVEL.bsBtClose
+        Me.BtPrint = New BtPrint
+        CType(Me.PcUgol, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.Grid1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'PcUgol
+        '
+        Me.PcUgol.Location = New System.Drawing.Point(845, 525)
+        Me.PcUgol.Name = "PcUgol"
+        Me.PcUgol.Size = New System.Drawing.Size(16, 16)
+        Me.PcUgol.TabIndex = 0
+        Me.PcUgol.TabStop = False
+        '
+        'BxGrid
+        '
+        Me.BxGrid.Location = New System.Drawing.Point(5, 0)
+        Me.BxGrid.Name = "BxGrid"
+        Me.BxGrid.Size = New System.Drawing.Size(505, 235)
+        Me.BxGrid.TabIndex = 0
+        Me.BxGrid.TabStop = False
+        '
+        'Grid1
+        '
+        Me.Grid1.BackgroundColor = System.Drawing.SystemColors.Window
+        Me.Grid1.CaptionVisible = False
+        Me.Grid1.DataMember = ""
+        Me.Grid1.HeaderForeColor = System.Drawing.SystemColors.ControlText
+        Me.Grid1.Location = New System.Drawing.Point(15, 15)
+        Me.Grid1.Name = "Grid1"
+        Me.Grid1.ReadOnly = True
+        Me.Grid1.Size = New System.Drawing.Size(485, 210)
+        Me.Grid1.TabIndex = 1
+        Me.Grid1.TableStyles.AddRange(New System.Windows.Forms.DataGridTableStyle() {Me.DataGridTableStyle1})
+        Me.Grid1.TopRowIndex = -1
+        '
+        'DataGridTableStyle1
+        '
+        Me.DataGridTableStyle1.DataGrid = Me.Grid1
+        Me.DataGridTableStyle1.HeaderForeColor = System.Drawing.SystemColors.ControlText
+        Me.DataGridTableStyle1.RowHeadersVisible = False
+        '
+        'BtClose
+        '
+        Me.BtClose.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.BtClose.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.BtClose.Location = New System.Drawing.Point(420, 240)
+        Me.BtClose.Name = "BtClose"
+        Me.BtClose.Size = New System.Drawing.Size(90, 25)
+        Me.BtClose.TabIndex = 90
+        Me.BtClose.Text = "&Close"
+        '
+        'BtPrint
+        '
+        Me.BtPrint.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.BtPrint.Location = New System.Drawing.Point(8, 240)
+        Me.BtPrint.Name = "BtPrint"
+        Me.BtPrint.Size = New System.Drawing.Size(90, 25)
+        Me.BtPrint.TabIndex = 2
+        Me.BtPrint.Text = "&Print"
+        '
+        'FrLabels4Patient
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.BtClose
+        Me.ClientSize = New System.Drawing.Size(512, 268)
+        Me.Controls.Add(Me.Grid1)
+        Me.Controls.Add(Me.BtPrint)
+        Me.Controls.Add(Me.BtClose)
+        Me.Controls.Add(Me.PcUgol)
+        Me.Controls.Add(Me.BxGrid)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.MinimumSize = New System.Drawing.Size(390, 115)
+        Me.Name = "FrLabels4Patient"
+        CType(Me.PcUgol, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.Grid1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,75 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrLog
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrLog))
+        Me.BtClose = New BtZentevel
+        Me.BtClear = New BtZentevel
+        Me.LsLog = New System.Windows.Forms.ListBox
+        Me.SuspendLayout()
+        '
+        'BtClose
+        '
+        Me.BtClose.Location = New System.Drawing.Point(335, 510)
+        Me.BtClose.Name = "BtClose"
+        Me.BtClose.Size = New System.Drawing.Size(75, 23)
+        Me.BtClose.TabIndex = 91
+        Me.BtClose.Text = "Close"
+        Me.BtClose.UseVisualStyleBackColor = True
+        '
+        'BtClear
+        '
+        Me.BtClear.Location = New System.Drawing.Point(5, 510)
+        Me.BtClear.Name = "BtClear"
+        Me.BtClear.Size = New System.Drawing.Size(75, 23)
+        Me.BtClear.TabIndex = 2
+        Me.BtClear.Text = "Clear"
+        Me.BtClear.UseVisualStyleBackColor = True
+        '
+        'LsLog
+        '
+        Me.LsLog.FormattingEnabled = True
+        Me.LsLog.Location = New System.Drawing.Point(5, 5)
+        Me.LsLog.Name = "LsLog"
+        Me.LsLog.Size = New System.Drawing.Size(405, 498)
+        Me.LsLog.TabIndex = 1
+        '
+        'FrLog
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(416, 539)
+        Me.Controls.Add(Me.LsLog)
+        Me.Controls.Add(Me.BtClear)
+        Me.Controls.Add(Me.BtClose)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "FrLog"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Text = "FrLog"
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents BtClose As BtZentevel
+    Friend WithEvents BtClear As BtZentevel
+    Friend WithEvents LsLog As System.Windows.Forms.ListBox
+End Class

@@ -1,0 +1,66 @@
+Partial Class FrPatPaynAdj
+    Inherits ZENTEVEL.bsFormRf
+
+    Friend WithEvents ChDetails As System.Windows.Forms.CheckBox
+    Friend WithEvents TxDet6 As ZENTEVEL.bsMask.bsDecimalTextBox
+    Friend WithEvents TxDet5 As ZENTEVEL.bsMask.bsDecimalTextBox
+    Friend WithEvents TxDet4 As ZENTEVEL.bsMask.bsDecimalTextBox
+    Friend WithEvents TxDet3 As ZENTEVEL.bsMask.bsDecimalTextBox
+    Friend WithEvents BsLabel11 As ZENTEVEL.BsLabel
+    Friend WithEvents CmType As ZENTEVEL.spCmbPayNBillType3
+    Friend WithEvents LbType As ZENTEVEL.BsLabel
+    Friend WithEvents LbTransaction As ZENTEVEL.BsLabel
+    Friend WithEvents LbPayee As ZENTEVEL.BsLabel
+    Friend WithEvents LbDate As ZENTEVEL.BsLabel
+    Friend WithEvents TxTotal As ZENTEVEL.bsMask.bsDecimalTextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TxAmountDue As ZENTEVEL.bsMask.bsDecimalTextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TxDate As ZENTEVEL.bsMask.bsDateTextBox
+    Friend WithEvents CmPayer As ZENTEVEL.spCmbPayNBillType2
+    Friend WithEvents CmTransaction As ZENTEVEL.spCmbPayNBillType
+    Friend WithEvents TxAmount As ZENTEVEL.bsMask.bsDecimalTextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents SpBox2 As ZENTEVEL.spBox
+    Friend WithEvents Bx3 As ZENTEVEL.spBox
+    Friend WithEvents TxGrid2Balance As ZENTEVEL.bsTextbox
+    Friend WithEvents Grid1 As ZENTEVEL.bsMultilineDataGrid
+    Friend WithEvents DataGridTableStyle1 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle2 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents Grid2 As ZENTEVEL.bsDataGrid
+    Friend WithEvents BtSave As ZENTEVEL.bsBtSave
+    Friend WithEvents BsLabel1 As ZENTEVEL.BsLabel
+    Friend WithEvents BsLabel4 As ZENTEVEL.BsLabel
+    Friend WithEvents BsLabel5 As ZENTEVEL.BsLabel
+    Friend WithEvents TxDet2 As ZENTEVEL.bsMask.bsDecimalTextBox
+    Friend WithEvents DataGridTableStyle3 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle4 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents CmCheck As System.Windows.Forms.ComboBox
+    Friend WithEvents DataGridTableStyle5 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle6 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle7 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle8 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle9 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle10 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents LbRendProv As ZENTEVEL.BsLabel
+    Friend WithEvents BsLabel6 As ZENTEVEL.BsLabel
+    Friend WithEvents DataGridTableStyle11 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle12 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle13 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle14 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle15 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle16 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle17 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle18 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle19 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle20 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle21 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle22 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle23 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle24 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle25 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle26 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle27 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTableStyle28 As System.Windows.Forms.DataGridTableStyle
+
+End Class

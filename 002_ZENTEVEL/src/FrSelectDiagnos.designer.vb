@@ -1,0 +1,139 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrSelectDiagnos
+#Region "Vcl.Form generated code"
+    Inherits bsFormRf
+
+    'Форма переопределяет dispose для очистки списка компонентов.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing Then
+                If Not components Is Nothing Then
+                    components.Dispose()
+                End If
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Является обязательной для конструктора форм Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    'Примечание: следующая процедура является обязательной для конструктора форм Windows Forms
+    'Для ее изменения используйте конструктор форм Windows Form.  
+    'Не изменяйте ее в редакторе исходного кода.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrSelectDiagnos))
+        Me.BtCheckAll = New ZENTEVEL.BtReProcess
+        Me.BtOk = New ZENTEVEL.bsBtOk
+        Me.BtClose = New ZENTEVEL.bsBtClose
+        Me.Grid1 = New ZENTEVEL.bsDataGrid
+        Me.DataGridTableStyle2 = New System.Windows.Forms.DataGridTableStyle
+        Me.DataGridTableStyle1 = New System.Windows.Forms.DataGridTableStyle
+        Me.BxGrid = New ZENTEVEL.spBox
+        CType(Me.Grid1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'BtCheckAll
+        '
+        Me.BtCheckAll.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(236, Byte), Integer), CType(CType(233, Byte), Integer), CType(CType(216, Byte), Integer))
+        Me.BtCheckAll.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.BtCheckAll.Hint = ""
+        Me.BtCheckAll.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.BtCheckAll.Location = New System.Drawing.Point(100, 242)
+        Me.BtCheckAll.Name = "BtCheckAll"
+        Me.BtCheckAll.Size = New System.Drawing.Size(96, 25)
+        Me.BtCheckAll.TabIndex = 97
+        Me.BtCheckAll.Text = "Check &All"
+        Me.BtCheckAll.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.BtCheckAll.Visible = False
+        '
+        'BtOk
+        '
+        Me.BtOk.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(236, Byte), Integer), CType(CType(233, Byte), Integer), CType(CType(216, Byte), Integer))
+        Me.BtOk.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.BtOk.Hint = ""
+        Me.BtOk.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.BtOk.Location = New System.Drawing.Point(4, 242)
+        Me.BtOk.Name = "BtOk"
+        Me.BtOk.Size = New System.Drawing.Size(90, 25)
+        Me.BtOk.TabIndex = 95
+        Me.BtOk.Text = "&Ok"
+        Me.BtOk.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'BtClose
+        '
+        Me.BtClose.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(236, Byte), Integer), CType(CType(233, Byte), Integer), CType(CType(216, Byte), Integer))
+        Me.BtClose.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.BtClose.Hint = ""
+        Me.BtClose.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.BtClose.Location = New System.Drawing.Point(311, 242)
+        Me.BtClose.Name = "BtClose"
+        Me.BtClose.Size = New System.Drawing.Size(90, 25)
+        Me.BtClose.TabIndex = 96
+        Me.BtClose.Text = "&Close"
+        Me.BtClose.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Grid1
+        '
+        Me.Grid1.BackgroundColor = System.Drawing.SystemColors.Window
+        Me.Grid1.CaptionVisible = False
+        Me.Grid1.DataMember = ""
+        Me.Grid1.HeaderForeColor = System.Drawing.SystemColors.ControlText
+        Me.Grid1.Location = New System.Drawing.Point(1, 12)
+        Me.Grid1.Name = "Grid1"
+        Me.Grid1.ReadOnly = True
+        Me.Grid1.Size = New System.Drawing.Size(391, 220)
+        Me.Grid1.TabIndex = 94
+        Me.Grid1.TableStyles.AddRange(New System.Windows.Forms.DataGridTableStyle() {Me.DataGridTableStyle2, Me.DataGridTableStyle1})
+        Me.Grid1.TopRowIndex = -1
+        '
+        'DataGridTableStyle2
+        '
+        Me.DataGridTableStyle2.DataGrid = Me.Grid1
+        Me.DataGridTableStyle2.HeaderForeColor = System.Drawing.SystemColors.ControlText
+        Me.DataGridTableStyle2.RowHeadersVisible = False
+        '
+        'DataGridTableStyle1
+        '
+        Me.DataGridTableStyle1.DataGrid = Me.Grid1
+        Me.DataGridTableStyle1.HeaderForeColor = System.Drawing.SystemColors.ControlText
+        Me.DataGridTableStyle1.RowHeadersVisible = False
+        '
+        'BxGrid
+        '
+        Me.BxGrid.Location = New System.Drawing.Point(-2, 0)
+        Me.BxGrid.Name = "BxGrid"
+        Me.BxGrid.Size = New System.Drawing.Size(403, 237)
+        Me.BxGrid.TabIndex = 93
+        Me.BxGrid.TabStop = False
+        '
+        'FrSelectDiagnos
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(402, 272)
+        Me.Controls.Add(Me.BtCheckAll)
+        Me.Controls.Add(Me.BtOk)
+        Me.Controls.Add(Me.BtClose)
+        Me.Controls.Add(Me.Grid1)
+        Me.Controls.Add(Me.BxGrid)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "FrSelectDiagnos"
+        Me.Text = "Select Diagnoses"
+        CType(Me.Grid1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents BtCheckAll As ZENTEVEL.BtReProcess
+    Friend WithEvents BtOk As ZENTEVEL.bsBtOk
+    Friend WithEvents BtClose As ZENTEVEL.bsBtClose
+    Friend WithEvents Grid1 As ZENTEVEL.bsDataGrid
+    Friend WithEvents DataGridTableStyle1 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents BxGrid As ZENTEVEL.spBox
+    Friend WithEvents DataGridTableStyle2 As System.Windows.Forms.DataGridTableStyle
+#End Region
+
+End Class

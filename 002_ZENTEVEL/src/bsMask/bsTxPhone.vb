@@ -1,0 +1,30 @@
+Imports System.ComponentModel
+
+Namespace bsMask
+Public Class bsTxPhone
+    Inherits bsMaskedTextBox
+
+    <Browsable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Overloads ReadOnly Property InputMask() As String
+        Get
+            Return MyBase.InputMask
+        End Get
+    End Property
+
+    ' Note the use of the MyBase keyword in the instanciation of the oMask variable
+    ' The MyBase keyword always refers to the base class, so within any sub or property,
+    ' myBase is the bsMaskedTextBox class, in this case
+    Sub New()
+        MyBase.InputMask = "(###) ###-####"
+        Me.oMask.OverWriteMode = True
+        Me.ExcludeMaskFromValue = False
+        Me.Value = ""
+        ' Turns on the area-code pre-fill on focus and the reset to empty on leaving.
+        Me.IsUseAreaCode = True
+        ' Taken from the mask after it is set. The focus handlers compare against it to detect an
+        ' untouched box.
+        Me.ValueEmpty = Me.oMask.GetEmptyValidString()
+    End Sub
+
+End Class
+End Namespace

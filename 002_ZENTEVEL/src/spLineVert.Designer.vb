@@ -1,0 +1,9 @@
+Partial Class spLineVert
+    Inherits UserControl
+
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        RemoveHandler Paint, AddressOf OnPaint
+        RemoveHandler Resize, AddressOf OnResize
+    End Sub
+
+End Class
