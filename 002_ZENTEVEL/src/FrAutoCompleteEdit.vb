@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.ComponentModel
 Imports System.Windows.Forms
 Imports arEntities
-Imports arAutoCompletes
+Imports ZENTEVEL.arAutoCompletes
 
 Public Class FrAutoCompleteEdit
     Inherits bsFormRf

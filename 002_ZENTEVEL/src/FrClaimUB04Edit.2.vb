@@ -2,7 +2,7 @@ Imports KlData.Claim
 Imports ZENTEVEL.Classes
 
 Partial Public Class FrClaimUB04Edit
-    Inherits GlobalForm.bsFormRf
+    Inherits bsFormRf
 
 #Region "Main procedure's : LoadData not add to class data"
     'Load Data for edit

@@ -143,14 +143,14 @@ Partial Class FrFind
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents SpBox1 As ExtAPI.spBox
+    Friend WithEvents SpBox1 As spBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents BtClose As ExtAPI.bsBtClose
-    Friend WithEvents ChFindFromTop As ExtAPI.BsCheckBox
-    Friend WithEvents BtFind1 As ExtAPI.bsBtFind
-    Friend WithEvents BtFind2 As ExtAPI.bsBtFind
+    Friend WithEvents BtClose As bsBtClose
+    Friend WithEvents ChFindFromTop As BsCheckBox
+    Friend WithEvents BtFind1 As bsBtFind
+    Friend WithEvents BtFind2 As bsBtFind
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents TxText1 As ExtAPI.bsTextbox
-    Friend WithEvents TxText2 As ExtAPI.bsTextbox
+    Friend WithEvents TxText1 As bsTextbox
+    Friend WithEvents TxText2 As bsTextbox
 
 End Class

@@ -6,8 +6,8 @@ Public Class FrLookUpReProcess
     Public IsShowClaimsClosed As Boolean
     Private dvData1 As DataView
     Private dvData2 As DataView
-    Private GridStyle1 As bsBrowseInfo
-    Private GridStyle2 As bsBrowseInfo
+    Private GridStyle1 As bsDataGrid.bsBrowseInfo
+    Private GridStyle2 As bsDataGrid.bsBrowseInfo
     Private startrowindex As Integer = -1
     Private IsGridFilled As Boolean = False
     Private typeIndex As Integer
@@ -20,7 +20,7 @@ Public Class FrLookUpReProcess
     ''' Store every argument before _New runs. FormNew reads typeIndex, and LoadTabPages reads both
     ''' views and grid styles.
     ''' </summary>
-    Public Sub New(ByVal caption As String, ByRef dt1 As DataView, ByRef dt2 As DataView, ByRef GrSt1 As bsBrowseInfo, ByRef GrSt2 As bsBrowseInfo, ByVal lIsShowClaimsClosed As Boolean, ByVal typeIndex As Integer)
+    Public Sub New(ByVal caption As String, ByRef dt1 As DataView, ByRef dt2 As DataView, ByRef GrSt1 As bsDataGrid.bsBrowseInfo, ByRef GrSt2 As bsDataGrid.bsBrowseInfo, ByVal lIsShowClaimsClosed As Boolean, ByVal typeIndex As Integer)
         Me.typeIndex = typeIndex
         dvData1 = dt1
         dvData2 = dt2

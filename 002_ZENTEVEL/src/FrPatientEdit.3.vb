@@ -574,7 +574,7 @@ Partial Public Class FrPatientEdit
             SetControls()
         End Sub
 
-        Private Sub TxZipCode_ValueChanged(ByRef data As bsLookUpResultData) Handles TxZipCode.ValueChanged
+        Private Sub TxZipCode_ValueChanged(ByRef data As bsLookUpControl.bsLookUpResultData) Handles TxZipCode.ValueChanged
             Dim rw As DataRow
             ' When the zip code is found, city and state are filled from it; otherwise they are
             ' left as they are.
@@ -591,7 +591,7 @@ Partial Public Class FrPatientEdit
 
         End Sub
 
-        Private Sub TxGrZipCode_ValueChanged(ByRef data As bsLookUpResultData) Handles TxGrZipCode.ValueChanged
+        Private Sub TxGrZipCode_ValueChanged(ByRef data As bsLookUpControl.bsLookUpResultData) Handles TxGrZipCode.ValueChanged
             Dim rw As DataRow
             rw = DM.ZipCodes.GetRowById2(data.Value)
             ' An unknown guarantor zip code leaves city and state unchanged.

@@ -18,12 +18,12 @@ Partial Class FrRpChargesSelectProc
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrRpChargesSelectProc))
         Me.PcUgol = New System.Windows.Forms.PictureBox
-        Me.BxGrid = New ZENTEVEL.BL.spBox
-        Me.Grid1 = New ZENTEVEL.BL.bsDataGrid
+        Me.BxGrid = New spBox
+        Me.Grid1 = New bsDataGrid
         Me.DataGridTableStyle1 = New System.Windows.Forms.DataGridTableStyle
-        Me.BtClose = New ZENTEVEL.BL.bsBtClose
-        Me.BtOk = New ZENTEVEL.BL.bsBtOk
-        Me.BtCheckAll = New ZENTEVEL.BL.BtReProcess
+        Me.BtClose = New bsBtClose
+        Me.BtOk = New bsBtOk
+        Me.BtCheckAll = New BtReProcess
         CType(Me.PcUgol, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.Grid1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -115,12 +115,12 @@ Partial Class FrRpChargesSelectProc
 
     End Sub
 
-    Friend WithEvents BtCheckAll As ZENTEVEL.BL.BtReProcess
+    Friend WithEvents BtCheckAll As BtReProcess
     Friend WithEvents PcUgol As System.Windows.Forms.PictureBox
-    Friend WithEvents BxGrid As ZENTEVEL.BL.spBox
-    Friend WithEvents Grid1 As ZENTEVEL.BL.bsDataGrid
-    Friend WithEvents BtClose As ZENTEVEL.BL.bsBtClose
-    Friend WithEvents BtOk As ZENTEVEL.BL.bsBtOk
+    Friend WithEvents BxGrid As spBox
+    Friend WithEvents Grid1 As bsDataGrid
+    Friend WithEvents BtClose As bsBtClose
+    Friend WithEvents BtOk As bsBtOk
     Friend WithEvents DataGridTableStyle1 As System.Windows.Forms.DataGridTableStyle
 
 End Class

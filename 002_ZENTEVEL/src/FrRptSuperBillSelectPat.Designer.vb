@@ -12,12 +12,12 @@ Partial Class FrRptSuperBillSelectPat
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrRptSuperBillSelectPat))
         Me.PcUgol = New System.Windows.Forms.PictureBox
-        Me.Grid1 = New Zentevel.Controls.bsDataGrid
+        Me.Grid1 = New bsDataGrid
         Me.DataGridTableStyle1 = New System.Windows.Forms.DataGridTableStyle
-        Me.BtClose = New Zentevel.Controls.bsBtClose
-        Me.BtCheckAll = New Zentevel.Controls.BtReProcess
-        Me.BxGrid = New Zentevel.Controls.spBox
-        Me.BtOk = New Zentevel.Controls.bsBtOk
+        Me.BtClose = New bsBtClose
+        Me.BtCheckAll = New BtReProcess
+        Me.BxGrid = New Zentevel.spBox
+        Me.BtOk = New bsBtOk
         CType(Me.PcUgol, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.Grid1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -109,12 +109,12 @@ Partial Class FrRptSuperBillSelectPat
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents BtOk As Zentevel.Controls.bsBtOk
+    Friend WithEvents BtOk As bsBtOk
     Friend WithEvents PcUgol As System.Windows.Forms.PictureBox
-    Friend WithEvents Grid1 As Zentevel.Controls.bsDataGrid
-    Friend WithEvents BtClose As Zentevel.Controls.bsBtClose
+    Friend WithEvents Grid1 As bsDataGrid
+    Friend WithEvents BtClose As bsBtClose
     Friend WithEvents DataGridTableStyle1 As System.Windows.Forms.DataGridTableStyle
-    Friend WithEvents BtCheckAll As Zentevel.Controls.BtReProcess
-    Friend WithEvents BxGrid As Controls.spBox
+    Friend WithEvents BtCheckAll As BtReProcess
+    Friend WithEvents BxGrid As spBox
 #End Region
 End Class

@@ -18,10 +18,10 @@ Partial Class FrTypes
     Friend WithEvents BtAdd As bsBtAdd
     Friend WithEvents BtDelete As bsBtDelete
     Friend WithEvents BtEdit As bsBtEdit
-    Friend WithEvents BxGrid As ZentevelControls.spBox
-    Friend WithEvents Grid1 As ZentevelControls.bsDataGrid
+    Friend WithEvents BxGrid As spBox
+    Friend WithEvents Grid1 As bsDataGrid
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents CmType As ZentevelControls.ComboBox1Column
+    Friend WithEvents CmType As ComboBox1Column
     Friend WithEvents DataGridTableStyle1 As System.Windows.Forms.DataGridTableStyle
     Friend WithEvents DataGridTableStyle2 As System.Windows.Forms.DataGridTableStyle
 
@@ -38,11 +38,11 @@ Partial Class FrTypes
         Me.BtAdd = New ZENTEVEL.bsBtAdd()
         Me.BtDelete = New ZENTEVEL.bsBtDelete()
         Me.BtEdit = New ZENTEVEL.bsBtEdit()
-        Me.BxGrid = New ZentevelControls.spBox()
-        Me.Grid1 = New ZentevelControls.bsDataGrid()
+        Me.BxGrid = New spBox()
+        Me.Grid1 = New bsDataGrid()
         Me.DataGridTableStyle2 = New System.Windows.Forms.DataGridTableStyle()
         Me.DataGridTableStyle1 = New System.Windows.Forms.DataGridTableStyle()
-        Me.CmType = New ZentevelControls.ComboBox1Column()
+        Me.CmType = New ComboBox1Column()
         Me.Label1 = New System.Windows.Forms.Label()
         CType(Me.PcUgol, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.Grid1, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -17,24 +17,24 @@ Partial Class FrTypesEdit
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer. 
     'Do not modify it using the code editor.
-    Friend WithEvents ChHospDates As bsDialog.BsCheckBox
-    Friend WithEvents BtCancel As bsDialog.bsBtCancel
-    Friend WithEvents BtSave As bsDialog.bsBtSave
-    Friend WithEvents BxGrid As smartPlus.spBox
+    Friend WithEvents ChHospDates As BsCheckBox
+    Friend WithEvents BtCancel As bsBtCancel
+    Friend WithEvents BtSave As bsBtSave
+    Friend WithEvents BxGrid As spBox
     Friend WithEvents TxName As System.Windows.Forms.TextBox
     Friend WithEvents LbName As System.Windows.Forms.Label
     Friend WithEvents LbCode As System.Windows.Forms.Label
     Friend WithEvents TxCode As System.Windows.Forms.TextBox
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrTypesEdit))
-        Me.BtCancel = New bsDialog.bsBtCancel
-        Me.BtSave = New bsDialog.bsBtSave
+        Me.BtCancel = New bsBtCancel
+        Me.BtSave = New bsBtSave
         Me.LbName = New System.Windows.Forms.Label
         Me.TxName = New System.Windows.Forms.TextBox
         Me.LbCode = New System.Windows.Forms.Label
         Me.TxCode = New System.Windows.Forms.TextBox
-        Me.BxGrid = New smartPlus.spBox
-        Me.ChHospDates = New bsDialog.BsCheckBox
+        Me.BxGrid = New spBox
+        Me.ChHospDates = New BsCheckBox
         Me.SuspendLayout()
         '
         'BtCancel

@@ -137,7 +137,7 @@ Public Class RptPhysRef : Implements IDisposable
     ''' blocks starting at 130 end at 970, and the last separator sits at 950. Adding rows or
     ''' spacing changes whether three blocks still fit on a page.
     ''' </summary>
-    Private Sub Print_OneProvider(ByVal phys As Library.arProviders.drProvider)
+    Private Sub Print_OneProvider(ByVal phys As arProviders.drProvider)
         RepSys.AddText(LnX1, 700, CurY, "IDCode:", "L", "2")
         RepSys.AddText(LnX2, 700, CurY, phys.Code, "L", "3")
         CurY += 20

@@ -47,6 +47,126 @@ Namespace MerchantWARE
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
     Public Delegate Sub IssueEncryptedRefundCompletedEventHandler(ByVal sender As Object, ByVal e As IssueEncryptedRefundCompletedEventArgs)
     
+    ''' <summary>
+    ''' This is the handler for IssueSwipedSale completion. Its e.Result is a RetailTransactionStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueSwipedSaleCompletedEventHandler(ByVal sender As Object, ByVal e As IssueSwipedSaleCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueEncryptedSale completion. Its e.Result is a RetailTransactionStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueEncryptedSaleCompletedEventHandler(ByVal sender As Object, ByVal e As IssueEncryptedSaleCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueKeyedSale completion. Its e.Result is a RetailTransactionStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueKeyedSaleCompletedEventHandler(ByVal sender As Object, ByVal e As IssueKeyedSaleCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueSwipedRefund completion. Its e.Result is a RetailTransactionStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueSwipedRefundCompletedEventHandler(ByVal sender As Object, ByVal e As IssueSwipedRefundCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueKeyedRefund completion. Its e.Result is a RetailTransactionStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueKeyedRefundCompletedEventHandler(ByVal sender As Object, ByVal e As IssueKeyedRefundCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueVoid completion. Its e.Result is a RetailTransactionStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueVoidCompletedEventHandler(ByVal sender As Object, ByVal e As IssueVoidCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueKeyedForce completion. Its e.Result is a RetailTransactionStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueKeyedForceCompletedEventHandler(ByVal sender As Object, ByVal e As IssueKeyedForceCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueSwipedLevel2Sale completion. Its e.Result is a RetailLevel2TransactionStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueSwipedLevel2SaleCompletedEventHandler(ByVal sender As Object, ByVal e As IssueSwipedLevel2SaleCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueKeyedLevel2Sale completion. Its e.Result is a RetailLevel2TransactionStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueKeyedLevel2SaleCompletedEventHandler(ByVal sender As Object, ByVal e As IssueKeyedLevel2SaleCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueKeyedPreAuth completion. Its e.Result is a RetailTransactionStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueKeyedPreAuthCompletedEventHandler(ByVal sender As Object, ByVal e As IssueKeyedPreAuthCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueSwipedPreAuth completion. Its e.Result is a RetailTransactionStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueSwipedPreAuthCompletedEventHandler(ByVal sender As Object, ByVal e As IssueSwipedPreAuthCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssuePostAuth completion. Its e.Result is a RetailTransactionStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssuePostAuthCompletedEventHandler(ByVal sender As Object, ByVal e As IssuePostAuthCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueKeyedEBTFoodStampSale completion. Its e.Result is a RetailEBTStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueKeyedEBTFoodStampSaleCompletedEventHandler(ByVal sender As Object, ByVal e As IssueKeyedEBTFoodStampSaleCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueSwipedEBTFoodStampSale completion. Its e.Result is a RetailEBTStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueSwipedEBTFoodStampSaleCompletedEventHandler(ByVal sender As Object, ByVal e As IssueSwipedEBTFoodStampSaleCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueKeyedEBTFoodStampRefund completion. Its e.Result is a RetailEBTStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueKeyedEBTFoodStampRefundCompletedEventHandler(ByVal sender As Object, ByVal e As IssueKeyedEBTFoodStampRefundCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueSwipedEBTFoodStampRefund completion. Its e.Result is a RetailEBTStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueSwipedEBTFoodStampRefundCompletedEventHandler(ByVal sender As Object, ByVal e As IssueSwipedEBTFoodStampRefundCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueKeyedEBTCashBenefitSale completion. Its e.Result is a RetailEBTStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueKeyedEBTCashBenefitSaleCompletedEventHandler(ByVal sender As Object, ByVal e As IssueKeyedEBTCashBenefitSaleCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueSwipedEBTCashBenefitSale completion. Its e.Result is a RetailEBTStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueSwipedEBTCashBenefitSaleCompletedEventHandler(ByVal sender As Object, ByVal e As IssueSwipedEBTCashBenefitSaleCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueKeyedEBTBalanceCheck completion. Its e.Result is a RetailEBTStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueKeyedEBTBalanceCheckCompletedEventHandler(ByVal sender As Object, ByVal e As IssueKeyedEBTBalanceCheckCompletedEventArgs)
+    
+    ''' <summary>
+    ''' This is the handler for IssueSwipedEBTBalanceCheck completion. Its e.Result is a RetailEBTStatusInfo1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.1433")>  _
+    Public Delegate Sub IssueSwipedEBTBalanceCheckCompletedEventHandler(ByVal sender As Object, ByVal e As IssueSwipedEBTBalanceCheckCompletedEventArgs)
+    
     '''<summary>
     '''RetailTransactionStatusInfo contains information about the status of a Retail transaction.
     '''</summary>
