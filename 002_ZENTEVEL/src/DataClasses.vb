@@ -509,10 +509,10 @@ Public Class spCmbProvider2
     Protected Overrides Sub Initialize()
         Me.Name = "CmProvider"
         Me.Width = 50
-        Me.DropDownWidth = 200
-        Me.MaxLength = 18
+        MyBase.DropDownWidth = 200
+        MyBase.MaxLength = 18
         Me.FirstColumnWidth = 50
-        Me.DropDownStyle = ComboBoxStyle.DropDownList
+        MyBase.DropDownStyle = ComboBoxStyle.DropDownList
         Me.cIdColumn = "ID"
         Me.cCodeColumn = "CODE"
         Me.cNameColumn = "FULLNAME"
@@ -615,10 +615,10 @@ Public Class spCmbProvider3
     Protected Overrides Sub Initialize()
         Me.Name = "CmProvider"
         Me.Width = 50
-        Me.DropDownWidth = 250
-        Me.MaxLength = 18
+        MyBase.DropDownWidth = 250
+        MyBase.MaxLength = 18
         Me.FirstColumnWidth = 50
-        Me.DropDownStyle = ComboBoxStyle.DropDownList
+        MyBase.DropDownStyle = ComboBoxStyle.DropDownList
         Me.cIdColumn = "ID"
         Me.cCodeColumn = "CODE"
         Me.cNameColumn = "FULLNAME"
@@ -728,11 +728,11 @@ Public Class spCmbReferring
     Protected Overrides Sub Initialize()
         Me.Name = "spCmbReferring"
         Me.Width = 50
-        Me.DropDownWidth = 180
-        Me.MaxLength = 18
+        MyBase.DropDownWidth = 180
+        MyBase.MaxLength = 18
         Me.FirstColumnWidth = 60
         Me.AllowEmptyValue = False
-        Me.DropDownStyle = ComboBoxStyle.DropDownList
+        MyBase.DropDownStyle = ComboBoxStyle.DropDownList
         Me.cIdColumn = "ID"
         Me.cCodeColumn = "CODE"
         Me.cNameColumn = "NAME"

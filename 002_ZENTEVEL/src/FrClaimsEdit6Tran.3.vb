@@ -22,10 +22,10 @@ Partial Public Class FrClaimsEdit6Tran
 
         ' Inizialize controls
 
-        Me.TxSite1.Text = Dp.Site1() '10/12/2004
-        Me.TxSite2.Text = Dp.Site2() '10/12/2004
-        Me.TxSite3.Text = Dp.Site3() '10/12/2004
-        Me.TxSite4.Text = Dp.Site4() '10/12/2004
+        Me.TxSite1.Text = Dp.Site1 '10/12/2004
+        Me.TxSite2.Text = Dp.Site2 '10/12/2004
+        Me.TxSite3.Text = Dp.Site3 '10/12/2004
+        Me.TxSite4.Text = Dp.Site4 '10/12/2004
 
         ' Each modifier combo reloads its list before any value is assigned. In new mode no
         ' modifier value is assigned, so the combos keep whatever ReloadData leaves.
@@ -53,12 +53,12 @@ Partial Public Class FrClaimsEdit6Tran
         ' into empty slots of those same properties.
         If Me.Mode = Main.C_EDIT Then Me.AddOldDiagnoses()
 
-        Me.CmDiagnos1.Value = Me.Dp.IdDiagnos1()
-        Me.CmDiagnos2.Value = Me.Dp.IdDiagnos2()
-        Me.CmDiagnos3.Value = Me.Dp.IdDiagnos3()
-        Me.CmDiagnos4.Value = Me.Dp.IdDiagnos4()
-        Me.CmDiagnos5.Value = Me.Dp.IdDiagnos5()
-        Me.CmDiagnos6.Value = Me.Dp.IdDiagnos6()
+        Me.CmDiagnos1.Value = Me.Dp.IdDiagnos1
+        Me.CmDiagnos2.Value = Me.Dp.IdDiagnos2
+        Me.CmDiagnos3.Value = Me.Dp.IdDiagnos3
+        Me.CmDiagnos4.Value = Me.Dp.IdDiagnos4
+        Me.CmDiagnos5.Value = Me.Dp.IdDiagnos5
+        Me.CmDiagnos6.Value = Me.Dp.IdDiagnos6
         ' A slot that is set on load marks its checkbox column with SetChXX. When fewer than six
         ' lines are allowed, the diagnosis in that slot is locked. Empty slots stay editable.
         If Me.CmDiagnos1.Value <> Main.C_ID_EMPTY Then
@@ -86,53 +86,53 @@ Partial Public Class FrClaimsEdit6Tran
             If Me.MaxTrans < 6 Then Me.CmDiagnos6.Enabled = False
         End If
 
-        Me.CmProcCode1.Value = Me.Dp.ProcId1()
-        Me.CmProcCode2.Value = Me.Dp.ProcId2()
-        Me.CmProcCode3.Value = Me.Dp.ProcId3()
-        Me.CmProcCode4.Value = Me.Dp.ProcId4()
-        Me.CmProcCode5.Value = Me.Dp.ProcId5()
-        Me.CmProcCode6.Value = Me.Dp.ProcId6()
+        Me.CmProcCode1.Value = Me.Dp.ProcId1
+        Me.CmProcCode2.Value = Me.Dp.ProcId2
+        Me.CmProcCode3.Value = Me.Dp.ProcId3
+        Me.CmProcCode4.Value = Me.Dp.ProcId4
+        Me.CmProcCode5.Value = Me.Dp.ProcId5
+        Me.CmProcCode6.Value = Me.Dp.ProcId6
 
         If Me.Mode = Main.C_EDIT Then
-            Me.CmModif1A.Value = Me.Dp.Mod1A()
-            Me.CmModif1B.Value = Me.Dp.Mod1B()
-            Me.CmModif1C.Value = Me.Dp.Mod1C()
-            Me.CmModif1D.Value = Me.Dp.Mod1D()
-            Me.CmModif2A.Value = Me.Dp.Mod2A()
-            Me.CmModif2B.Value = Me.Dp.Mod2B()
-            Me.CmModif2C.Value = Me.Dp.Mod2C()
-            Me.CmModif2D.Value = Me.Dp.Mod2D()
-            Me.CmModif3A.Value = Me.Dp.Mod3A()
-            Me.CmModif3B.Value = Me.Dp.Mod3B()
-            Me.CmModif3C.Value = Me.Dp.Mod3C()
-            Me.CmModif3D.Value = Me.Dp.Mod3D()
-            Me.CmModif4A.Value = Me.Dp.Mod4A()
-            Me.CmModif4B.Value = Me.Dp.Mod4B()
-            Me.CmModif4C.Value = Me.Dp.Mod4C()
-            Me.CmModif4D.Value = Me.Dp.Mod4D()
-            Me.CmModif5A.Value = Me.Dp.Mod5A()
-            Me.CmModif5B.Value = Me.Dp.Mod5B()
-            Me.CmModif5C.Value = Me.Dp.Mod5C()
-            Me.CmModif5D.Value = Me.Dp.Mod5D()
-            Me.CmModif6A.Value = Me.Dp.Mod6A()
-            Me.CmModif6B.Value = Me.Dp.Mod6B()
-            Me.CmModif6C.Value = Me.Dp.Mod6C()
-            Me.CmModif6D.Value = Me.Dp.Mod6D()
+            Me.CmModif1A.Value = Me.Dp.Mod1A
+            Me.CmModif1B.Value = Me.Dp.Mod1B
+            Me.CmModif1C.Value = Me.Dp.Mod1C
+            Me.CmModif1D.Value = Me.Dp.Mod1D
+            Me.CmModif2A.Value = Me.Dp.Mod2A
+            Me.CmModif2B.Value = Me.Dp.Mod2B
+            Me.CmModif2C.Value = Me.Dp.Mod2C
+            Me.CmModif2D.Value = Me.Dp.Mod2D
+            Me.CmModif3A.Value = Me.Dp.Mod3A
+            Me.CmModif3B.Value = Me.Dp.Mod3B
+            Me.CmModif3C.Value = Me.Dp.Mod3C
+            Me.CmModif3D.Value = Me.Dp.Mod3D
+            Me.CmModif4A.Value = Me.Dp.Mod4A
+            Me.CmModif4B.Value = Me.Dp.Mod4B
+            Me.CmModif4C.Value = Me.Dp.Mod4C
+            Me.CmModif4D.Value = Me.Dp.Mod4D
+            Me.CmModif5A.Value = Me.Dp.Mod5A
+            Me.CmModif5B.Value = Me.Dp.Mod5B
+            Me.CmModif5C.Value = Me.Dp.Mod5C
+            Me.CmModif5D.Value = Me.Dp.Mod5D
+            Me.CmModif6A.Value = Me.Dp.Mod6A
+            Me.CmModif6B.Value = Me.Dp.Mod6B
+            Me.CmModif6C.Value = Me.Dp.Mod6C
+            Me.CmModif6D.Value = Me.Dp.Mod6D
         End If
 
         Me.CmServPl.ReloadData()
         Me.CmServTp.ReloadData()
-        Me.CmServPl.Value = Me.Dp.IdServPl()
-        Me.CmServTp.Value = Me.Dp.IdServTp()
+        Me.CmServPl.Value = Me.Dp.IdServPl
+        Me.CmServTp.Value = Me.Dp.IdServTp
 
-        Main.FillTxText(Me.TxCOB, Me.Dp.COB())
-        Main.FillTxText(Me.TxEMG, Me.Dp.EMG())
-        Main.FillTxText(Me.TxFamilyPlan, Me.Dp.FamilyPlan())
+        Main.FillTxText(Me.TxCOB, Me.Dp.COB)
+        Main.FillTxText(Me.TxEMG, Me.Dp.EMG)
+        Main.FillTxText(Me.TxFamilyPlan, Me.Dp.FamilyPlan)
 
-        Me.TxDateFrom1.Value = Me.Dp.ServFrom1()
-        Me.TxDateTo1.Value = Me.Dp.ServTo1()
-        Me.TxDateFrom2.Value = Me.Dp.ServFrom2()
-        Me.TxDateTo2.Value = Me.Dp.ServTo2()
+        Me.TxDateFrom1.Value = Me.Dp.ServFrom1
+        Me.TxDateTo1.Value = Me.Dp.ServTo1
+        Me.TxDateFrom2.Value = Me.Dp.ServFrom2
+        Me.TxDateTo2.Value = Me.Dp.ServTo2
         Me.TxDateFrom3.Value = Me.Dp.ServFrom3
         Me.TxDateTo3.Value = Me.Dp.ServTo3
         Me.TxDateFrom4.Value = Me.Dp.ServFrom4
@@ -453,30 +453,30 @@ Partial Public Class FrClaimsEdit6Tran
         Dp.EMG = Me.TxEMG.Text
         Dp.FamilyPlan = Me.TxFamilyPlan.Text
 
-        Dp.ServFrom1() = Me.TxDateFrom1.Value
-        Dp.ServTo1() = Me.TxDateTo1.Value
-        Dp.ServFrom2() = Me.TxDateFrom2.Value
-        Dp.ServTo2() = Me.TxDateTo2.Value
-        Dp.ServFrom3() = Me.TxDateFrom3.Value
-        Dp.ServTo3() = Me.TxDateTo3.Value
-        Dp.ServFrom4() = Me.TxDateFrom4.Value
-        Dp.ServTo4() = Me.TxDateTo4.Value
-        Dp.ServFrom5() = Me.TxDateFrom5.Value
-        Dp.ServTo5() = Me.TxDateTo5.Value
-        Dp.ServFrom6() = Me.TxDateFrom6.Value
-        Dp.ServTo6() = Me.TxDateTo6.Value
+        Dp.ServFrom1 = Me.TxDateFrom1.Value
+        Dp.ServTo1 = Me.TxDateTo1.Value
+        Dp.ServFrom2 = Me.TxDateFrom2.Value
+        Dp.ServTo2 = Me.TxDateTo2.Value
+        Dp.ServFrom3 = Me.TxDateFrom3.Value
+        Dp.ServTo3 = Me.TxDateTo3.Value
+        Dp.ServFrom4 = Me.TxDateFrom4.Value
+        Dp.ServTo4 = Me.TxDateTo4.Value
+        Dp.ServFrom5 = Me.TxDateFrom5.Value
+        Dp.ServTo5 = Me.TxDateTo5.Value
+        Dp.ServFrom6 = Me.TxDateFrom6.Value
+        Dp.ServTo6 = Me.TxDateTo6.Value
 
         Dp.IdServPl = Me.CmServPl.Value
         Dp.IdServTp = Me.CmServTp.Value
 
         Dp.IdPriorAut = Me.CmPriorAut.Value
 
-        Dp.IdDiagnos1() = Me.CmDiagnos1.Value
-        Dp.IdDiagnos2() = Me.CmDiagnos2.Value
-        Dp.IdDiagnos3() = Me.CmDiagnos3.Value
-        Dp.IdDiagnos4() = Me.CmDiagnos4.Value
-        Dp.IdDiagnos5() = Me.CmDiagnos5.Value
-        Dp.IdDiagnos6() = Me.CmDiagnos6.Value
+        Dp.IdDiagnos1 = Me.CmDiagnos1.Value
+        Dp.IdDiagnos2 = Me.CmDiagnos2.Value
+        Dp.IdDiagnos3 = Me.CmDiagnos3.Value
+        Dp.IdDiagnos4 = Me.CmDiagnos4.Value
+        Dp.IdDiagnos5 = Me.CmDiagnos5.Value
+        Dp.IdDiagnos6 = Me.CmDiagnos6.Value
 
         Dp.IsCh11 = Me.Ch11.Checked
         Dp.IsCh12 = Me.Ch12.Checked
@@ -545,26 +545,26 @@ Partial Public Class FrClaimsEdit6Tran
         Dp.Mod6C = Me.CmModif6C.Value
         Dp.Mod6D = Me.CmModif6D.Value
 
-        Dp.ProcId1() = Me.CmProcCode1.Value
-        Dp.ProcId2() = Me.CmProcCode2.Value
-        Dp.ProcId3() = Me.CmProcCode3.Value
-        Dp.ProcId4() = Me.CmProcCode4.Value
-        Dp.ProcId5() = Me.CmProcCode5.Value
-        Dp.ProcId6() = Me.CmProcCode6.Value
+        Dp.ProcId1 = Me.CmProcCode1.Value
+        Dp.ProcId2 = Me.CmProcCode2.Value
+        Dp.ProcId3 = Me.CmProcCode3.Value
+        Dp.ProcId4 = Me.CmProcCode4.Value
+        Dp.ProcId5 = Me.CmProcCode5.Value
+        Dp.ProcId6 = Me.CmProcCode6.Value
 
-        Dp.Dollars1() = Me.TxDollars1.Value
-        Dp.Dollars2() = Me.TxDollars2.Value
-        Dp.Dollars3() = Me.TxDollars3.Value
-        Dp.Dollars4() = Me.TxDollars4.Value
-        Dp.Dollars5() = Me.TxDollars5.Value
-        Dp.Dollars6() = Me.TxDollars6.Value
+        Dp.Dollars1 = Me.TxDollars1.Value
+        Dp.Dollars2 = Me.TxDollars2.Value
+        Dp.Dollars3 = Me.TxDollars3.Value
+        Dp.Dollars4 = Me.TxDollars4.Value
+        Dp.Dollars5 = Me.TxDollars5.Value
+        Dp.Dollars6 = Me.TxDollars6.Value
 
-        Dp.Units1() = Me.TxUnits1.Value
-        Dp.Units2() = Me.TxUnits2.Value
-        Dp.Units3() = Me.TxUnits3.Value
-        Dp.Units4() = Me.TxUnits4.Value
-        Dp.Units5() = Me.TxUnits5.Value
-        Dp.Units6() = Me.TxUnits6.Value
+        Dp.Units1 = Me.TxUnits1.Value
+        Dp.Units2 = Me.TxUnits2.Value
+        Dp.Units3 = Me.TxUnits3.Value
+        Dp.Units4 = Me.TxUnits4.Value
+        Dp.Units5 = Me.TxUnits5.Value
+        Dp.Units6 = Me.TxUnits6.Value
 
         ' The prior authorization is passed to DM only when a positive id is selected.
         If Me.CmPriorAut.Value > 0 Then Main.DM.SaveNewPriorAut(Me.CmPriorAut.Value, Dp.IdPatient)

@@ -58,13 +58,13 @@ Friend Class FrWaitNativeWindow
         oParent.Activate() 	                            'Activate the parent form. 
 	End Sub
 	'When the handle for this window is created, set the WindowHandle value equal to the Window's handle.
-	<Security.Permissions.PermissionSet(Security.Permissions.SecurityAction.Demand, Name:="FullTrust")> _
+	<System.Security.Permissions.PermissionSet(System.Security.Permissions.SecurityAction.Demand, Name:="FullTrust")> _
 	Protected Overrides Sub OnHandleChange()
 		WindowHandle = Me.Handle.ToInt32
 	End Sub
 
     'When the window is created or refreshed, this procedure will paint the window. 
-    <Security.Permissions.PermissionSet(Security.Permissions.SecurityAction.Demand, Name:="FullTrust")> _
+    <System.Security.Permissions.PermissionSet(System.Security.Permissions.SecurityAction.Demand, Name:="FullTrust")> _
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         Select Case m.Msg
             ' Default handling runs first, then the box is painted over it; the Graphics is

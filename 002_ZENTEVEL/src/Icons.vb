@@ -257,6 +257,48 @@ Public Class Icons
        Public WebNext As Image = RM.GetImage("Next.png")
        Public WebPrevious As Image = RM.GetImage("Previous.png")
 
+       ''' <summary>
+       ''' Images of the buttons in bsBts.vb that have no pair above.
+       ''' </summary>
+       Public BtAppt_A As Image = RM.GetImage("BTAPPT_A_16x16_256.ICO")
+       Public BtAttach_A As Image = RM.GetImage("BTATTACH_A_16x16_256.ICO")
+       Public BtAudit_A As Image = RM.GetImage("BTAUDIT_A_16x16_256.ICO")
+       Public BtAuth_A As Image = RM.GetImage("BTAUTH_A_16x16_256.ICO")
+       Public BtBack_A As Image = RM.GetImage("BTBACK_A_16x16_256.ICO")
+       Public BtCert_A As Image = RM.GetImage("BTCERT_A_16x16_256.ICO")
+       Public BtClaimProcs_A As Image = RM.GetImage("BTCLAIMPROCS_A_16x16_256.ICO")
+       Public BtComm_A As Image = RM.GetImage("BTCOMM_A_16x16_256.ICO")
+       Public BtConnect_A As Image = RM.GetImage("BTCONNECT_A_16x16_256.ICO")
+       Public BtDentalSum_A As Image = RM.GetImage("BTDENTALSUM_A_16x16_256.ICO")
+       Public BtDepends_A As Image = RM.GetImage("BTDEPENDS_A_16x16_256.ICO")
+       Public BtDispatch_A As Image = RM.GetImage("BTDISPATCH_A_16x16_256.ICO")
+       Public BtDup_A As Image = RM.GetImage("BTDUP_A_16x16_256.ICO")
+       Public BtFees_A As Image = RM.GetImage("BTFEES_A_16x16_256.ICO")
+       Public BtForms_A As Image = RM.GetImage("BTFORMS_A_16x16_256.ICO")
+       Public BtFwdNext_A As Image = RM.GetImage("BTFWDNEXT_A_16x16_256.ICO")
+       Public BtFwd_A As Image = RM.GetImage("BTFWD_A_16x16_256.ICO")
+       Public BtHelp_A As Image = RM.GetImage("BTHELP_A_16x16_256.ICO")
+       Public BtHist_A As Image = RM.GetImage("BTHIST_A_16x16_256.ICO")
+       Public BtLedger_A As Image = RM.GetImage("BTLEDGER_A_16x16_256.ICO")
+       Public BtMisc_A As Image = RM.GetImage("BTMISC_A_16x16_256.ICO")
+       Public BtMsgAlerts As Image = RM.GetImage("BTMSGALERTS_16x16_256.ICO")
+       Public BtMsg_A As Image = RM.GetImage("BTMSG_A_16x16_256.ICO")
+       Public BtNotes_A As Image = RM.GetImage("BTNOTES_A_16x16_256.ICO")
+       Public BtOK_A As Image = RM.GetImage("BTOK_A_16x16_256.ICO")
+       Public BtPayPlan_A As Image = RM.GetImage("BTPAYPLAN_A_16x16_256.ICO")
+       Public BtPayment_A As Image = RM.GetImage("BTPAYMENT_A_16x16_256.ICO")
+       Public BtPayrec_A As Image = RM.GetImage("BTPAYREC_A_16x16_256.ICO")
+       Public BtPostDistrib_A As Image = RM.GetImage("BTPOSTDISTRIB_A_16x16_256.ICO")
+       Public BtPosting_A As Image = RM.GetImage("BTPOSTING_A_16x16_256.ICO")
+       Public BtPreAuth_A As Image = RM.GetImage("BTPREAUTH_A_16x16_256.ICO")
+       Public BtPrevious_A As Image = RM.GetImage("BTPREVIOUS_A_16x16_256.ICO")
+       Public BtPrih_A As Image = RM.GetImage("BTPRIH_A_16x16_256.ICO")
+       Public BtProcs_A As Image = RM.GetImage("BTPROCS_A_16x16_256.ICO")
+       Public BtProv_A As Image = RM.GetImage("BTPROV_A_16x16_256.ICO")
+       Public BtQuery_A As Image = RM.GetImage("BTQUERY_A_16x16_256.ICO")
+       Public BtSignature_A As Image = RM.GetImage("BTSIGNATURE_A_16x16_256.ICO")
+       Public Ebc_A As Image = RM.GetImage("EBC_A_16x16_256.ICO")
+
 	''' <summary>
 	''' This converts any loaded image into a window icon. oImage must not be Nothing, because
 	''' the Bitmap constructor throws before a handle is made. Each call creates a new icon

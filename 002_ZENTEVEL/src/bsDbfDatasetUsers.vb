@@ -151,7 +151,7 @@ Public Class bsDbfDatasetUsers
     End Function
 
     Private Sub DecodeUserOldInfoField(ByRef row As DataRow)
-        Dim proc As Security.Cryptography.ICryptoTransform
+        Dim proc As System.Security.Cryptography.ICryptoTransform
         Dim ascii As System.Text.ASCIIEncoding
 
         proc = getUserXXCryptor(False)
@@ -250,7 +250,7 @@ Public Class bsDbfDatasetUsers
     End Sub
 
     Private Sub DecodeUserInfoField(ByRef row As DataRow)
-        Dim proc As Security.Cryptography.ICryptoTransform
+        Dim proc As System.Security.Cryptography.ICryptoTransform
         Dim ascii As System.Text.ASCIIEncoding
 
         proc = getUserXXCryptor(False)
@@ -387,12 +387,12 @@ Public Class bsDbfDatasetUsers
         End Try
     End Sub
 
-    Private Function processUserCrypto(ByRef data() As Byte, ByRef processor As Security.Cryptography.ICryptoTransform) As Byte()
+    Private Function processUserCrypto(ByRef data() As Byte, ByRef processor As System.Security.Cryptography.ICryptoTransform) As Byte()
         Dim mstream As System.IO.MemoryStream
-        Dim cstream As Security.Cryptography.CryptoStream
+        Dim cstream As System.Security.Cryptography.CryptoStream
 
         mstream = New System.IO.MemoryStream
-        cstream = New Security.Cryptography.CryptoStream(mstream, processor, Security.Cryptography.CryptoStreamMode.Write)
+        cstream = New System.Security.Cryptography.CryptoStream(mstream, processor, System.Security.Cryptography.CryptoStreamMode.Write)
 
         cstream.Write(data, 0, data.Length)
         cstream.FlushFinalBlock()
@@ -402,11 +402,11 @@ Public Class bsDbfDatasetUsers
 
         Return dd
     End Function
-    Private Function getUserXXCryptor(ByVal x As Boolean) As Security.Cryptography.ICryptoTransform
+    Private Function getUserXXCryptor(ByVal x As Boolean) As System.Security.Cryptography.ICryptoTransform
         ' Placeholder key and IV; replace with the real values
         Dim key As Byte() = {1, 2, 3, 4, 5, 6, 7, 8, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18, 19, 20, 21, 22, 23, 24}
         Dim iv As Byte() = {1, 2, 3, 4, 5, 6, 7, 8}
-        Dim des As New Security.Cryptography.TripleDESCryptoServiceProvider
+        Dim des As New System.Security.Cryptography.TripleDESCryptoServiceProvider
         des.KeySize = 192
         If x = True Then
             Return des.CreateEncryptor(key, iv)
@@ -416,7 +416,7 @@ Public Class bsDbfDatasetUsers
     End Function
 
     Public Sub UpdateUserInfoField(ByRef row As DataRow)
-        Dim proc As Security.Cryptography.ICryptoTransform
+        Dim proc As System.Security.Cryptography.ICryptoTransform
         Dim ascii As System.Text.ASCIIEncoding
         Dim res_str As String
 
