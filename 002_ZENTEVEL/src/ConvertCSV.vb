@@ -1,5 +1,5 @@
 Imports ExtUtils
-Imports System.Data.OleDb
+Imports OleDb
 
 Public Class ConvertCSV
 

@@ -2,7 +2,7 @@
 
 Imports System
 Imports System.Data
-Imports System.Data.OleDb
+Imports OleDb
 
 Imports ExtAPI
 Imports VB = Microsoft.VisualBasic

@@ -1,5 +1,5 @@
 Imports ExtAPI
-Imports System.Data.OleDb
+Imports OleDb
 
 
 Partial Friend Class DataManager

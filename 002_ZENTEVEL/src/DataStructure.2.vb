@@ -1,5 +1,5 @@
 Imports ExtAPI.DB
-Imports System.Data.OleDb
+Imports OleDb
 
 Partial Public Class DataStructure : Implements IDisposable
 

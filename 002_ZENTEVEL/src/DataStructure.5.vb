@@ -1,4 +1,4 @@
-Imports System.data.OleDB
+Imports OleDb
 Imports System.Math
 
 Partial Public Class DataStructure

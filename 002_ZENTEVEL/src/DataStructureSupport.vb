@@ -19,7 +19,7 @@ Partial Public Class DataStructure
         End Try
         Try
             dc1.ExecuteNonQuery()
-        Catch E As System.Data.OleDb.OleDbException
+        Catch E As OleDb.OleDbException
         End Try
         dsTemp.Dispose()
         dsTemp = Nothing

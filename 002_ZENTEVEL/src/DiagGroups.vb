@@ -34,11 +34,11 @@ Public Class DiagGroups
 	''' failed Fill throws to the caller. After the first load the connection argument is not used.
 	''' </summary>
 	Public Function GetDataView( _
-		ByVal lDbConnection As System.data.OleDb.OleDbConnection _
+		ByVal lDbConnection As OleDb.OleDbConnection _
 	) As DataView
 		If IsLoaded = False Then
-			Dim AdrDiagGroup As New System.Data.OleDb.OleDbDataAdapter
-			Dim Selcmd As New System.Data.OleDb.OleDbCommand( _
+			Dim AdrDiagGroup As New OleDb.OleDbDataAdapter
+			Dim Selcmd As New OleDb.OleDbCommand( _
 				"select " & _
 					"ID, " & _
 					"CODE, " & _
@@ -162,8 +162,8 @@ Public Class DiagGroups
 		Return True
 	End Function
 	Private Function _LoadFullDataset() As Boolean
-		Dim AdrDiagGroup As New System.Data.OleDb.OleDbDataAdapter
-		Dim selcmd As New System.Data.OleDb.OleDbCommand( _
+		Dim AdrDiagGroup As New OleDb.OleDbDataAdapter
+		Dim selcmd As New OleDb.OleDbCommand( _
 			"select " & _
 				"ID," & _
 				"CODE," & _
@@ -185,7 +185,7 @@ Public Class DiagGroups
 	End Function
 	Public Function DeleteRowById( _
 		ByVal nCurId As Integer) As Boolean
-		Dim cmd As New System.Data.OleDb.OleDbCommand( _
+		Dim cmd As New OleDb.OleDbCommand( _
 			"delete from DIAGGROUP " & _
 			"where ID=" & Trim(nCurId.ToString), DM.GetConnection)
 		cmd.ExecuteNonQuery()
@@ -214,10 +214,10 @@ Public Class DiagGroups
 			rw = FullDataset.Tables(0).NewRow
 			DM.ClearFieldsInNewRow(rw, "DIAGGROUP")
 		Else
-			Dim cmd As New System.Data.OleDb.OleDbCommand( _
+			Dim cmd As New OleDb.OleDbCommand( _
 				"select * from DIAGGROUP " & _
 				"where ID=" & Microsoft.VisualBasic.Left(LTrim(CurId.ToString), 20), DM.GetConnection)
-			Dim adr As New System.Data.OleDb.OleDbDataAdapter()
+			Dim adr As New OleDb.OleDbDataAdapter()
 			adr.SelectCommand = cmd
 			Dim ds As New DataSet
 			adr.Fill(ds)
@@ -236,7 +236,7 @@ Public Class DiagGroups
 		If CurId = 0 Then
 			ipk = PK.GetNewId
 			rw("ID") = ipk
-			Dim acmd As System.Data.OleDb.OleDbCommand = DS.GetInsertCommand("DIAGGROUP", rw, ipk, DM.GetConnection)
+			Dim acmd As OleDb.OleDbCommand = DS.GetInsertCommand("DIAGGROUP", rw, ipk, DM.GetConnection)
 			acmd.ExecuteNonQuery()
 			If Not FullDataset Is Nothing Then
 				' A row from GetRowById(0) belongs to the cached table and can be attached with
@@ -250,7 +250,7 @@ Public Class DiagGroups
 			End If
 		Else
 			ipk = CurId
-			Dim acmd As System.Data.OleDb.OleDbCommand = DS.GetUpdateCommand("DIAGGROUP", rw, CurId, DM.GetConnection)
+			Dim acmd As OleDb.OleDbCommand = DS.GetUpdateCommand("DIAGGROUP", rw, CurId, DM.GetConnection)
 			acmd.ExecuteNonQuery()
 			' Rows.Find below needs a primary key on the cached table.
 			SetPrimaryKey("ID")

@@ -615,7 +615,7 @@ Partial Public Class EB_Clearinghouse
                     Catch eSec As UnauthorizedAccessException
                         MsgBox("It is impossible to open " & sFileName & " file due to security or I/O error. Please select another filename.", MsgBoxStyle.Exclamation, C_MED)
                     End Try
-                    If Not fileStream Is Nothing AndAlso fileStream.Opened() Then
+                    If Not fileStream Is Nothing AndAlso fileStream.Opened Then
 
                         Main.WaitShow()
                         ' The result of Export decides whether MarkClaimsAsProcessed runs at the
@@ -643,7 +643,7 @@ Partial Public Class EB_Clearinghouse
                                 ' not blank.
                                 If LsEBRunExplorer Then
                                     If sWebUrl.Trim <> "" Then
-                                        System.Diagnostics.Process.Start("IExplore.exe", sWebUrl)
+                                        Try : System.Diagnostics.Process.Start("IExplore.exe", sWebUrl) : Catch : End Try
                                     End If
                                 End If
                             End If
@@ -651,7 +651,7 @@ Partial Public Class EB_Clearinghouse
                         ' Both branches leave the loop. Debug mode also opens the export in
                         ' Notepad.
                         If ShowDebug Then
-                            System.Diagnostics.Process.Start("notepad.exe", sFileName)
+                            Try : System.Diagnostics.Process.Start("notepad.exe", sFileName) : Catch : End Try
                             Exit Do
                         Else
                             Exit Do

@@ -153,7 +153,7 @@ Partial Public Class EB_Medicare
             While lCycle
                 '2. Reprocessing screen: list of claims with Medicare billing that were created
                 '   or reprocessed within the selected date range.
-                Dim dlgDates As New FrEBGetDates
+                Dim dlgDates As New FrReProcessGetDates
                 ' The dates dialog is never shown. It only carries a range from 2 Jan of year 1 to
                 ' 31 Dec 9999, so no claim is dropped by date.
                 dlgDates.DateFrom = #1/2/0001#
@@ -264,7 +264,7 @@ Partial Public Class EB_Medicare
         If IsShowClaimsClosed = True Then
             lCycle = True
             While lCycle
-                Dim dlgDates As New FrEBGetDates
+                Dim dlgDates As New FrReProcessGetDates
                 ' Same open-ended range as in the reprocess step, so the closed-claims list is not
                 ' limited by date either.
                 dlgDates.DateFrom = #1/2/0001#
@@ -438,7 +438,7 @@ Partial Public Class EB_Medicare
                     Main.WaitDelete()
                     If Main.IsUser Then MsgBox("Claims were successfully exported to" & Chr(13) & FileName, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, C_MED)
                     If ShowDebug = True Then
-                        Process.Start("notepad.exe", FileName)
+                        Try : Process.Start("notepad.exe", FileName) : Catch : End Try
                         Exit While
                     Else
                         Exit While

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On 
 
 Imports System.Data
-Imports System.Data.OleDb
+Imports OleDb
 
 ''' <summary>
 ''' Keeps the find dialog's position, texts and checkbox between showings. The dialog itself is

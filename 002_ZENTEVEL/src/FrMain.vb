@@ -263,7 +263,7 @@ Partial Friend Class FrMain
         mdiClient = New MDIClientWindow(Me, Me.Handle)
         ' Index -10 is GCL_HBRBACKGROUND. Clearing the class brush stops Windows from filling the
         ' MDI area with a colour, so the image drawn in WndProc is what shows.
-        FrMain.SetClassLong(mdiClient.Handle, -10, 0)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then FrMain.SetClassLong(mdiClient.Handle, -10, 0)
         If IsDev Then
             Me.Width = 1200
             Me.Height = 1100
@@ -414,7 +414,7 @@ Partial Friend Class FrMain
                 WaitShow()
                 Dim Form As FrPatient = New FrPatient
                 RF.Run(Form)
-            Case IExtAPI.ModuleCode.Provider
+            Case IExtAPI.ModuleCode.Providers
                 Me.MenuMain.Add0ItemAtPos(76 _
                         , "&Providers" _
                         , Shortcut.None _
@@ -423,7 +423,7 @@ Partial Friend Class FrMain
                 WaitShow()
                 Dim Form As FrProviders = New FrProviders
                 RF.Run(Form)
-            Case IExtAPI.ModuleCode.Indexation
+            Case IExtAPI.ModuleCode.Reindex
                 WaitShow()
                 Dim Form As FrReindex = New FrReindex()
                 RF.Run(Form)
@@ -931,6 +931,9 @@ Partial Friend Class FrMain
         If IsDev Then
             Return
         End If
+        ' The picture is drawn through user32, which only Windows has; elsewhere the default
+        ' handler paints the area.
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return
 
         Select Case m.Msg
             Case WM_PAINT

@@ -31,7 +31,7 @@ Public Class FrNotes
         Me.SuspendLayout()
 
         Me.Cursor = Cursors.Default
-        PcUgol.Image = IC.Ugol()
+        PcUgol.Image = IC.Ugol
 
         Me.Left += GetRandPos()
         Me.Top += GetRandPos()

@@ -4,7 +4,7 @@ Imports System.Collections
 Imports System.Windows.Forms
 Imports System.ComponentModel
 Imports System.Data
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Drawing
 
 ''' <summary>

@@ -8,6 +8,8 @@ Imports System.Windows.Forms
 Public Class FrRpt1500
     Inherits bsFormRf
 
+    ' Rep1500Form.ClaimType 1: the claims came from the CMS-1500 grid (2 is UB-04).
+    Private Const M_CMS1500 As Integer = 1
     Public AllPages As Integer = 0
     Public IsPrinted As Boolean = False
 

@@ -328,6 +328,112 @@ Public Class GridSchedules
                 mse("Er609")
         End Select
     End Sub
+    ''' <summary>
+    ''' Day view: one column of rows from the top, time, patient and notes.
+    ''' </summary>
+    Private Sub PaintOneDay(ByVal e As PaintEventArgs)
+        Dim k, iIndex, Y1 As Integer
+        For k = 0 To GridHeightRows - 1
+            iIndex = k + MyParentTbProv.GridTopIndex
+            Y1 = k * GridRowHeight
+            If iIndex < GridCol.Count Then
+                PaintCell(e, GridCol.Item(iIndex), 0, Y1, GridColWidth, iIndex = MyParentTbProv.GridSelectedIndex, _
+                          GridFlTimeLeft, GridFlTimeWidth, GridFlPatientLeft, GridFlPatientWidth, GridFlNotesLeft, GridFlNotesWidth)
+            End If
+            e.Graphics.DrawLine(SystemPens.ControlLight, 1, Y1 + GridRowHeight - 1, GridColWidth, Y1 + GridRowHeight - 1)
+        Next
+        If GridCol.Count = 0 Then
+            e.Graphics.DrawString(GridCol.RptWorkTime, FN.FnMsSansSerif825Bold, SystemBrushes.GrayText, 10, 10)
+        End If
+        e.Graphics.DrawLine(SystemPens.ControlDark, GridFlTimeLeft + GridFlTimeWidth, 0, GridFlTimeLeft + GridFlTimeWidth, Me.Height)
+    End Sub
+
+    ''' <summary>
+    ''' Week and Providers views: column i, a caption (day or provider) over its rows. The rows
+    ''' of every column start at the same time, so row n is the same time in each.
+    ''' </summary>
+    Private Sub PaintWeekOneColumn(ByVal e As PaintEventArgs, ByVal i As Integer)
+        If GridDays Is Nothing OrElse i >= GridDays.Count Then Exit Sub
+        Dim oDay As SchProvDay = GridDays.Item(i).Day
+        Dim X1 As Integer = i * GridColWidth
+        Dim k, iIndex, Y1 As Integer
+        Dim sCaption As String
+
+        e.Graphics.FillRectangle(SystemBrushes.Control, X1 + 1, 1, GridColWidth - 1, 23)
+        If Main.SchedulesView = Main.SchTypes.Providers Then
+            sCaption = oDay.HeaderProvName
+        Else
+            sCaption = oDay.HeaderDayWeek.Substring(0, Math.Min(3, oDay.HeaderDayWeek.Length)) & " " & oDay.HeaderDayMonth
+        End If
+        If oDay.DayDate = Date.Today And Main.SchedulesView = Main.SchTypes.Week Then
+            e.Graphics.DrawString(sCaption, FN.FnMsSansSerif825Bold, SystemBrushes.HotTrack, X1 + 3, 5)
+        Else
+            e.Graphics.DrawString(sCaption, FN.FnMsSansSerif825Bold, SystemBrushes.ControlText, X1 + 3, 5)
+        End If
+        e.Graphics.DrawLine(SystemPens.ControlDark, X1, 24, X1 + GridColWidth, 24)
+
+        For k = 0 To GridHeightRows - 1
+            iIndex = k + MyParentTbProv.GridTopIndex
+            Y1 = 25 + k * GridRowHeight
+            If iIndex < oDay.Count Then
+                PaintCell(e, oDay.Item(iIndex), X1, Y1, GridColWidth, _
+                          iIndex = MyParentTbProv.GridSelectedIndex And i = MyParentTbProv.GridSelectedColumn, _
+                          GridFlTimeLeft, GridFlTimeWidth, GridFlPatientLeft, GridColWidth - GridFlPatientLeft - 2, 0, 0)
+            End If
+            e.Graphics.DrawLine(SystemPens.ControlLight, X1 + 1, Y1 + GridRowHeight - 1, X1 + GridColWidth, Y1 + GridRowHeight - 1)
+        Next
+        If oDay.Count = 0 Then
+            e.Graphics.DrawString(oDay.RptWorkTime, FN.FnCombo, SystemBrushes.GrayText, X1 + 5, 30)
+        End If
+        e.Graphics.DrawLine(SystemPens.ControlDark, X1 + GridColWidth, 0, X1 + GridColWidth, Me.Height)
+    End Sub
+
+    ''' <summary>
+    ''' One row: the time, then on the first row of an appointment the patient (and notes) on the
+    ''' appointment's colour; breaks and time outside the working time are greyed. A mark at the
+    ''' right edge shows that the appointment has details (the tooltip of OnMouseMove).
+    ''' </summary>
+    Private Sub PaintCell(ByVal e As PaintEventArgs, ByVal c As SchProvDay.Cell, ByVal X1 As Integer, ByVal Y1 As Integer, _
+                          ByVal nWidth As Integer, ByVal IsSelected As Boolean, _
+                          ByVal nTimeLeft As Integer, ByVal nTimeWidth As Integer, ByVal nPatLeft As Integer, ByVal nPatWidth As Integer, _
+                          ByVal nNotesLeft As Integer, ByVal nNotesWidth As Integer)
+        Dim oBrushText As Brush = SystemBrushes.ControlText
+        Dim rc As New Rectangle(X1 + 1, Y1, nWidth - 1, GridRowHeight - 1)
+        If c.IsAssigned Then
+            e.Graphics.FillRectangle(Main.GetSchedColor(c.IdColor), rc)
+        ElseIf c.IsBreak Or c.IsNotWorkingTime Then
+            e.Graphics.FillRectangle(SystemBrushes.InactiveBorder, rc)
+        End If
+        If IsSelected Then
+            If GridIsFocus Or Not c.IsAssigned Then
+                e.Graphics.FillRectangle(SystemBrushes.Highlight, X1 + 1, Y1, nTimeLeft + nTimeWidth - 1, GridRowHeight - 1)
+            End If
+            e.Graphics.DrawRectangle(SystemPens.Highlight, X1 + 1, Y1, nWidth - 2, GridRowHeight - 2)
+        End If
+        Dim oTimeBrush As Brush = oBrushText
+        If IsSelected Then oTimeBrush = SystemBrushes.HighlightText
+        e.Graphics.DrawString(c.LsTime, FN.FnCombo, oTimeBrush, New RectangleF(X1 + nTimeLeft, Y1 + 2, nTimeWidth, GridRowHeight - 2))
+        If c.IsAssigned Then
+            If c.IsFirstPatientCell Then
+                Dim sName As String = c.PatLastName.Trim & ", " & c.PatFirstName.Trim
+                If c.IsNewPatient Then sName = "* " & sName
+                e.Graphics.DrawString(sName, FN.FnMsSansSerif825Bold, oBrushText, New RectangleF(X1 + nPatLeft, Y1 + 2, nPatWidth, GridRowHeight - 2))
+                If nNotesWidth > 0 Then
+                    Dim sNotes As String = c.Notes.Trim
+                    If c.ColorLabel <> "" Then sNotes &= " (" & c.ColorLabel & ")"
+                    If c.IsVisited Then sNotes &= " [visited]"
+                    e.Graphics.DrawString(sNotes, FN.FnCombo, oBrushText, New RectangleF(X1 + nNotesLeft, Y1 + 2, nNotesWidth, GridRowHeight - 2))
+                End If
+            End If
+            If c.Details.Trim.Length > 0 Then
+                Dim pts() As Point = {New Point(X1 + nWidth - 8, Y1), New Point(X1 + nWidth - 1, Y1), New Point(X1 + nWidth - 1, Y1 + 7)}
+                e.Graphics.FillPolygon(Brushes.Red, pts)
+            End If
+        ElseIf c.IsBreak Then
+            e.Graphics.DrawString("Break", FN.FnCombo, SystemBrushes.GrayText, New RectangleF(X1 + nPatLeft, Y1 + 2, Math.Max(nPatWidth, 40), GridRowHeight - 2))
+        End If
+    End Sub
+
     Private Sub PaintBorder(ByVal e As PaintEventArgs)
         ControlPaint.DrawBorder3D(e.Graphics, New Rectangle(0, 0, Me.Width, Me.Height), Border3DStyle.SunkenOuter, Border3DSide.Bottom)
         ControlPaint.DrawBorder3D(e.Graphics, New Rectangle(0, 0, Me.Width, Me.Height), Border3DStyle.SunkenOuter, Border3DSide.Left)

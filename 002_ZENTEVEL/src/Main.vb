@@ -131,6 +131,7 @@ Module Main
     Friend nl As String = vbNewLine
     Friend nl2 As String = vbNewLine & vbNewLine
     Friend en As String = Chr(13) & Chr(13)
+    Friend CHR_34 As String = Chr(34)
     ''' <summary>
     ''' Minutes in a day. Time helpers work in minutes after midnight.
     ''' </summary>
@@ -483,7 +484,7 @@ Module Main
             CycleReRun = False
             IsNeedReRun = False
             IsCloseZENTEVELOfficeBegin = False
-            ExePath = Application.StartupPath & "\"
+            ExePath = Application.StartupPath & Path.DirectorySeparatorChar
             LicFileName = "ZENTEVEL Office.key"
             Dim oTempFiles As New System.CodeDom.Compiler.TempFileCollection
             TempPath = oTempFiles.BasePath.Trim & "\"
@@ -1203,6 +1204,7 @@ Module Main
         Dim retval As Integer
         ' GetShortPathName returns 0 when the path cannot be converted, for example when the file
         ' does not exist, and "" is returned then.
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return If(File.Exists(LongFileName) OrElse Directory.Exists(LongFileName), LongFileName, "")
         retval = GetShortPathName(LongFileName, sBuffer, 1024)
 
         If retval <> 0 Then
@@ -2389,7 +2391,7 @@ Module Main
             IniFilePath = ExePath & Path.DirectorySeparatorChar
         Else
             IniFile = "ZENTEVEL Office.ini"
-            ' ExePath ends with a backslash, so GetDirectoryName returns the program folder
+            ' ExePath ends with a separator, so GetDirectoryName returns the program folder
             ' itself, and the ini file is read from there.
             IniFilePath = Path.GetDirectoryName(ExePath) & Path.DirectorySeparatorChar
         End If
@@ -2405,9 +2407,9 @@ Module Main
                 DbfDataPath = Path.Combine(ExePath, DbfDataPath)
             End If
 
-            ' Ensures the trailing backslash that CheckData and the file joins rely on.
-            If DbfDataPath.Substring(DbfDataPath.Length - 1) <> "\" Then
-                DbfDataPath = DbfDataPath & "\"
+            ' Ensures the trailing separator that CheckData and the file joins rely on.
+            If DbfDataPath.Substring(DbfDataPath.Length - 1) <> Path.DirectorySeparatorChar Then
+                DbfDataPath = DbfDataPath & Path.DirectorySeparatorChar
             End If
 
             If Not IsRunFromExtAPI Then
@@ -3302,6 +3304,7 @@ Module Main
     Friend Function GetDpi() As Integer
         Dim HDcaps As Integer
         Dim hDesk As IntPtr, hDC As IntPtr
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return CInt(Graphics.FromHwnd(IntPtr.Zero).DpiX)
 
         hDesk = W32.GetDesktopWindow
 

@@ -880,7 +880,7 @@ Friend Class Menu
                     Main.oFrMain.CloseZENTEVELOffice()
 
             Case 114
-                Dim fMain As New FrWebBrowser(String.Format(C_iPlexus, SI.TallaNexAccountId, SI.TallaNexPassword))
+                Dim fMain As New FrWebBrowser(String.Format(C_iPlexus, SI.MPMediAccountId, SI.MPMediPassword))
                 Main.RF.Run(fMain)
 
             Case Else

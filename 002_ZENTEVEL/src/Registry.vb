@@ -65,7 +65,7 @@ Public Class Registry : Implements System.IDisposable
     Try
       ' OpenSubKey returns Nothing for a missing key and throws when access is denied. Both cases
       ' fall through to CreateSubKey below.
-      rKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sKey, RegistryKeyPermissionCheck.ReadWriteSubTree, Security.AccessControl.RegistryRights.FullControl)
+      rKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sKey, RegistryKeyPermissionCheck.ReadWriteSubTree, System.Security.AccessControl.RegistryRights.FullControl)
     Catch ex As Exception
       rKey = Nothing
     End Try

@@ -2,7 +2,7 @@ Imports Microsoft.VisualBasic
 Imports System
 Imports System.Data
 Imports System.Data.Common
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Collections
 Imports VB = Microsoft.VisualBasic
 Imports System.Windows.Forms

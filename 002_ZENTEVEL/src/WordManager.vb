@@ -791,7 +791,7 @@ Public Class WordManager
         Dim nLines As Integer = GetLinesCount(Params.ParText.TextLinesWord)
         Dim Line As String
         For nCnt = 0 To nLines - 1
-            Line = GetLine(Params.ParText.TextLinesWord(), nCnt) & vbLf
+            Line = GetLine(Params.ParText.TextLinesWord, nCnt) & vbLf
             oWord.Selection.TypeText(Line)
         Next
         ' close

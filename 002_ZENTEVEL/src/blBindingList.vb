@@ -414,7 +414,7 @@ Public Class blPatients
             m_SortDirection = direction
             m_SortProperty = prop
 
-            Dim comparer As New drComparer(Of drPatient)(prop, direction)
+            Dim comparer As New DatarowsComparer(Of drPatient)(prop, direction)
             ' List.Sort is not stable. Rows with equal keys can change their order between
             ' sorts.
             listRef.Sort(comparer)
@@ -809,7 +809,7 @@ Public Class blProviders
             m_SortDirection = direction
             m_SortProperty = prop
 
-            Dim comparer As New drComparer(Of drProvider)(prop, direction)
+            Dim comparer As New DatarowsComparer(Of drProvider)(prop, direction)
             ' Unstable sort, so equal keys may swap places.
             listRef.Sort(comparer)
             m_Sorted = True

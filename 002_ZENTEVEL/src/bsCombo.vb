@@ -103,7 +103,7 @@ Public MustInherit Class bsCombo
     Protected MustOverride Function LoadData() As DataView
 
     Private Sub _StartThreadDownloadData()
-        Dim Conn As New System.Data.OleDb.OleDbConnection("provider=" & DbfDataProvider & ";data source=" & DbfDataPath & ";")
+        Dim Conn As New OleDb.OleDbConnection("provider=" & DbfDataProvider & ";data source=" & DbfDataPath & ";")
         'Open connection
         Try
             Conn.Open()
@@ -429,11 +429,41 @@ Public MustInherit Class bsCombo
         Return Id
     End Function
 
+
+    Private _AutoValue As Boolean = True
+    Private _OrderByName As Boolean = False
+
     ''' <summary>
-    ''' Restores the id remembered in UserData for nLastSelectedID, or 0 when none is tracked.
+    ''' False leaves the list without the last selected value when it is loaded.
+    ''' </summary>
+    Public Property AutoValue() As Boolean
+        Get
+            Return _AutoValue
+        End Get
+        Set(ByVal Value As Boolean)
+            _AutoValue = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' True sorts the list by name instead of by code at the next load.
+    ''' </summary>
+    Public Property OrderByName() As Boolean
+        Get
+            Return _OrderByName
+        End Get
+        Set(ByVal Value As Boolean)
+            _OrderByName = Value
+            If Value Then cSort = "[" & cNameColumn & "]"
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Restores the id remembered in UserData for nLastSelectedID, or 0 when none is tracked or
+    ''' AutoValue is off.
     ''' </summary>
     Protected Overridable Function GetInitialValue() As Integer
-        If nLastSelectedID = UserData.TYPE.NONE Then
+        If nLastSelectedID = UserData.TYPE.NONE OrElse Not _AutoValue Then
             Return 0
         Else
             Return UserData.GetData(nLastSelectedID).ID

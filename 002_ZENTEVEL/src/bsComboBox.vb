@@ -1,6 +1,6 @@
 Option Strict On
 
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Data.SqlClient
 Imports System.Drawing
 Public Class bsComboBox

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Public Class bsDbfDataset
   Public IsLoaded As Boolean = False
   Public FullDataset As DataSet
@@ -21,7 +21,7 @@ Public Class bsDbfDataset
     OThread.Start()
   End Sub
   Private Sub _StartThreadDownloadData()
-    Dim oConnect As System.Data.OleDb.OleDbConnection
+    Dim oConnect As OleDb.OleDbConnection
     oConnect = New OleDbConnection("provider=" & DbfDataProvider & _
             ";data source=" & DbfDataPath & ";")
     Try
@@ -30,10 +30,10 @@ Public Class bsDbfDataset
       oConnect = Nothing
       Exit Sub
     End Try
-    Dim oDA As System.Data.OleDb.OleDbDataAdapter
-    Dim oCommand As System.Data.OleDb.OleDbCommand
-    oDA = New System.Data.OleDb.OleDbDataAdapter
-    oCommand = New System.Data.OleDb.OleDbCommand("select * from " & TableName, oConnect)
+    Dim oDA As OleDb.OleDbDataAdapter
+    Dim oCommand As OleDb.OleDbCommand
+    oDA = New OleDb.OleDbDataAdapter
+    oCommand = New OleDb.OleDbCommand("select * from " & TableName, oConnect)
     oDA.SelectCommand = oCommand
     FullDataset = New DataSet()
     oDA.Fill(FullDataset)
@@ -372,8 +372,8 @@ Public Class bsDbfDataset
     Dim OCommand As OleDbCommand
     OCommand = New OleDbCommand("select * from " & TableName & " where ID=" & Trim(CurId.ToString), DM.GetConnection)
 
-    Dim oDA As System.Data.OleDb.OleDbDataAdapter
-    oDA = New System.Data.OleDb.OleDbDataAdapter
+    Dim oDA As OleDb.OleDbDataAdapter
+    oDA = New OleDb.OleDbDataAdapter
     oDA.SelectCommand = OCommand
 
     Dim dsCur As DataSet
@@ -404,8 +404,8 @@ Public Class bsDbfDataset
       Dim OCommand As OleDbCommand
       OCommand = New OleDbCommand("select * from " & TableName & " where ID=" & Trim(CurId.ToString), DM.GetConnection)
 
-      Dim oDA As System.Data.OleDb.OleDbDataAdapter
-      oDA = New System.Data.OleDb.OleDbDataAdapter
+      Dim oDA As OleDb.OleDbDataAdapter
+      oDA = New OleDb.OleDbDataAdapter
       oDA.SelectCommand = OCommand
 
       Dim dsCur As DataSet
@@ -547,7 +547,7 @@ Public Class bsDbfDataset
       FullDataset = Nothing
     End If
 
-    Dim oDA As OleDbDataAdapter = New System.Data.OleDb.OleDbDataAdapter
+    Dim oDA As OleDbDataAdapter = New OleDb.OleDbDataAdapter
     Dim oCommand As OleDbCommand = New OleDbCommand("select * from " & TableName, DM.GetConnection)
     oDA.SelectCommand = oCommand
     FullDataset = New DataSet()
@@ -558,7 +558,7 @@ Public Class bsDbfDataset
   End Function
 
   Private Function _LoadFullDataset(ByVal sFilter As String) As Boolean
-    Dim oDA As OleDbDataAdapter = New System.Data.OleDb.OleDbDataAdapter
+    Dim oDA As OleDbDataAdapter = New OleDb.OleDbDataAdapter
     Dim oCommand As OleDbCommand = New OleDbCommand("select * from " & TableName & " " & sFilter, DM.GetConnection)
     oDA.SelectCommand = oCommand
     FullDataset = New DataSet()

@@ -1,5 +1,5 @@
 Imports System.Data
-Imports System.Data.OleDb
+Imports OleDb
 
 ''' <summary>
 ''' Caches patient records from PATIENT1 and PATIENT2, which share the same ID per patient. Most

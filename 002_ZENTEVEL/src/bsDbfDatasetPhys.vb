@@ -1,5 +1,5 @@
 Imports System.Data
-Imports System.Data.OleDb
+Imports OleDb
 
 Public Class bsDbfDatasetPhys
     Inherits bsDbfDataset

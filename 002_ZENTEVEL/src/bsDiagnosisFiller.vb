@@ -1,6 +1,6 @@
 Option Explicit On
 Imports System
-Imports System.Data.OleDb
+Imports OleDb
 
 ''' <summary>
 ''' Loads the bundled diagnosis file into DIAGNOS. It can do a first-time fill, report code

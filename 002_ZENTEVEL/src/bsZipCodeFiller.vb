@@ -54,7 +54,7 @@ Public Class bsZipCodeFiller
 
             ' Every ID is raised by the new ID plus the row count, minus 1. With GetNewId 500 and
             ' 1000 rows, IDs 1..1000 become 1500..2499.
-            Dim UpdateCmd As New System.Data.OleDb.OleDbCommand("update ZIPCODES set ID = ID + " & (NewOffset - 1).ToString, Main.DM.GetConnection())
+            Dim UpdateCmd As New OleDb.OleDbCommand("update ZIPCODES set ID = ID + " & (NewOffset - 1).ToString, Main.DM.GetConnection())
             UpdateCmd.ExecuteNonQuery()
 
         End If

@@ -5,11 +5,11 @@ Imports System.Drawing
 ''' </summary>
 Public Class spScreenOptions
     Public BackImage As Image
-    Public SelleRexLogoImage As Image
+    Public MedEffectLogoImage As Image
     Public IsBackImage As Boolean = False
-    Public IsSelleRexLogoImage As Boolean = False
-    Public SelleRexLogoX As Integer
-    Public SelleRexLogoY As Integer
+    Public IsMedEffectLogoImage As Boolean = False
+    Public MedEffectLogoX As Integer
+    Public MedEffectLogoY As Integer
 
     Public Sub New(ByVal BackImageName As String, ByVal SelleRexImageName As String)
         ' An empty name leaves BackImage as Nothing, so check IsBackImage before using it.
@@ -18,12 +18,12 @@ Public Class spScreenOptions
             IsBackImage = True
         End If
         If SelleRexImageName <> "" Then
-            SelleRexLogoImage = RM.GetImage(SelleRexImageName)
-            IsSelleRexLogoImage = True
+            MedEffectLogoImage = RM.GetImage(SelleRexImageName)
+            IsMedEffectLogoImage = True
         End If
         ' The logo starts at position 0,0.
-        SelleRexLogoX = 0
-        SelleRexLogoY = 0
+        MedEffectLogoX = 0
+        MedEffectLogoY = 0
     End Sub
 
 End Class
