@@ -1,7 +1,7 @@
 Imports ExtUtils
 Imports OleDb
 
-Public Class ConvertCSV
+Partial Public Class ConvertCSV
 
 #Region "Public Variables"
     Public MyParent As ZENTEVELConvert

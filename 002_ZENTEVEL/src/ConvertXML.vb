@@ -3,7 +3,7 @@
 ''' IdClaim, DOS, the diagnosis ids and the six procedure ids must hold the current claim before any
 ''' of these methods is called.
 ''' </summary>
-Public Class ConvertXML
+Partial Public Class ConvertXML
 
     Public MyParent As ZENTEVELConvert
     Public dvState, dvMarital, dvInsur As DataView

@@ -46,10 +46,10 @@ Partial Friend Class DataManager
     ''' <summary>
     ''' The last row of a whole select command; Nothing when there is none.
     ''' </summary>
-    Friend Function GetLastRow(ByVal sSQLcommand As String) As DataRow
+    Friend Function GetLastRow(ByVal sSQLcommand As String) As DataRowView
         Dim dv As DataView = GetData(sSQLcommand)
         If dv Is Nothing OrElse dv.Count = 0 Then Return Nothing
-        Return dv(dv.Count - 1).Row
+        Return dv(dv.Count - 1)
     End Function
 
     Friend Function GetRecCount(ByVal sTable As String) As Integer

@@ -426,7 +426,7 @@ Partial Public Class FrClaimUB04Edit
         ResumeLayout(False)
     End Sub
 
-    Private Sub FormResize(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub FormResize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
         RePos()
     End Sub
 
@@ -443,7 +443,7 @@ Partial Public Class FrClaimUB04Edit
         End If
     End Sub
 
-    Private Sub Form_HandleDestroyed(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form_HandleDestroyed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.HandleDestroyed
         RF.Close(Me)
     End Sub
 End Class

@@ -161,7 +161,7 @@ Partial Public Class FrClaimsEdit6Tran
         Me.IsLoaded = True
         ' The assignments above count as changes, so the flag is reset before the unsaved-changes
         ' warning is turned on.
-        Me.IsDataChanged() = False
+        Me.IsDataChanged = False
         Me.WarnOnDataChanged = True
 
         SetControls()
@@ -409,7 +409,7 @@ Partial Public Class FrClaimsEdit6Tran
                          Else Me.LbIsNotBill.Visible = False
         End If
         ' Site
-        If Main.SI.IsSites() Then   '10/12/2004
+        If Main.SI.IsSites Then   '10/12/2004
             ' Site texts are always loaded and always saved back. IsSites only decides whether
             ' they are shown.
             Me.LbSites.Visible = True
@@ -436,7 +436,7 @@ Partial Public Class FrClaimsEdit6Tran
 
         Me.DialogResult = DialogResult.OK
         ' This is reset before Close so the saved form no longer counts as changed when it closes.
-        IsDataChanged() = False
+        IsDataChanged = False
         Me.Close()
 
     End Sub

@@ -49,7 +49,7 @@ Public Class FrReferrals
             Me.TxTo.Focus()
             Exit Sub
         End If
-        If Me.TxTo.Value > Me.TxFrom.Value Then
+        If Me.TxFrom.Value > Me.TxTo.Value Then
             swap(Me.TxTo.Value, Me.TxFrom.Value)
         End If
         ' Both dates are checked before any parameter changes, so a rejected entry leaves the

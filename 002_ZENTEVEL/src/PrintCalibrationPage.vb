@@ -30,9 +30,9 @@ Public Class PrintCalibrationPage : Implements IDisposable
     CurRepSet.PageCurrent = 1
     CurRepSet.PagesCount = 1
     Select Case RptType
-      Case Rpt.CLAIM_1500FORM : RptName = CS_1500FORM
+      Case Rpt.Form1500 : RptName = CS_1500FORM
       ' Any other report type leaves RptName empty, and PrintPage draws only a blank page for it.
-      Case Rpt.CLAIM_UB04FORM : RptName = CS_UB04FORM
+      Case Rpt.UB04 : RptName = CS_UB04FORM
     End Select
 
   End Sub
@@ -122,7 +122,7 @@ Public Class PrintCalibrationPage : Implements IDisposable
     ' PrintPage is running. Every helper takes Y before X.
     Graphics = e.Graphics
     Select Case RptType
-      Case Rpt.CLAIM_1500FORM
+      Case Rpt.Form1500
         DrawString(30, 400, "1500 form Calibrating Page", FN.FnCourier16Bold)
         DrawString(150, 260, "--- Vertical displacement ---", FN.FnCourier12Bold)
         DrawString(170, 150, "Use top horizontal line of 1500 form for calculate displacement", FN.FnCourier10Bold)
@@ -139,7 +139,7 @@ Public Class PrintCalibrationPage : Implements IDisposable
         ' (752,150). Each step moves 25 units right and 2 units down.
         PrintHorizontalMarkers(90, 2, 28)
 
-      Case Rpt.CLAIM_UB04FORM
+      Case Rpt.UB04
         DrawString(190, 260, "UB-04 form Calibrating Page", FN.FnCourier16Bold)
         DrawString(50, 260, "--- Vertical displacement ---", FN.FnCourier12Bold)
         DrawString(70, 150, "Use top horizontal line of UB-04 form for calculate displacement", FN.FnCourier10Bold)

@@ -1,0 +1,241 @@
+Imports System.IO
+
+''' <summary>
+''' What the claims tests need, on the start tests' data folder (StartFixture): a provider, an
+''' insurance, two procedure codes, two diagnoses, a UB-04 revenue and HCPCS code, and a patient
+''' with that provider and the insurance as primary, added as the practice adds them in Set-up
+''' and the patient form (the program's own datasets).
+''' </summary>
+Friend Module ClaimsFixture
+    Private IsReady As Boolean = False
+    Friend IdProvider, IdInsur, IdProc1, IdProc2, IdDiag1, IdDiag2, IdUBRev, IdUBCode, IdPatient As Integer
+
+    Friend Sub Init()
+        StartFixture.Init()
+        If IsReady Then Return
+        Assert.True(SC.Login("demo", "demo"))
+        IdProvider = AddRow("PHYS", "CODE", "CLMPROV", "LASTNAME", "Grey", "FIRSTNAME", "Ann", "PROVIDER", True)
+        IdInsur = AddRow("INSUR", "CODE", "CLMINS", "NAME", "Claims Insurance", "BILLTYPE", "Paper")
+        IdProc1 = AddRow("PROCCODE", "CODE", "99213", "NAME", "Office visit", "DOLLARS", 100D)
+        IdProc2 = AddRow("PROCCODE", "CODE", "85025", "NAME", "Blood count", "DOLLARS", 25D)
+        IdDiag1 = AddRow("DIAGNOS", "CODE", "J06.9", "SCUT", "J069", "NAME", "Upper respiratory infection")
+        IdDiag2 = AddRow("DIAGNOS", "CODE", "R50.9", "SCUT", "R509", "NAME", "Fever")
+        IdUBRev = AddRow("UBREVS", "CODE", "0450", "NAME", "Emergency room", "SCUT", "0450")
+        IdUBCode = AddRow("UBCODES", "CODE", "99283", "FEE", 300D, "UNITS", 1D, "SCUT", "99283")
+        DM.ReloadDiagnosis = True
+
+        Dim rwState As DataRow = DM.GetDataRow("select ID from STATES")
+        Dim IdState As Integer
+        If rwState Is Nothing Then IdState = AddRow("STATES", "CODE", "IL", "NAME", "Illinois") Else IdState = CInt(rwState("ID"))
+
+        Dim rw1 As DataRow = DM.Patient.GetRowById1(0)
+        Dim rw2 As DataRow = DM.Patient.GetRowById2(0)
+        rw1("LASTNAME") = "Claimtest" : rw1("FIRSTNAME") = "Carl" : rw1("PAN") = "9101"
+        rw1("_DOB") = "01/02/1970"
+        rw2("ADDRESS1") = "1 Main Street" : rw2("CITY") = "Springfield" : rw2("ZIPCODE") = "62701"
+        rw2("IDSTATE") = IdState : rw2("SEX") = "M" : rw2("DOB") = New Date(1970, 1, 2)
+        rw2("IDPHYSPROV") = IdProvider
+        IdPatient = DM.Patient.SaveRowById(rw1, rw2, 0)
+        AddRow("INSURDETAILS", "IDPATIENT", IdPatient, "INSTYPE", "Primary", "ISACTIVE", True, "IDINSUR", IdInsur, "IDNO", "CLM123")
+
+        ' The patient's claim defaults (patient form): the two diagnoses.
+        Dim PatDef As arPatDefaults.drPatDefault = DM.GetPatientDefData(IdPatient)
+        PatDef.IdDiagnos1 = IdDiag1
+        PatDef.IdDiagnos2 = IdDiag2
+        DM.SavePatientDefData(PatDef)
+        IsReady = True
+    End Sub
+
+    ''' <summary>
+    ''' A new row of the table with empty fields (as the program makes them) and the values given
+    ''' as name, value pairs; returns its new ID.
+    ''' </summary>
+    Friend Function AddRow(ByVal sTable As String, ByVal ParamArray aValues() As Object) As Integer
+        Dim ds As New bsDbfDataset(sTable)
+        Dim rw As DataRow = ds.GetRowAddById(0)
+        For i As Integer = 0 To aValues.Length - 1 Step 2
+            rw(CStr(aValues(i))) = aValues(i + 1)
+        Next
+        Return ds.SaveRowById(rw, 0)
+    End Function
+
+    Friend Function ClaimIds() As List(Of Integer)
+        Dim Ids As New List(Of Integer)
+        For Each rw As DataRowView In DM.GetData("select ID from CLAIMS where IDPATIENT=" & IdPatient.ToString & " order by ID")
+            Ids.Add(CInt(rw("ID")))
+        Next
+        Return Ids
+    End Function
+End Module
+
+''' <summary>
+''' Answers the message boxes a form shows while the test runs (their text is kept in Texts), as
+''' a user clicking them away.
+''' </summary>
+Friend Class MessageAnswerer
+    Implements IDisposable
+    Private WithEvents Tm As New Timer
+    Friend Texts As New List(Of String)
+
+    Public Sub New()
+        Tm.Interval = 100
+        Tm.Start()
+    End Sub
+
+    Private Sub Tm_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Tm.Tick
+        Dim aForms As New List(Of Form)
+        For Each f As Form In Application.OpenForms
+            aForms.Add(f)
+        Next
+        For Each f As Form In aForms
+            If f.GetType.Name.IndexOf("MessageBox", StringComparison.OrdinalIgnoreCase) < 0 Then Continue For
+            Dim sText As String = f.Text
+            For Each fi As System.Reflection.FieldInfo In f.GetType.GetFields(System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance)
+                If fi.FieldType Is GetType(String) Then sText &= " | " & CStr(fi.GetValue(f))
+            Next
+            Texts.Add(sText)
+            f.Close()
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Tm.Stop()
+        Tm.Dispose()
+    End Sub
+End Class
+
+''' <summary>
+''' Issue 7: CMS-1500 and UB-04 claims, their service lines and transactions (jobs 10, 11, 13).
+''' </summary>
+<Collection("ZENTEVEL program")> _
+Public Class ClaimsTests
+
+    ' Job 10: a CMS-1500 claim for a saved patient with two service lines and two diagnoses;
+    ' the form adds the total, the saved claim carries it as its balance, line by line.
+    <Fact>
+    Public Sub ClaimTotalsAndBalanceFromTwoLines()
+        ClaimsFixture.Init()
+        Dim aBefore As List(Of Integer) = ClaimIds()
+
+        Dim fr As New FrClaimEdit(0)
+        fr.Show()
+        fr.TxPAN.ChangeID(IdPatient, True)
+        Dim dp As New dp6ServLines
+        dp.IdDiagnos1 = IdDiag1 : dp.IdDiagnos2 = IdDiag2
+        dp.IsCh11 = True : dp.IsCh12 = True
+        dp.IsCh21 = True
+        fr.AddOneLine(dp, IdProc1, 0, 0, 0, 0, 1D, 100D, Today, Today, 1)
+        fr.AddOneLine(dp, IdProc2, 0, 0, 0, 0, 2D, 50D, Today, Today, 2)
+        Using oAnswer As New MessageAnswerer
+            fr.BtSave.PerformClick()
+            Assert.Empty(oAnswer.Texts)
+        End Using
+        fr.Close()
+        fr.Dispose()
+
+        Dim aAfter As List(Of Integer) = ClaimIds()
+        Assert.Equal(aBefore.Count + 1, aAfter.Count)
+        Dim IdClaim As Integer = aAfter(aAfter.Count - 1)
+        Dim rwClaim As DataRow = DM.Claims.GetRowById2(IdClaim)
+        Assert.Equal(150D, CDec(rwClaim("TOTALCHARG")))
+        Assert.Equal(150D, CDec(rwClaim("BALANCE")))
+        Assert.Equal(IdDiag1, CInt(rwClaim("IDDIAGNOS1")))
+        Assert.Equal(IdDiag2, CInt(rwClaim("IDDIAGNOS2")))
+        Assert.False(CBool(rwClaim("ISUB04")))
+
+        Dim Lines As New ClaimBalance(IdClaim, True, 0)
+        Assert.Equal(2, Lines.ClaimProcs.Count)
+        Assert.Equal(100D, Lines.GetBalance(0))
+        Assert.Equal(50D, Lines.GetBalance(1))
+        Assert.Equal(150D, DM.GetClaimBalance(IdClaim))
+        Dim Summary As drFin = DM.GetClaimSummary(IdClaim)
+        Assert.Equal(150D, Summary.Charge)
+        Assert.Equal(150D, Summary.DuePrimary)
+
+        ' Edit: the saved claim opens with its lines and total.
+        Dim frEdit As New FrClaimEdit(IdClaim)
+        Assert.Equal("$150.00", frEdit.TxTotalCharge.Text)
+        frEdit.Dispose()
+    End Sub
+
+    ' Job 10: a claim with no service line is refused with the form's own message.
+    <Fact>
+    Public Sub ClaimWithoutServiceLineIsRefused()
+        ClaimsFixture.Init()
+        Dim nBefore As Integer = ClaimIds().Count
+        Dim fr As New FrClaimEdit(0)
+        fr.Show()
+        fr.TxPAN.ChangeID(IdPatient, True)
+        Using oAnswer As New MessageAnswerer
+            fr.BtSave.PerformClick()
+            Assert.Single(oAnswer.Texts)
+            Assert.Contains("You left following fields empty: Procedure.", oAnswer.Texts(0))
+        End Using
+        fr.Close()
+        fr.Dispose()
+        Assert.Equal(nBefore, ClaimIds().Count)
+    End Sub
+
+    ' Job 11: UB-04 stays behind the licence (demo mode has no UB-04); its form, called
+    ' directly, saves a claim with a revenue line priced from the HCPCS code.
+    <Fact>
+    Public Sub UB04ClaimBehindTheLicence()
+        ClaimsFixture.Init()
+        LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
+        Assert.False(LC.EnbUB04)
+        LsIsClaimUB04 = True
+        Assert.True(SelectClaimType())
+        Assert.False(LsIsClaimUB04)
+
+        Dim nBefore As Integer = ClaimIds().Count
+        Dim fr As New FrClaimUB04Edit(0, IdPatient)
+        fr.Show()
+        fr.CmDiagnos1.Value = IdDiag1
+        fr.TxTransDate1.Value = Today
+        fr.CmUBRev1.Value = IdUBRev
+        fr.CmHPPS1.Value = IdUBCode
+        Assert.Equal(300D, fr.TxDollars1.Value)
+        Using oAnswer As New MessageAnswerer
+            fr.BtSave.PerformClick()
+        End Using
+        fr.Dispose()
+
+        Dim aAfter As List(Of Integer) = ClaimIds()
+        Assert.Equal(nBefore + 1, aAfter.Count)
+        Dim IdClaim As Integer = aAfter(aAfter.Count - 1)
+        Dim rwClaim As DataRow = DM.Claims.GetRowById2(IdClaim)
+        Assert.True(CBool(rwClaim("ISUB04")))
+        Assert.Equal(300D, CDec(rwClaim("TOTALCHARG")))
+        Dim dvLines As DataView = DM.GetData("select * from TRANSACT where IDCLAIMS=" & IdClaim.ToString)
+        Assert.Equal(1, dvLines.Count)
+        Assert.Equal(IdUBRev, CInt(dvLines(0)("IDUBREV")))
+        Assert.Equal(IdUBCode, CInt(dvLines(0)("IDUBCODE")))
+    End Sub
+
+    ' Job 13: Transactions lists the patient's claims with their lines' dates, and a claim's
+    ' transactions (here the bill the 1500 form records).
+    <Fact>
+    Public Sub TransactionsListTheClaim()
+        ClaimsFixture.Init()
+        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 3, 4), "TOTALCHARG", 80D, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "SERVFROM", New Date(2024, 3, 4), "SERVTO", New Date(2024, 3, 4), "UNITSCHARG", 80D, "UNITSDAYS", 1D)
+        DM.UpdateClaimBalances(IdClaim, IdPatient)
+        DM.AddBillSent(New Integer() {IdClaim}, New Date(2024, 3, 5), CN_PRIMARY_1)
+
+        Dim frClaims As New FrTransactionsClaims(IdPatient, DM.Patient.GetRowById1(IdPatient))
+        Dim dvClaims As DataView = CType(frClaims.Grid1.DataSource, DataView)
+        dvClaims.RowFilter = "ID=" & IdClaim.ToString
+        Assert.Equal(1, dvClaims.Count)
+        Assert.Equal(New Date(2024, 3, 4), CDate(dvClaims(0)("SERVFROM")))
+        frClaims.Dispose()
+
+        Dim frClaim As New FrTransactionsClaim(IdPatient, IdClaim, "03/04/2024")
+        Dim dvTran As DataView = CType(frClaim.Grid1.DataSource, DataView)
+        Assert.Equal(1, dvTran.Count)
+        Assert.Equal(CN_BILLED_2, CInt(dvTran(0)("PNBTYPE")))
+        Assert.Equal(80D, CDec(dvTran(0)("AMOUNT")))
+        frClaim.Dispose()
+        Assert.True(CBool(DM.Claims.GetRowById2(IdClaim)("ISPRIBILL")))
+    End Sub
+
+End Class

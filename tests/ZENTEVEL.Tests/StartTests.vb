@@ -1,0 +1,182 @@
+Imports System.IO
+
+''' <summary>
+''' Sets the program up as Main does (its globals, a new empty data folder) and runs the first
+''' start's reindex once for all the start tests.
+''' </summary>
+Friend Module StartFixture
+    Private IsReady As Boolean = False
+    Friend DataDir As String
+
+    Friend Sub Init()
+        If IsReady Then Return
+        DataDir = Path.Combine(Path.GetTempPath(), "ZTSTART" & Guid.NewGuid.ToString("N").Substring(0, 8).ToUpper)
+        Directory.CreateDirectory(DataDir)
+        ExePath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
+        LicFileName = "ZENTEVEL Office.key"
+        DbfDataPath = DataDir & Path.DirectorySeparatorChar
+        IsDev = False
+        IsUser = True
+        CN = New Constants
+        RM = New ResourceManager
+        RF = New RunnedForms()
+        IC = New Icons
+        DS = New DataStructure
+        DM = New DataManager
+        EP = New EP_Clearinghouse
+        FN = New bsFonts
+        PN = New bsPens
+        PK = New PrimaryKeys
+        RL = New RandLib
+        SC = New Security
+        TL = New TimeLog
+        US = New UserSet
+        FI = New Find
+        TD = New TodoList
+        WM = New WordManager
+        CV = New ZENTEVELConvert
+        SS = New SecondaryPayStatus
+        SI = New SysInfo
+
+        ' First start on an empty folder: CheckData's answer OK runs the reindex form.
+        IsReindex = True
+        Dim fr As New FrReindex
+        fr.RunReindex()
+        fr.Dispose()
+        IsReindex = False
+        SI = New SysInfo
+        IsReady = True
+    End Sub
+
+    Friend Function NewUser(ByVal sLogin As String, ByVal sPassword As String, ByVal IsSetup As Boolean) As Integer
+        Dim rw As DataRow = DM.Users.GetRowById(0)
+        rw("LOGINID") = sLogin : rw("LOGINPASS") = sPassword
+        rw("LASTNAME") = "Test" : rw("FIRSTNAME") = sLogin : rw("MIDDLENAME") = ""
+        rw("ENLOGIN") = True
+        rw("ENSETUP") = IsSetup
+        DM.Users.UpdateUserInfoField(rw)
+        Return DM.Users.SaveRowById(rw, 0)
+    End Function
+End Module
+
+Public Class StartTests
+
+    ' Job 1: first start on an empty data folder creates the data files and the first user.
+    <Fact>
+    Public Sub FirstStartCreatesData()
+        StartFixture.Init()
+        Assert.True(File.Exists(DbfDataPath & "USERS.DBF"))
+        Assert.True(File.Exists(DbfDataPath & "ZIPCODES.DBF"))
+        Assert.True(File.Exists(DbfDataPath & "SYSINFO.DBF"))
+        Assert.True(CheckData(DbfDataPath))
+        Assert.Equal(pcVersion, SI.DataVersion)
+    End Sub
+
+    ' Job 2: no key file gives demo mode through FrPurchase; a wrong serial is refused.
+    <Fact>
+    Public Sub LicenceDemoAndWrongSerial()
+        StartFixture.Init()
+        Dim sKey As String = Path.Combine(DataDir, "NOKEY.key")
+        LC = New License(sKey)
+        Assert.False(LC.IsKeyFile)
+        Assert.True(LC.IsDemoMode)
+        Assert.False(LC.CheckSerialString("1234-5678-9012-3456-7890-1234-5678", 0))
+        Assert.False(LC.CheckSerialString("not a serial", 0))
+        Assert.False(File.Exists(sKey))
+
+        Dim frP As New FrPurchase
+        frP.Show()
+        frP.BtDemo.PerformClick()
+        Assert.Equal(DialogResult.OK, frP.DialogResult)
+        frP.Dispose()
+        frP = New FrPurchase
+        frP.Show()
+        frP.BtActivate.PerformClick()
+        Assert.Equal(DialogResult.Yes, frP.DialogResult)
+        frP.Dispose()
+    End Sub
+
+    ' Job 3: demo/demo logs in, a wrong password is refused, a new user logs in after a restart.
+    <Fact>
+    Public Sub LoginAndUsers()
+        StartFixture.Init()
+        Assert.True(SC.Login("demo", "demo"))
+        Assert.True(SC.IsLogged)
+        Assert.True(SC.GetRight("ENSECURITY").CanAccess)
+        Assert.False(New Security().Login("demo", "wrong"))
+
+        NewUser("CLERK", "secret", False)
+        Dim oNew As New Security
+        Assert.True(oNew.Login("clerk", "secret"))
+        Assert.False(oNew.GetRight("ENSETUP").CanAccess)
+        Assert.Equal(" >= 0 ", oNew.GetUserFilterIn())
+
+        Dim frL As New FrLogin
+        frL.Show()
+        frL.TxUserId.Text = "demo"
+        frL.TxPassword.Text = "demo"
+        frL.BtLogin.PerformClick()
+        Assert.Equal(DialogResult.OK, frL.DialogResult)
+        frL.Dispose()
+    End Sub
+
+    ' Job 4: the main window opens for a logged user; settings are saved on exit.
+    <Fact>
+    Public Sub MainWindowOpens()
+        StartFixture.Init()
+        Assert.True(SC.Login("demo", "demo"))
+        US.SetUser(IdUser)
+        US.LoadSettings()
+        SH = New Schedules
+        RP = New ReportParams
+        oFrMain = New FrMain
+        oFrMain.Show()
+        Assert.True(oFrMain.IsMdiContainer)
+        oFrMain.Close()
+        oFrMain.Dispose()
+        oFrMain = Nothing
+        US.SaveSettings()
+        Assert.True(DM.GetData("select * from USERSET where IDUSER=" & IdUser.ToString).Count > 0)
+    End Sub
+
+    ' Job 5: reindex rebuilds the tables and their CDX files and keeps every row.
+    <Fact>
+    Public Sub ReindexKeepsRows()
+        StartFixture.Init()
+        Dim nId As Integer = NewUser("KEEPME", "pw", True)
+        IsReindex = True
+        Dim fr As New FrReindex
+        fr.RunReindex()
+        fr.Dispose()
+        IsReindex = False
+        Assert.True(File.Exists(DbfDataPath & "USERS.CDX"))
+        Assert.True(New Security().Login("keepme", "pw"))
+        Assert.Equal(nId, IdUser)
+    End Sub
+
+    ' Job 7: Information saves the practice's name to SYSINFO.
+    <Fact>
+    Public Sub InformationSaves()
+        StartFixture.Init()
+        Assert.True(SC.Login("demo", "demo"))
+        Dim fr As New FrSysInfoEdit
+        fr.Show()
+        fr.TxCompany.Text = "Test Practice"
+        fr.BtSave.PerformClick()
+        Assert.Equal("Test Practice", SI.Company)
+    End Sub
+
+    ' Job 8: a new to-do task is stored for the user.
+    <Fact>
+    Public Sub TodoTaskSaved()
+        StartFixture.Init()
+        Assert.True(SC.Login("demo", "demo"))
+        Dim rw As New TodoListRow
+        rw.IdUser = IdUser
+        rw.TaskDate = Today
+        rw.TaskText = "Call the lab"
+        TD.SaveNewRow(rw)
+        Assert.True(DM.GetData("select * from TODOLIST where ID=" & rw.Id.ToString).Count = 1)
+    End Sub
+
+End Class
