@@ -104,7 +104,7 @@ Public Class RptSchedulesPat
         Dim nProvWork, nProvBooked, nProvPat, nProvVisited As Integer
         For w As Integer = 0 To Weeks.Count - 1
             Dim oWeek As arSchProvDays = Weeks(w).Week
-            Dim nWork, nBooked, nPat, nVisited As Integer
+            Dim nWork As Integer = 0, nBooked As Integer = 0, nPat As Integer = 0, nVisited As Integer = 0
             For i As Integer = 0 To oWeek.Count - 1
                 Dim oDay As SchProvDay = oWeek(i).Day
                 Dim nDayBooked As Integer = 0, nDayVisited As Integer = 0

@@ -75,6 +75,52 @@ Imports System.ComponentModel
 		End Get
 	End Property
 
+
+	''' <summary>
+	''' The designers add several table styles with an empty mapping name to one grid. Mono's
+	''' collection refuses a second style under a name it already holds, so such a style is added
+	''' under a name that matches no table, which leaves it as unused as the empty name does.
+	''' </summary>
+	Public Shadows ReadOnly Property TableStyles() As bsTableStyles
+		Get
+			Return New bsTableStyles(MyBase.TableStyles)
+		End Get
+	End Property
+
+	Public Class bsTableStyles
+		Private Styles As GridTableStylesCollection
+
+		Public Sub New(ByVal oStyles As GridTableStylesCollection)
+			Styles = oStyles
+		End Sub
+
+		Default Public ReadOnly Property Item(ByVal Index As Integer) As DataGridTableStyle
+			Get
+				Return Styles(Index)
+			End Get
+		End Property
+
+		Public ReadOnly Property Count() As Integer
+			Get
+				Return Styles.Count
+			End Get
+		End Property
+
+		Public Function Add(ByVal Style As DataGridTableStyle) As Integer
+			If Style.MappingName = "" AndAlso Styles.Contains("") Then Style.MappingName = "_UNMAPPED" & Styles.Count.ToString
+			Return Styles.Add(Style)
+		End Function
+
+		Public Sub AddRange(ByVal aStyles() As DataGridTableStyle)
+			For Each Style As DataGridTableStyle In aStyles
+				Add(Style)
+			Next
+		End Sub
+
+		Public Sub Clear()
+			Styles.Clear()
+		End Sub
+	End Class
 	Public Sub New()
 		MyBase.New()
 		' Every method works on TableStyles(0), so this single style must stay the first.

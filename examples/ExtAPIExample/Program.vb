@@ -37,9 +37,9 @@ Module Program
 
     <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
     Private Function Run(ByVal sUser As String, ByVal sPassword As String) As Integer
-        ' The class is created by its ProgId, as a COM client would; New ZENTEVEL.ZENTEVELExtAPI
-        ' gives the same object.
-        Dim Api As IExtAPI = CreateObject("ZENTEVEL.ExtAPI")
+        ' The program's class of the contract. (A COM client, or a program run from ZENTEVEL's own
+        ' folder, can also make it with CreateObject("ZENTEVEL.ExtAPI").)
+        Dim Api As IExtAPI = New Global.ZENTEVEL.ZENTEVELExtAPI
         Console.WriteLine("ZENTEVEL Office " & Api.GetZENTEVELOfficeVersion() & " in " & Api.GetCurrentFolder())
 
         ' 1. Log in

@@ -209,6 +209,11 @@ Public Class SchedulesTests
             If g.GridDays(k).Day.IdProv = IdProv1 Then nFound = g.GridDays(k).Day.AssignedPatients
         Next
         Assert.Equal(2, nFound)
+        ' The grid paints the columns of the providers.
+        Using bmp As New Bitmap(g.Width, g.Height)
+            g.DrawToBitmap(bmp, New Rectangle(0, 0, g.Width, g.Height))
+            bmp.Save(Path.Combine(StartFixture.DataDir, "SCHPROV.PNG"), Imaging.ImageFormat.Png)
+        End Using
         SchedulesView = Main.SchTypes.Day
         fr.Close()
 
@@ -246,6 +251,10 @@ Public Class SchedulesTests
             oFrMain = New FrMain
             oFrMain.Show()
         End If
+
+        ' The printer of the reports set-up (Main.IsInstalledPrinters puts the default one there).
+        SI.DefPrinterName = New Printing.PrintDocument().PrinterSettings.PrinterName
+        SI.DefPrinterPage = 0
 
         Dim p As New RptSchedules.RptParams
         p.IsDay = True
