@@ -54,7 +54,9 @@ Friend Class FrWaitNativeWindow
         nParentHand = oParent.Handle                    'Nazanachavane na roditelia
         Cp.Style = -1870659584
         Cp.ExStyle = 640
-        CreateHandle(Cp)                             'Create the window and get the handle 
+        ' Mono's X11 driver maps and destroys a window through Control.FromHandle, which takes only
+        ' a control's window (InvalidCastException): there the box is not made.
+        If Type.GetType("Mono.Runtime") Is Nothing Then CreateHandle(Cp) 'Create the window and get the handle 
         oParent.Activate() 	                            'Activate the parent form. 
 	End Sub
 	'When the handle for this window is created, set the WindowHandle value equal to the Window's handle.

@@ -62,8 +62,8 @@ Public Class Schedules
     ''' </summary>
     Private Const C_COLOR_OFF As String = "-"
 
-    Private ReadOnly DefColorNames() As String = {"White", "LightYellow", "LightGreen", "LightBlue", "LightPink", _
-        "Khaki", "Lavender", "PaleGreen", "PaleTurquoise", "Wheat", "Thistle", "LightSalmon", "LightSkyBlue", "Silver"}
+    Private ReadOnly DefColorNames() As String = {"LightSkyBlue", "LightGreen", "LightYellow", "LightPink", _
+        "Khaki", "Lavender", "PaleGreen", "PaleTurquoise", "Wheat", "Thistle", "LightSalmon", "LightBlue", "Silver", "White"}
 
     Public Sub New()
         LoadData()

@@ -569,7 +569,10 @@ Public Class ZENTEVELExtAPI
         Try
             Dim rw1, rw2 As DataRow
             If IsNew Then
-                rw1 = DM.Patient.GetRowById1(0)
+                ' A blank PATIENT1 row of the table itself: the patient dataset's own blank row
+                ' comes from its PATIENT1-PATIENT2 join, whose ID columns have other names.
+                rw1 = DM.GetData("select * from PATIENT1 where .F.").Table.NewRow
+                DM.ClearFieldsInNewRow(rw1, "PATIENT1")
                 rw2 = DM.Patient.GetRowById2(0)
                 rw2("DATE") = Now.Date
             Else

@@ -212,7 +212,7 @@ Public Class SchedulesTests
         ' The grid paints the columns of the providers.
         Using bmp As New Bitmap(g.Width, g.Height)
             g.DrawToBitmap(bmp, New Rectangle(0, 0, g.Width, g.Height))
-            bmp.Save(Path.Combine(StartFixture.DataDir, "SCHPROV.PNG"), Imaging.ImageFormat.Png)
+            Assert.NotEqual(bmp.GetPixel(5, 5).ToArgb, bmp.GetPixel(5, 40).ToArgb)
         End Using
         SchedulesView = Main.SchTypes.Day
         fr.Close()

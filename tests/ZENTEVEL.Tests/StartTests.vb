@@ -9,6 +9,7 @@ Friend Module StartFixture
     Friend DataDir As String
 
     Friend Sub Init()
+        MessageBoxes.Start()
         If IsReady Then Return
         DataDir = Path.Combine(Path.GetTempPath(), "ZTSTART" & Guid.NewGuid.ToString("N").Substring(0, 8).ToUpper)
         Directory.CreateDirectory(DataDir)

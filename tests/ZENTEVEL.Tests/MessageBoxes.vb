@@ -1,0 +1,59 @@
+Imports System.Reflection
+
+''' <summary>
+''' The program asks and reports through modal message boxes (MsgBox, MessageBox and its own
+''' FrShowError / FrShowMsg). While tests run, each one that opens is read and answered: with the
+''' next answer a test queued, else with OK / the default. Tests read what was shown in Shown.
+''' </summary>
+Friend Module MessageBoxes
+    Friend ReadOnly Shown As New List(Of String)
+    Private ReadOnly Answers As New Queue(Of DialogResult)
+    Private Watcher As System.Threading.Timer
+
+    Friend Sub Start()
+        If Watcher IsNot Nothing Then Return
+        Watcher = New System.Threading.Timer(AddressOf Answer, Nothing, 200, 200)
+    End Sub
+
+    ''' <summary>
+    ''' The answer for the next message box that opens.
+    ''' </summary>
+    Friend Sub Queue(ByVal Result As DialogResult)
+        SyncLock Answers
+            Answers.Enqueue(Result)
+        End SyncLock
+    End Sub
+
+    Friend Function LastShown() As String
+        SyncLock Shown
+            If Shown.Count = 0 Then Return ""
+            Return Shown(Shown.Count - 1)
+        End SyncLock
+    End Function
+
+    Private Sub Answer(ByVal State As Object)
+        Dim aForms As New List(Of Form)
+        Try
+            For Each f As Form In Application.OpenForms
+                aForms.Add(f)
+            Next
+        Catch
+            Return
+        End Try
+        For Each f As Form In aForms
+            Dim sType As String = f.GetType.Name
+            If (sType = "MessageBoxForm" OrElse TypeOf f Is FrShowError OrElse TypeOf f Is FrShowMsg) AndAlso f.Visible AndAlso f.Modal AndAlso f.Tag Is Nothing Then
+                f.Tag = "answered"
+                Dim oText As FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                SyncLock Shown
+                    Shown.Add(If(oText Is Nothing, f.Text, CStr(oText.GetValue(f))))
+                End SyncLock
+                Dim nResult As DialogResult = DialogResult.OK
+                SyncLock Answers
+                    If Answers.Count > 0 Then nResult = Answers.Dequeue()
+                End SyncLock
+                f.BeginInvoke(New MethodInvoker(Sub() f.DialogResult = nResult))
+            End If
+        Next
+    End Sub
+End Module
