@@ -1,10 +1,9 @@
 Imports ExtAPI.ZENTEVEL
 
 ''' <summary>
-''' A data folder made by the program for the API tests: "ZENTEVEL Office.ini" beside
-''' ZENTEVEL.exe names EXTAPIDATA (relative to the program's folder), ZENTEVEL.exe REINDEX creates
-''' every table there (as at a first start), and a provider and an insurance are added, as the
-''' practice adds them in the program's Set-up before it enters patients.
+''' The API tests' data: the tests' data folder (StartFixture, made as at a first start), named
+''' by "ZENTEVEL Office.ini" beside ZENTEVEL.exe as the API reads it, with a provider and an
+''' insurance added, as the practice adds them in the program's Set-up before it enters patients.
 ''' </summary>
 Public Class ExtAPIData
     Public ReadOnly ProgramFolder As String
@@ -13,24 +12,10 @@ Public Class ExtAPIData
     Public Const InsuranceCode As String = "EXTINS"
 
     Public Sub New()
+        StartFixture.Init()
         ProgramFolder = Path.GetDirectoryName(GetType(ZENTEVEL.ZENTEVELExtAPI).Assembly.Location)
-        DataFolder = Path.Combine(ProgramFolder, "EXTAPIDATA")
-        If Directory.Exists(DataFolder) Then Directory.Delete(DataFolder, True)
-        Directory.CreateDirectory(DataFolder)
-        File.WriteAllText(Path.Combine(ProgramFolder, "ZENTEVEL Office.ini"), "DATAPATH=EXTAPIDATA" & vbCrLf)
-
-        Dim sExe As String = Path.Combine(ProgramFolder, "ZENTEVEL.exe")
-        Dim psi As Diagnostics.ProcessStartInfo
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then
-            psi = New Diagnostics.ProcessStartInfo("mono", """" & sExe & """ REINDEX")
-        Else
-            psi = New Diagnostics.ProcessStartInfo(sExe, "REINDEX")
-        End If
-        psi.UseShellExecute = False
-        psi.WorkingDirectory = ProgramFolder
-        Using p As Diagnostics.Process = Diagnostics.Process.Start(psi)
-            If Not p.WaitForExit(600000) Then p.Kill()
-        End Using
+        DataFolder = StartFixture.DataDir
+        File.WriteAllText(Path.Combine(ProgramFolder, "ZENTEVEL Office.ini"), "DATAPATH=TESTDATA" & vbCrLf)
 
         Using cn As New OleDb.OleDbConnection("provider=VFPOLEDB.1;data source=" & DataFolder & Path.DirectorySeparatorChar)
             cn.Open()

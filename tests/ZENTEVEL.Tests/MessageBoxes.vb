@@ -44,7 +44,7 @@ Friend Module MessageBoxes
             Dim sType As String = f.GetType.Name
             If (sType = "MessageBoxForm" OrElse TypeOf f Is FrShowError OrElse TypeOf f Is FrShowMsg) AndAlso f.Visible AndAlso f.Modal AndAlso f.Tag Is Nothing Then
                 f.Tag = "answered"
-                Dim oText As FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Dim oText As System.Reflection.FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 SyncLock Shown
                     Shown.Add(If(oText Is Nothing, f.Text, CStr(oText.GetValue(f))))
                 End SyncLock

@@ -11,9 +11,12 @@ Friend Module StartFixture
     Friend Sub Init()
         MessageBoxes.Start()
         If IsReady Then Return
-        DataDir = Path.Combine(Path.GetTempPath(), "ZTSTART" & Guid.NewGuid.ToString("N").Substring(0, 8).ToUpper)
-        Directory.CreateDirectory(DataDir)
         ExePath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
+        ' Beside the program, under an upper-case name: the API (ExtAPITests) reaches the same
+        ' folder through the ini file, whose DATAPATH the program upper-cases.
+        DataDir = Path.Combine(ExePath, "TESTDATA")
+        If Directory.Exists(DataDir) Then Directory.Delete(DataDir, True)
+        Directory.CreateDirectory(DataDir)
         LicFileName = "ZENTEVEL Office.key"
         DbfDataPath = DataDir & Path.DirectorySeparatorChar
         IsDev = False
