@@ -13,7 +13,8 @@ Partial Public Class ConvertCSV
         dvState = Main.DM.States.GetDataView
         dvMarital = Main.DM.Marital.GetDataView
         IdNew = Main.PK.GetNewId
-        PanNew = CInt(Main.DM.GetFirstRow("PAN_KEY order by ID")("P_KEY")) + 1
+        ' The next account number, reserved as Patients Data reserves it (PAN_KEY is empty until then).
+        PanNew = Main.PK.getSpecialPKeys("PAN_KEY")
         IdProvider = MyParent.IdProvider
 
         Dim oPats As arPatients
@@ -36,7 +37,8 @@ Partial Public Class ConvertCSV
         Next
         UpdatePatientsBalances()
 
-        MyParent.IdNew = IdNew
+        ' SaveInsurDetails took keys of its own meanwhile: the key goes on past both.
+        MyParent.IdNew = Math.Max(IdNew, Main.PK.GetNewId)
         MyParent.SaveNewP_KEY(IdNew)
         MyParent.PanNew = PanNew
         MyParent.SaveNewPAN(PanNew)
@@ -58,9 +60,12 @@ Partial Public Class ConvertCSV
                 Case IsDelimiterTochZap : oParser.SetDelimiters(";")
                 Case Else : oParser.SetDelimiters(",")
             End Select
-            For Each sName As String In oParser.ReadFields()
+            Dim aNames() As String = oParser.ReadFields()
+            For Each sName As String In aNames
                 dt.Columns.Add(sName.Trim.ToUpper, GetType(String))
             Next
+            ' The first line is row 0 too: GetData and GetGrouppedData read the rows from 1 on.
+            dt.Rows.Add(aNames)
             Do While Not oParser.EndOfData
                 Dim aFields() As String = oParser.ReadFields()
                 Dim rw As DataRow = dt.NewRow

@@ -1,45 +1,61 @@
 ''' <summary>
-''' The XML import. The file holds INSURANCE elements (CODE, NAME, ADDRESS, ADDRESS2, CITY, STATE,
-''' ZIP, PHONE) and CLAIM elements (PAN of a saved patient, DOS, DIAG1 to DIAG4 without the dot,
-''' PROC1 to PROC6); a claim that repeats a saved one is taken out again.
+''' The XML import. The insurance file holds INSURANCE elements (CODE, NAME, ADDRESS, ADDRESS2, CITY,
+''' STATE, ZIP, PHONE), the patients file CLAIM elements (PAN of a saved patient, DOS, DIAG1 to DIAG4
+''' without the dot, PROC1 to PROC6); a claim that repeats a saved one is taken out again.
 ''' </summary>
 Partial Public Class ConvertXML
 
     ''' <summary>
-    ''' Returns False when the file can't be read as XML.
+    ''' Returns False when a file can't be read as XML. Insurances come from the insurance file,
+    ''' claims from the patients file (FrConverter asks for each one that is ticked).
     ''' </summary>
     Public Function Run() As Boolean
-        Dim ds As New DataSet
-        Try
-            ds.ReadXml(MyParent.FileImportPatients)
-        Catch ex As Exception
-            ShowError("File " & MyParent.FileImportPatients & " is not an XML file of the import format." & en & ex.Message)
-            Return False
-        End Try
         dvState = DM.States.GetDataView
 
-        If IsConvertInsurances AndAlso ds.Tables.Contains("INSURANCE") Then
-            For Each rw As DataRow In ds.Tables("INSURANCE").Rows
-                Dim Insur As New arInsurs.drInsur(0, GetText(rw, "CODE"), GetText(rw, "NAME"))
-                Insur.Address = GetText(rw, "ADDRESS")
-                Insur.Address2 = GetText(rw, "ADDRESS2")
-                Insur.City = GetText(rw, "CITY")
-                Insur.IdState = DM.States.GetIdByCode(GetText(rw, "STATE"))
-                Insur.Zip = GetText(rw, "ZIP")
-                Insur.Phone = GetText(rw, "PHONE")
-                SaveInsurance(Insur)
-            Next
+        If IsConvertInsurances Then
+            Dim dsIns As DataSet = ReadFile(MyParent.FileImportInsurs)
+            If dsIns Is Nothing Then Return False
+            If dsIns.Tables.Contains("INSURANCE") Then
+                For Each rw As DataRow In dsIns.Tables("INSURANCE").Rows
+                    Dim Insur As New arInsurs.drInsur(0, GetText(rw, "CODE"), GetText(rw, "NAME"))
+                    Insur.Address = GetText(rw, "ADDRESS")
+                    Insur.Address2 = GetText(rw, "ADDRESS2")
+                    Insur.City = GetText(rw, "CITY")
+                    Insur.IdState = DM.States.GetIdByCode(GetText(rw, "STATE"))
+                    Insur.Zip = GetText(rw, "ZIP")
+                    Insur.Phone = GetText(rw, "PHONE")
+                    SaveInsurance(Insur)
+                Next
+            End If
         End If
 
-        If IsConvertPatients AndAlso ds.Tables.Contains("CLAIM") Then
-            Dim nRow As Integer = 0
-            For Each rw As DataRow In ds.Tables("CLAIM").Rows
-                nRow += 1
-                SaveClaim(rw)
-                If MyParent.MyParent IsNot Nothing Then MyParent.MyParent.ProgBarRefresh(nRow, ds.Tables("CLAIM").Rows.Count)
-            Next
+        If IsConvertPatients Then
+            Dim ds As DataSet = ReadFile(MyParent.FileImportPatients)
+            If ds Is Nothing Then Return False
+            If ds.Tables.Contains("CLAIM") Then
+                Dim nRow As Integer = 0
+                For Each rw As DataRow In ds.Tables("CLAIM").Rows
+                    nRow += 1
+                    SaveClaim(rw)
+                    If MyParent.MyParent IsNot Nothing Then MyParent.MyParent.ProgBarRefresh(nRow, ds.Tables("CLAIM").Rows.Count)
+                Next
+            End If
         End If
         Return True
+    End Function
+
+    ''' <summary>
+    ''' The file read as XML; Nothing, with the message, when it is not XML.
+    ''' </summary>
+    Private Function ReadFile(ByVal sFile As String) As DataSet
+        Dim ds As New DataSet
+        Try
+            ds.ReadXml(sFile)
+        Catch ex As Exception
+            ShowError("File " & sFile & " is not an XML file of the import format." & en & ex.Message)
+            Return Nothing
+        End Try
+        Return ds
     End Function
 
     Private Sub SaveClaim(ByVal rwXml As DataRow)

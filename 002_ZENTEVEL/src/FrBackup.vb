@@ -217,7 +217,7 @@ Public Class FrBackup
         End If
 
         ' copy parameter file
-        If Not FileCopy(ExePath & "ZENTEVEL OFFICE.INI", TempPath & "ARC\ZENTEVEL OFFICE.INI") Then Return False
+        If Not FileCopy(ExePath & "ZENTEVEL Office.ini", TempPath & "ARC\ZENTEVEL Office.ini") Then Return False
 
         Return True
 
@@ -262,7 +262,6 @@ Public Class FrBackup
 
     Private Function CopyCABtoArchive() As Boolean
         Dim CabName As String = ""
-        CabFile = SI.ArchivesPath & CabName
 
         If Not System.IO.Directory.Exists(SI.ArchivesPath) AndAlso Not CreateDirectory(SI.ArchivesPath) Then
             MsgBox("Cannot create folder:" & SI.ArchivesPath, MsgBoxStyle.Critical, "Backup " & C_MED)
@@ -270,6 +269,7 @@ Public Class FrBackup
         End If
 
         CabName = GetNewFileName()
+        CabFile = SI.ArchivesPath & CabName
 
         If Not FileCopy(TempPath & "ARC\CABTEMP.CAB", SI.ArchivesPath & CabName) Then Return False
 

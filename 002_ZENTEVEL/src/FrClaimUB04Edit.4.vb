@@ -545,13 +545,19 @@ Partial Public Class FrClaimUB04Edit
 
     ''' <summary>
     ''' A change to the anesthesia times recalculates in order: total minutes, units, dollars and
-    ''' the claim total.
+    ''' the claim total. The time boxes report a change on every validation (also when the form
+    ''' closes), so only a change of the minutes counts as an edit.
     ''' </summary>
     Private Sub TxAnesFrom_ValueChanged() Handles TxAnesFrom.ValueChanged, TxAnesTo.ValueChanged
+        Dim nMinutes As Decimal = TxTotalMinutes.Value
         CalculateTotalMinutes()
         CalculateMinutesIntoUnits()
         CalculateMinDollars()
-        DataChanged()
+        If TxTotalMinutes.Value <> nMinutes Then
+            DataChanged()
+        Else
+            UpdateTotalCharge()
+        End If
     End Sub
 
     ''' <summary>

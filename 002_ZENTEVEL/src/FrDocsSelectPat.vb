@@ -112,6 +112,8 @@ Public Class FrDocsSelectPat
         Grid1.IsUseSelectMode = True
         Grid1.ReadOnly = True
         dvPatient.Sort = "[LASTNAME]"
+        ' No new-row line: mono's grid would edit it on focus when there is no patient.
+        dvPatient.AllowNew = False
         Grid1.DataSource = dvPatient
         Grid1.DataSource = dvPatient
         Grid1.SelectRow(0)

@@ -306,6 +306,8 @@ Public Class FrDocuments : Inherits ZENTEVEL.bsFormRf
         End If
 
         dvTemplates = New DataView(tbTemplates)
+        ' No new-row line: mono's grid would edit it on focus when the folder holds no template.
+        dvTemplates.AllowNew = False
         ' The table style in GridInit maps by this name. If the names differ, the style and its
         ' columns are not applied.
         dvTemplates.Table.TableName = "TEMPLATES"

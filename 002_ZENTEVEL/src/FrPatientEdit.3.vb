@@ -230,7 +230,9 @@ Partial Public Class FrPatientEdit
             Else
                 GrDocs.Enabled = False
                 GrDocs.ReadOnly = True
-                GrDocs.TableStyles(0).ForeColor = SystemColors.GrayText
+                ' Under mono a style change ends an edit of the check column at row 0, which an
+                ' empty grid does not have; an empty grid has nothing to grey out.
+                If GrDocs.RowCount > 0 Then GrDocs.TableStyles(0).ForeColor = SystemColors.GrayText
                 BtOpenDoc.Enabled = False
                 BtDocAdd.Enabled = False
                 BtDocDelete.Enabled = False

@@ -1204,7 +1204,7 @@ Module Main
         Dim retval As Integer
         ' GetShortPathName returns 0 when the path cannot be converted, for example when the file
         ' does not exist, and "" is returned then.
-        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return If(File.Exists(LongFileName) OrElse Directory.Exists(LongFileName), LongFileName, "")
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return If(File.Exists(LongFileName) OrElse Directory.Exists(LongFileName), LongFileName.Replace("\"c, Path.DirectorySeparatorChar), "")
         retval = GetShortPathName(LongFileName, sBuffer, 1024)
 
         If retval <> 0 Then

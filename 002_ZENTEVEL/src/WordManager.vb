@@ -84,7 +84,8 @@ Public Class WordManager
             If Not oWord Is Nothing Then
                 oWord.Quit()
             End If
-            Marshal.ReleaseComObject(oWord)
+            ' Only a COM object has a reference to release (Word's stand-in is a plain object).
+            If Marshal.IsComObject(oWord) Then Marshal.ReleaseComObject(oWord)
             oWord = Nothing
         Catch ex As Exception
             Main.ShowError("Cannot quit Word!")
@@ -661,7 +662,12 @@ Public Class WordManager
     ' Open Template file for modification
     Public Sub RunWordEditFile(ByVal sPathFile As String)
         ' Opens the file with its shell association rather than through the Word object.
-        Process.Start(sPathFile)
+        Try
+            Process.Start(sPathFile)
+        Catch ex As Exception
+            ' No program opens the file here (no Word): said as CreateWordObject says it.
+            Main.ShowError("Cannot run Word!")
+        End Try
     End Sub
 
     ' Create Template
@@ -766,8 +772,9 @@ Public Class WordManager
             If IsFileExist(Params.Logo.Trim) Then
                 oWord.ActiveDocument.InlineShapes.AddPicture(Params.Logo)
                 If oWord.ActiveDocument.InlineShapes.Count > 0 Then
-                    oWord.ActiveDocument.InlineShapes(0).Select()
-                    oWord.ActiveDocument.InlineShapes(0).ConvertToShape()
+                    ' Word's collections are 1-based: the picture just added is InlineShapes(1).
+                    oWord.ActiveDocument.InlineShapes(1).Select()
+                    oWord.ActiveDocument.InlineShapes(1).ConvertToShape()
                     ' Places the logo so its right edge sits at 550 points. Example: a
                     ' 100-point-wide logo gets Left = 450.
                     oWord.Selection.ShapeRange.Left = 550 - oWord.Selection.ShapeRange.Width

@@ -77,6 +77,20 @@ Imports System.ComponentModel
 
 
 	''' <summary>
+	''' -1 when the grid lists no rows, as on Windows (mono's DataGrid gives 0 for an empty list, and
+	''' the forms test -1 before reading the current row).
+	''' </summary>
+	Public Shadows Property CurrentRowIndex() As Integer
+		Get
+			If Me.ListManager Is Nothing OrElse Me.ListManager.Count = 0 Then Return -1
+			Return MyBase.CurrentRowIndex
+		End Get
+		Set(ByVal Value As Integer)
+			MyBase.CurrentRowIndex = Value
+		End Set
+	End Property
+
+	''' <summary>
 	''' The designers add several table styles with an empty mapping name to one grid. Mono's
 	''' collection refuses a second style under a name it already holds, so such a style is added
 	''' under a name that matches no table, which leaves it as unused as the empty name does.

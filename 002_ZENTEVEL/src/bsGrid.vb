@@ -355,7 +355,8 @@ Public Class bsGrid
             SelectedRowsIndex.Add(0)
         End If
 
-        Me.DataSource = ""
+        ' Unbound (mono's grid refuses the empty text as a source).
+        Me.DataSource = Nothing
         ' The columns go too, so the Add methods must be called again before Run.
         Me.Columns.Clear()
     End Sub
@@ -450,6 +451,19 @@ Public Class bsGrid
         Public IsAutoResize As Boolean = False
         Public IsHidden As Boolean = False
         Public ColMode As ColMode
+
+        ''' <summary>
+        ''' A width under MinimumWidth (0 for a hidden column) is taken as MinimumWidth, as on
+        ''' Windows; mono's column refuses it.
+        ''' </summary>
+        Public Shadows Property Width() As Integer
+            Get
+                Return MyBase.Width
+            End Get
+            Set(ByVal Value As Integer)
+                MyBase.Width = Math.Max(Value, MinimumWidth)
+            End Set
+        End Property
     End Class
 
     Public Class bsColumnComboBox

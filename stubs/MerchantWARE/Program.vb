@@ -1,7 +1,6 @@
 ' Stand-in for the MerchantWARE card web service: console start of TXRetailStandIn.
 '   mono MerchantWAREStandIn.exe [port]      (default 8642, the port of ZENTEVEL.exe.config)
-' It declines every card. A test (or a person) makes it approve the next sale with
-'   GET http://127.0.0.1:PORT/standin/approve-next
+' It declines every card; only a test, in-process (TXRetailStandIn.ApproveNext), makes it approve.
 Namespace MerchantWAREStandIn
 
     Public Module Program
@@ -13,7 +12,7 @@ Namespace MerchantWAREStandIn
             Dim standIn As New TXRetailStandIn(port)
             standIn.Start()
             Console.WriteLine("MerchantWARE stand-in answering at " & standIn.ServiceUrl)
-            Console.WriteLine("It declines every card; GET " & standIn.BaseUrl & "standin/approve-next approves the next one.")
+            Console.WriteLine("It declines every card.")
 
             ' With no console (started in the background) it runs until the process is ended.
             If Console.IsInputRedirected Then

@@ -3,7 +3,7 @@
 ' (document/literal, wrapped) and writes a well-formed SOAP answer <OpResponse><OpResult>...</OpResult>
 ' in the service namespace, so the program's own request and answer handling runs.
 ' It approves nothing on its own: every sale is answered DECLINED unless the caller has asked for
-' approvals first (ApproveNext in-process, or GET /standin/approve-next over HTTP). No card data is kept.
+' approvals first (ApproveNext, called in-process by a test). No card data is kept.
 Imports System.IO
 Imports System.Net
 Imports System.Text
@@ -101,12 +101,6 @@ Namespace MerchantWAREStandIn
 
         Private Sub Answer(ByVal ctx As HttpListenerContext)
             Dim path As String = ctx.Request.Url.AbsolutePath.TrimStart("/"c)
-
-            If path.Equals("standin/approve-next", StringComparison.OrdinalIgnoreCase) Then
-                ApproveNext()
-                Send(ctx, 200, "text/plain", "next sale will be approved")
-                Exit Sub
-            End If
 
             If Not path.Equals(ServicePath, StringComparison.OrdinalIgnoreCase) OrElse ctx.Request.HttpMethod <> "POST" Then
                 Send(ctx, 404, "text/plain", "not found")

@@ -435,7 +435,8 @@ Namespace OleDb
         End Function
 
         ''' <summary>Reads a query's rows. Table columns get their field's type; expression columns the type
-        ''' of their values ('yyyy-mm-dd' text is a date). Names follow Visual FoxPro: CNT, SUM_X, EXP_n, X_A/X_B.</summary>
+        ''' of their values ('yyyy-mm-dd' text is a date). Names follow Visual FoxPro: CNT, SUM_X, EXP_n;
+        ''' a repeated name keeps its plain form first (the program reads ID after PATIENT1.*, PATIENT2.*), then X_B, X_C.</summary>
         Private Shared Function ReadResult(ByVal cmd As SqliteCommand) As VfpResult
             Dim res As New VfpResult
             Using r As SqliteDataReader = cmd.ExecuteReader
@@ -542,7 +543,7 @@ Namespace OleDb
                 If seen(s) > 1 Then
                     Dim k As Integer = If(used.ContainsKey(s), used(s), 0)
                     used(s) = k + 1
-                    names(i) = If(s.Length > 8, s.Substring(0, 8), s) & "_" & ChrW(AscW("A"c) + Math.Min(k, 25))
+                    If k > 0 Then names(i) = If(s.Length > 8, s.Substring(0, 8), s) & "_" & ChrW(AscW("A"c) + Math.Min(k, 25))
                 End If
             Next
         End Sub

@@ -11,40 +11,68 @@ Friend Module ClaimsFixture
     Friend IdProvider, IdInsur, IdProc1, IdProc2, IdDiag1, IdDiag2, IdUBRev, IdUBCode, IdPatient As Integer
 
     Friend Sub Init()
-        StartFixture.Init()
         If IsReady Then Return
-        Assert.True(SC.Login("demo", "demo"))
+        ' Messages the start may show (as a user would, they are clicked away).
+        Using oAnswer As New ModalAnswer(Nothing)
+            StartFixture.Init()
+            ' The program's globals a running program has: licence (demo), user, main window.
+            If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
+            Assert.True(SC.Login("demo", "demo"))
+            If oFrMain Is Nothing Then
+                US.SetUser(IdUser)
+                US.LoadSettings()
+                If SH Is Nothing Then SH = New Schedules
+                If RP Is Nothing Then RP = New ReportParams
+                oFrMain = New FrMain
+                oFrMain.Show()
+            End If
+            AddData()
+        End Using
+        IsReady = True
+    End Sub
+
+    Private Sub AddData()
         IdProvider = AddRow("PHYS", "CODE", "CLMPROV", "LASTNAME", "Grey", "FIRSTNAME", "Ann", "PROVIDER", True)
         IdInsur = AddRow("INSUR", "CODE", "CLMINS", "NAME", "Claims Insurance", "BILLTYPE", "Paper")
         IdProc1 = AddRow("PROCCODE", "CODE", "99213", "NAME", "Office visit", "DOLLARS", 100D)
         IdProc2 = AddRow("PROCCODE", "CODE", "85025", "NAME", "Blood count", "DOLLARS", 25D)
-        IdDiag1 = AddRow("DIAGNOS", "CODE", "J06.9", "SCUT", "J069", "NAME", "Upper respiratory infection")
-        IdDiag2 = AddRow("DIAGNOS", "CODE", "R50.9", "SCUT", "R509", "NAME", "Fever")
+        IdDiag1 = AddDiagnosis("J06.9", "Upper respiratory infection")
+        IdDiag2 = AddDiagnosis("R50.9", "Fever")
         IdUBRev = AddRow("UBREVS", "CODE", "0450", "NAME", "Emergency room", "SCUT", "0450")
         IdUBCode = AddRow("UBCODES", "CODE", "99283", "FEE", 300D, "UNITS", 1D, "SCUT", "99283")
+        ' As the Diagnosis set-up leaves it: the diagnoses' lists are read anew.
+        DM.Diagnos.IsLoaded = False
         DM.ReloadDiagnosis = True
 
         Dim rwState As DataRow = DM.GetDataRow("select ID from STATES")
         Dim IdState As Integer
         If rwState Is Nothing Then IdState = AddRow("STATES", "CODE", "IL", "NAME", "Illinois") Else IdState = CInt(rwState("ID"))
 
-        Dim rw1 As DataRow = DM.Patient.GetRowById1(0)
-        Dim rw2 As DataRow = DM.Patient.GetRowById2(0)
+        ' The patient's two rows, written as DM.Patient.SaveRowById writes them.
+        Dim rw1 As DataRow = New bsDbfDataset("PATIENT1").GetRowAddById(0)
+        Dim rw2 As DataRow = New bsDbfDataset("PATIENT2").GetRowAddById(0)
         rw1("LASTNAME") = "Claimtest" : rw1("FIRSTNAME") = "Carl" : rw1("PAN") = "9101"
         rw1("_DOB") = "01/02/1970"
         rw2("ADDRESS1") = "1 Main Street" : rw2("CITY") = "Springfield" : rw2("ZIPCODE") = "62701"
         rw2("IDSTATE") = IdState : rw2("SEX") = "M" : rw2("DOB") = New Date(1970, 1, 2)
         rw2("IDPHYSPROV") = IdProvider
-        IdPatient = DM.Patient.SaveRowById(rw1, rw2, 0)
+        IdPatient = PK.GetNewId
+        rw1("ID") = IdPatient : rw2("ID") = IdPatient
+        DS.GetInsertCommand("PATIENT1", rw1, IdPatient, DM.GetConnection).ExecuteNonQuery()
+        DS.GetInsertCommand("PATIENT2", rw2, IdPatient, DM.GetConnection).ExecuteNonQuery()
         AddRow("INSURDETAILS", "IDPATIENT", IdPatient, "INSTYPE", "Primary", "ISACTIVE", True, "IDINSUR", IdInsur, "IDNO", "CLM123")
 
-        ' The patient's claim defaults (patient form): the two diagnoses.
-        Dim PatDef As arPatDefaults.drPatDefault = DM.GetPatientDefData(IdPatient)
-        PatDef.IdDiagnos1 = IdDiag1
-        PatDef.IdDiagnos2 = IdDiag2
-        DM.SavePatientDefData(PatDef)
-        IsReady = True
+        ResetPatientDefaults()
     End Sub
+
+    Private Function AddDiagnosis(ByVal sCode As String, ByVal sName As String) As Integer
+        Dim Diag As arDiagCodes.drDiagCode = DM.Diagnos.GetNewDiagCode()
+        Diag.Code = sCode
+        Diag.Name = sName
+        Diag.SCut = sCode.Replace(".", "")
+        DM.Diagnos.SaveDiagCode(Diag)
+        Return Diag.Id
+    End Function
 
     ''' <summary>
     ''' A new row of the table with empty fields (as the program makes them) and the values given
@@ -59,6 +87,20 @@ Friend Module ClaimsFixture
         Return ds.SaveRowById(rw, 0)
     End Function
 
+    ''' <summary>
+    ''' The patient's claim defaults as the patient form leaves them for a new claim: the two
+    ''' diagnoses, no condition, state or date (a claim saved before may have set them).
+    ''' </summary>
+    Friend Sub ResetPatientDefaults()
+        Dim PatDef As arPatDefaults.drPatDefault = DM.GetPatientDefData(IdPatient)
+        PatDef.IdDiagnos1 = IdDiag1
+        PatDef.IdDiagnos2 = IdDiag2
+        PatDef.IdCondRel = 0
+        PatDef.IdState = 0
+        PatDef.LocDate = New Date(1899, 12, 30)
+        DM.SavePatientDefData(PatDef)
+    End Sub
+
     Friend Function ClaimIds() As List(Of Integer)
         Dim Ids As New List(Of Integer)
         For Each rw As DataRowView In DM.GetData("select ID from CLAIMS where IDPATIENT=" & IdPatient.ToString & " order by ID")
@@ -69,8 +111,9 @@ Friend Module ClaimsFixture
 End Module
 
 ''' <summary>
-''' Answers the message boxes a form shows while the test runs (their text is kept in Texts), as
-''' a user clicking them away.
+''' Answers the message boxes shown while it lives (their text is kept in Texts), as a user
+''' clicking them away. (ElectronicBillingTests uses it; ModalAnswer does the same for every
+''' modal window.)
 ''' </summary>
 Friend Class MessageAnswerer
     Implements IDisposable
@@ -88,12 +131,8 @@ Friend Class MessageAnswerer
             aForms.Add(f)
         Next
         For Each f As Form In aForms
-            If f.GetType.Name.IndexOf("MessageBox", StringComparison.OrdinalIgnoreCase) < 0 Then Continue For
-            Dim sText As String = f.Text
-            For Each fi As System.Reflection.FieldInfo In f.GetType.GetFields(System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance)
-                If fi.FieldType Is GetType(String) Then sText &= " | " & CStr(fi.GetValue(f))
-            Next
-            Texts.Add(sText)
+            If Not ModalAnswer.IsMessageBox(f) Then Continue For
+            Texts.Add(ModalAnswer.MessageText(f))
             f.Close()
         Next
     End Sub
@@ -115,6 +154,7 @@ Public Class ClaimsTests
     <Fact>
     Public Sub ClaimTotalsAndBalanceFromTwoLines()
         ClaimsFixture.Init()
+        ResetPatientDefaults()
         Dim aBefore As List(Of Integer) = ClaimIds()
 
         Dim fr As New FrClaimEdit(0)
@@ -126,9 +166,9 @@ Public Class ClaimsTests
         dp.IsCh21 = True
         fr.AddOneLine(dp, IdProc1, 0, 0, 0, 0, 1D, 100D, Today, Today, 1)
         fr.AddOneLine(dp, IdProc2, 0, 0, 0, 0, 2D, 50D, Today, Today, 2)
-        Using oAnswer As New MessageAnswerer
+        Using oAnswer As New ModalAnswer(Nothing)
             fr.BtSave.PerformClick()
-            Assert.Empty(oAnswer.Texts)
+            Assert.Empty(oAnswer.Messages)
         End Using
         fr.Close()
         fr.Dispose()
@@ -162,14 +202,15 @@ Public Class ClaimsTests
     <Fact>
     Public Sub ClaimWithoutServiceLineIsRefused()
         ClaimsFixture.Init()
+        ResetPatientDefaults()
         Dim nBefore As Integer = ClaimIds().Count
         Dim fr As New FrClaimEdit(0)
         fr.Show()
         fr.TxPAN.ChangeID(IdPatient, True)
-        Using oAnswer As New MessageAnswerer
+        Using oAnswer As New ModalAnswer(Nothing)
             fr.BtSave.PerformClick()
-            Assert.Single(oAnswer.Texts)
-            Assert.Contains("You left following fields empty: Procedure.", oAnswer.Texts(0))
+            Assert.Single(oAnswer.Messages)
+            Assert.Contains("You left following fields empty: Procedure.", oAnswer.Messages(0))
         End Using
         fr.Close()
         fr.Dispose()
@@ -187,24 +228,33 @@ Public Class ClaimsTests
         Assert.True(SelectClaimType())
         Assert.False(LsIsClaimUB04)
 
+        Dim rwBill As DataRow = DM.BillTypes.GetRowAddById(0)
+        rwBill("CODE") = "131" : rwBill("NAME") = "Hospital outpatient"
+        Dim IdBillType As Integer = DM.BillTypes.SaveRowById(rwBill, 0)
+
         Dim nBefore As Integer = ClaimIds().Count
         Dim fr As New FrClaimUB04Edit(0, IdPatient)
         fr.Show()
+        fr.CmBillType.Value = IdBillType
         fr.CmDiagnos1.Value = IdDiag1
+        fr.CmDiagnos2.Value = IdDiag2
         fr.TxTransDate1.Value = Today
         fr.CmUBRev1.Value = IdUBRev
         fr.CmHPPS1.Value = IdUBCode
         Assert.Equal(300D, fr.TxDollars1.Value)
-        Using oAnswer As New MessageAnswerer
+        Using oAnswer As New ModalAnswer(Nothing)
+            fr.BtSave.Focus()
             fr.BtSave.PerformClick()
+            Assert.Empty(oAnswer.Messages)
         End Using
-        fr.Dispose()
+        Assert.True(fr.IsDisposed OrElse Not fr.Visible)
 
         Dim aAfter As List(Of Integer) = ClaimIds()
         Assert.Equal(nBefore + 1, aAfter.Count)
         Dim IdClaim As Integer = aAfter(aAfter.Count - 1)
         Dim rwClaim As DataRow = DM.Claims.GetRowById2(IdClaim)
         Assert.True(CBool(rwClaim("ISUB04")))
+        Assert.Equal(IdBillType, CInt(rwClaim("IDBILLTYPE")))
         Assert.Equal(300D, CDec(rwClaim("TOTALCHARG")))
         Dim dvLines As DataView = DM.GetData("select * from TRANSACT where IDCLAIMS=" & IdClaim.ToString)
         Assert.Equal(1, dvLines.Count)
@@ -236,6 +286,60 @@ Public Class ClaimsTests
         Assert.Equal(80D, CDec(dvTran(0)("AMOUNT")))
         frClaim.Dispose()
         Assert.True(CBool(DM.Claims.GetRowById2(IdClaim)("ISPRIBILL")))
+    End Sub
+
+    ' Jobs 10 and 14: a claim's 1500 form prints to preview, one page with the claim's data drawn.
+    <Fact>
+    Public Sub Form1500PreviewsTheClaim()
+        ClaimsFixture.Init()
+        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 4, 5), "TOTALCHARG", 100D, "IDDIAGNOS1", IdDiag1, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "IDDIAGNOS", IdDiag1, "SERVFROM", New Date(2024, 4, 5), "SERVTO", New Date(2024, 4, 5), "UNITSCHARG", 100D, "UNITSDAYS", 1D)
+        DM.UpdateClaimBalances(IdClaim, IdPatient)
+
+        ' The claim form's Print: the 1500 form ticked, then Preview in the report window.
+        Dim aBefore As New List(Of Form)(oFrMain.MdiChildren)
+        Dim frPrt As New FrClaimPrt(IdPatient, IdClaim, IdInsur, True)
+        frPrt.Show()
+        frPrt.ChIsHCFA1500.Checked = True
+        Using oAnswer As New ModalAnswer(Sub(f) If TypeOf f Is FrRpt1500 Then CType(f, FrRpt1500).BtPreview.PerformClick())
+            frPrt.BtPrint.PerformClick()
+            Assert.Empty(oAnswer.Messages)
+        End Using
+        Dim frPreview As FrPreview = Nothing
+        For Each f As Form In oFrMain.MdiChildren
+            If TypeOf f Is FrPreview AndAlso Not aBefore.Contains(f) Then frPreview = CType(f, FrPreview)
+        Next
+        Assert.NotNull(frPreview)
+        Dim Pages As New Drawing.Printing.PreviewPrintController
+        frPreview.pd.PrintController = Pages
+        frPreview.pd.Print()
+        Assert.Equal(1, Pages.GetPreviewPageInfo().Length)
+        frPreview.Close()
+        ' A preview records no bill.
+        Assert.Equal(0, DM.GetData("select ID from PAYNADJ where IDCLAIMS=" & IdClaim.ToString).Count)
+    End Sub
+
+    ' Job 10: the patient's open claims list deletes a claim, with its lines, after the question.
+    <Fact>
+    Public Sub ClaimsListDeletesAClaim()
+        ClaimsFixture.Init()
+        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 2, 3), "TOTALCHARG", 40D, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc2, "SERVFROM", New Date(2024, 2, 3), "SERVTO", New Date(2024, 2, 3), "UNITSCHARG", 40D, "UNITSDAYS", 1D)
+        ' As the claim form leaves a saved claim: its balance set (the list shows open claims).
+        DM.UpdateClaimBalances(IdClaim, IdPatient)
+
+        Dim fr As New FrClaims(IdPatient, "Claimtest, Carl", False)
+        ' The row the list stands on (its first): the claim deleted.
+        Assert.True(fr.Grid1.CurrentRowIndex >= 0)
+        IdClaim = CInt(fr.Grid1.Item(fr.Grid1.CurrentRowIndex, 0))
+        Using oAnswer As New ModalAnswer(Sub(f) If ModalAnswer.IsMessageBox(f) Then f.DialogResult = DialogResult.OK)
+            fr.DeleteItem()
+            Assert.Single(oAnswer.Messages)
+            Assert.Equal("Are you sure you want to delete this claim?", oAnswer.Messages(0))
+        End Using
+        fr.Dispose()
+        Assert.DoesNotContain(IdClaim, ClaimIds())
+        Assert.Equal(0, DM.GetData("select ID from TRANSACT where IDCLAIMS=" & IdClaim.ToString).Count)
     End Sub
 
 End Class

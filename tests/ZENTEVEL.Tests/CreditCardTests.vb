@@ -1,7 +1,7 @@
 ''' <summary>
-''' Credit cards go through the MerchantWARE web service; here its address (ZENTEVEL.exe.config, the
-''' app.config this test assembly shares) is this machine, where the stand-in of stubs/MerchantWARE
-''' answers. The stand-in declines unless the test asks it to approve.
+''' Credit cards go through the MerchantWARE web service; its address (My.Settings, from the shipped
+''' ZENTEVEL.exe.config) is this machine, where the stand-in of stubs/MerchantWARE answers. The
+''' stand-in declines unless the test asks it to approve.
 ''' </summary>
 Public Class CreditCardTests
 
@@ -12,10 +12,10 @@ Public Class CreditCardTests
     End Function
 
     ''' <summary>
-    ''' Opens the patient's Credit screen, presses Credit Card and, inside the modal card dialog,
-    ''' keys a card and presses Sale, then closes the dialog. Returns the dialog's status text.
+    ''' On the patient's Credit screen presses Credit Card and, inside the modal card dialog, keys
+    ''' a card and presses Sale, then closes the dialog. Returns the dialog's status text.
     ''' </summary>
-    Private Function PayByCard(ByVal sAmount As String, ByRef DlgResult As DialogResult) As String
+    Private Function PayByCard(ByVal fr As FrCoPay, ByVal sAmount As String, ByRef DlgResult As DialogResult) As String
         Dim sMessage As String = Nothing
         Dim dlg As DialogResult = DialogResult.None
         Dim nTicks As Integer = 0
@@ -45,14 +45,10 @@ Public Class CreditCardTests
                                 If nTicks > 300 Then tm.Stop()
                             End Sub
 
-        Dim fr As New FrCoPay(IdTestPatient, "", "Card Test", "")
-        fr.Show()
         tm.Start()
         fr.BtCreditcard.PerformClick()
         tm.Stop()
         tm.Dispose()
-        fr.Close()
-        fr.Dispose()
         DlgResult = dlg
         Return sMessage
     End Function
@@ -63,8 +59,15 @@ Public Class CreditCardTests
         StartFixture.Init()
         Assert.True(SC.Login("demo", "demo"))
 
-        ' The address comes from the shipped config, and it is this machine: no card leaves it.
+        ' The address is the one the shipped ZENTEVEL.exe.config gives (copied beside the tests), and
+        ' it is this machine: no card leaves it. The test host does not read the program's config, so
+        ' its value is put into My.Settings here, as the program's own start has it.
+        Dim cfg As New Xml.XmlDocument
+        cfg.Load(Path.Combine(ExePath, "ZENTEVEL.exe.config"))
+        Dim sUrl As String = cfg.SelectSingleNode("//ZENTEVEL.My.MySettings/setting[@name='ZENTEVEL_Office_MerchantWARE_TXRetail']/value").InnerText
+        Global.ZENTEVEL.My.MySettings.Default.Item("ZENTEVEL_Office_MerchantWARE_TXRetail") = sUrl
         Dim url As New Uri(New ZENTEVEL.MerchantWARE.TXRetail().Url)
+        Assert.Equal(sUrl, url.ToString())
         Assert.Equal("127.0.0.1", url.Host)
 
         Dim standIn As New MerchantWAREStandIn.TXRetailStandIn(url.Port)
@@ -76,11 +79,24 @@ Public Class CreditCardTests
             SI.CredentialKey = "TESTKEY-0001"
             SI.SaveCredentials()
 
+            ' The patient has an earlier cash credit on the Credit screen.
+            If DM.GetData("select ID from COPAY where IDPATIENT=" & IdTestPatient.ToString).Count = 0 Then
+                Dim rw As DataRow = DM.CoPay.GetRowAddById(0)
+                rw("DATE") = Today
+                rw("IDPATIENT") = IdTestPatient
+                rw("AMOUNT") = 10D
+                rw("BALANCE") = 10D
+                rw("IDPMTYPE") = 1
+                DM.CoPay.SaveRowById(rw, 0)
+            End If
+
             Dim nCoPay As Integer = CountRows("COPAY")
             Dim nResult As Integer = CountRows("COPAYRESULT")
 
+            Dim fr As New FrCoPay(IdTestPatient, "", "Card Test", "")
+            fr.Show()
             Dim dlg As DialogResult
-            Dim sMessage As String = PayByCard("25.00", dlg)
+            Dim sMessage As String = PayByCard(fr, "25.00", dlg)
 
             ' The program's own request reached the stand-in and its answer was read back.
             Assert.Contains("IssueKeyedSale", standIn.Calls)
@@ -94,14 +110,15 @@ Public Class CreditCardTests
             ' The same screen does post once the stand-in is told to approve: the decline above
             ' is the service's answer, not a screen that never posts.
             standIn.ApproveNext()
-            sMessage = PayByCard("25.00", dlg)
+            sMessage = PayByCard(fr, "25.00", dlg)
             Assert.Equal("APPROVED", sMessage)
             Assert.Equal(DialogResult.OK, dlg)
             Assert.Equal(nCoPay + 1, CountRows("COPAY"))
             Assert.Equal(nResult + 1, CountRows("COPAYRESULT"))
             Dim dv As DataView = DM.GetData("select AMOUNT from COPAY where IDPATIENT=" & IdTestPatient.ToString)
-            Assert.Equal(1, dv.Count)
-            Assert.Equal(25D, CDec(dv(0)("AMOUNT")))
+            Assert.Equal(2, dv.Count)
+            Assert.Contains(dv.Cast(Of DataRowView), Function(r) CDec(r("AMOUNT")) = 25D)
+            fr.Close()
         Finally
             standIn.Stop()
         End Try

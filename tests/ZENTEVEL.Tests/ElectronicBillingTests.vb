@@ -2,20 +2,24 @@ Imports System.IO
 Imports System.Reflection
 
 ''' <summary>
-''' What the electronic billing tests need, on the claims tests' data (ClaimsFixture): a
+''' What the electronic billing tests need, on the start tests' data folder (StartFixture): a
 ''' clearinghouse, an insurance billed electronically through it, a provider with tax ID and NPI,
 ''' a place of service, an insured patient with two CMS-1500 claims and a patient with no
 ''' insurance with one claim.
 ''' </summary>
 Friend Module EBFixture
     Private IsReady As Boolean = False
-    Friend IdMedicare, IdInsurE, IdProvE, IdServPl, IdPatE, IdPatNoIns, IdClaim1, IdClaim2, IdClaimNoIns As Integer
+    Friend IdMedicare, IdInsurE, IdProvE, IdPatE, IdPatNoIns, IdClaim1, IdClaim2, IdClaimNoIns As Integer
+    Private IdServPl, IdProc1, IdProc2, IdDiag1 As Integer
     Friend Const PANE As String = "7101"
 
     Friend Sub Init()
-        ClaimsFixture.Init()
+        StartFixture.Init()
         If IsReady Then Return
-        Dim IdState As Integer = CInt(DM.GetDataRow("select ID from STATES")("ID"))
+        SC.Login("demo", "demo")
+        Dim rwState As DataRow = DM.GetDataRow("select ID from STATES")
+        Dim IdState As Integer
+        If rwState Is Nothing Then IdState = AddRow("STATES", "CODE", "IL", "NAME", "Illinois") Else IdState = CInt(rwState("ID"))
         IdMedicare = AddRow("MEDICARE", "CODE", "CLH", "RECEIVER", "Test Clearinghouse", "RECEIVERID", "RCV01", _
                             "SUBMITTER", "SUB01", "TYPE", C_ID_MEDTYPEPRODUCTION)
         IdInsurE = AddRow("INSUR", "CODE", "EBINS", "NAME", "EB Insurance", "BILLTYPE", "Electronic", "IDMEDICARE", IdMedicare, _
@@ -24,9 +28,12 @@ Friend Module EBFixture
         IdProvE = AddRow("PHYS", "CODE", "EBPROV", "LASTNAME", "Stone", "FIRSTNAME", "Eve", "PROVIDER", True, "TAXID", "361234567", _
                          "PROVNPI", "1234567893", "ADDRESS1", "5 Clinic Way", "CITY", "Springfield", "IDSTATE", IdState, "ZIP", "62701")
         IdServPl = AddRow("SERVPL", "CODE", "11", "NAME", "Office")
-        IdPatE = AddPatient(PANE, "Billing", "Bella", False)
+        IdProc1 = AddRow("PROCCODE", "CODE", "99213", "NAME", "Office visit", "DOLLARS", 100D)
+        IdProc2 = AddRow("PROCCODE", "CODE", "85025", "NAME", "Blood count", "DOLLARS", 25D)
+        IdDiag1 = AddRow("DIAGNOS", "CODE", "J06.9", "SCUT", "J069", "NAME", "Upper respiratory infection")
+        IdPatE = AddPatient(PANE, "Billing", "Bella", False, IdState)
         AddRow("INSURDETAILS", "IDPATIENT", IdPatE, "INSTYPE", "Primary", "ISACTIVE", True, "ASSAME", True, "IDINSUR", IdInsurE, "IDNO", "EB555")
-        IdPatNoIns = AddPatient("7102", "Nocover", "Nick", True)
+        IdPatNoIns = AddPatient("7102", "Nocover", "Nick", True, IdState)
         AddRow("INSURDETAILS", "IDPATIENT", IdPatNoIns, "INSTYPE", "Primary", "ISACTIVE", True, "ASSAME", True, "IDINSUR", IdInsurE, "IDNO", "EB556")
         IdClaim1 = AddClaim(IdPatE, New Date(2024, 3, 4), New Decimal() {100D, 25D})
         IdClaim2 = AddClaim(IdPatE, New Date(2024, 3, 6), New Decimal() {100D})
@@ -34,17 +41,38 @@ Friend Module EBFixture
         IsReady = True
     End Sub
 
-    Private Function AddPatient(ByVal sPAN As String, ByVal sLast As String, ByVal sFirst As String, ByVal IsNoInsur As Boolean) As Integer
-        Dim rw1 As DataRow = DM.Patient.GetRowById1(0)
-        Dim rw2 As DataRow = DM.Patient.GetRowById2(0)
+    ''' <summary>
+    ''' A new row of the table with empty fields (as the program makes them) and the values given
+    ''' as name, value pairs; returns its new ID.
+    ''' </summary>
+    Private Function AddRow(ByVal sTable As String, ByVal ParamArray aValues() As Object) As Integer
+        Dim ds As New bsDbfDataset(sTable)
+        Dim rw As DataRow = ds.GetRowAddById(0)
+        For i As Integer = 0 To aValues.Length - 1 Step 2
+            rw(CStr(aValues(i))) = aValues(i + 1)
+        Next
+        Return ds.SaveRowById(rw, 0)
+    End Function
+
+    ''' <summary>
+    ''' A patient's two rows (PATIENT1, PATIENT2) under one new ID, inserted as the patient
+    ''' dataset inserts them.
+    ''' </summary>
+    Private Function AddPatient(ByVal sPAN As String, ByVal sLast As String, ByVal sFirst As String, ByVal IsNoInsur As Boolean, ByVal IdState As Integer) As Integer
+        Dim rw1 As DataRow = New bsDbfDataset("PATIENT1").GetRowAddById(0)
+        Dim rw2 As DataRow = New bsDbfDataset("PATIENT2").GetRowAddById(0)
         rw1("LASTNAME") = sLast : rw1("FIRSTNAME") = sFirst : rw1("PAN") = sPAN
-        rw1("_DOB") = "05/06/1950"
         rw2("ADDRESS1") = "2 Oak Street" : rw2("CITY") = "Springfield" : rw2("ZIPCODE") = "62702"
-        rw2("IDSTATE") = CInt(DM.GetDataRow("select ID from STATES")("ID")) : rw2("SEX") = "F" : rw2("DOB") = New Date(1950, 5, 6)
+        rw2("IDSTATE") = IdState : rw2("SEX") = "F" : rw2("DOB") = New Date(1950, 5, 6)
         rw2("IDPHYSPROV") = IdProvE
         rw2("NOINSUR") = IsNoInsur
         rw2("ISSIGN") = True
-        Return DM.Patient.SaveRowById(rw1, rw2, 0)
+        Dim NewId As Integer = PK.GetNewId
+        rw1("ID") = NewId
+        rw2("ID") = NewId
+        DS.GetInsertCommand("PATIENT1", rw1, NewId, DM.GetConnection).ExecuteNonQuery()
+        DS.GetInsertCommand("PATIENT2", rw2, NewId, DM.GetConnection).ExecuteNonQuery()
+        Return NewId
     End Function
 
     ''' <summary>
@@ -299,20 +327,17 @@ Public Class ElectronicBillingTests
         Assert.Equal(55501, CInt(Params(EP.CHECK_NUM)))
         Assert.Equal(IdInsurE, CInt(CType(Params(EP.ROW_INSUR), DataRow)("ID")))
         Assert.Equal(IdProvE, CInt(CType(Params(EP.ROW_PROV), DataRow)("ID")))
-        Dim Claims As epClaim
-        Using oAnswer As New MessageAnswerer
-            Claims = EP.GetClaimsData(sFile, Nothing)
-            Assert.Empty(oAnswer.Texts)
-        End Using
+        Dim nShown As Integer = MessageBoxes.Shown.Count
+        Dim Claims As epClaim = EP.GetClaimsData(sFile, Nothing)
+        Assert.Equal(nShown, MessageBoxes.Shown.Count)
         Assert.NotNull(Claims)
         Assert.Equal(1, Claims.Count)
         Assert.Equal(IdClaim2, Claims(0).IdClaim)
         Assert.Equal(80D, Claims(0).AmtPaid)
 
         Dim dBefore As Decimal = DM.GetClaimBalance(IdClaim2)
-        Using oAnswer As New MessageAnswerer
-            Assert.True(EP.SavePayAndAdj(Claims, Params))
-        End Using
+        Assert.True(EP.SavePayAndAdj(Claims, Params))
+        Assert.Contains("successfully", MessageBoxes.LastShown())
         Dim dvPay As DataView = DM.GetData("select AMOUNT, ISEPAID, CHECKNO from PAYNADJ where IDCLAIMS=" & IdClaim2.ToString & " and PNBTYPE=" & CN_PAYMENT_1.ToString)
         Assert.Equal(1, dvPay.Count)
         Assert.Equal(80D, CDec(dvPay(0)("AMOUNT")))

@@ -15,7 +15,7 @@ Public Class ExtAPIData
         StartFixture.Init()
         ProgramFolder = Path.GetDirectoryName(GetType(ZENTEVEL.ZENTEVELExtAPI).Assembly.Location)
         DataFolder = StartFixture.DataDir
-        File.WriteAllText(Path.Combine(ProgramFolder, "ZENTEVEL Office.ini"), "DATAPATH=TESTDATA" & vbCrLf)
+        File.WriteAllText(Path.Combine(ProgramFolder, "ZENTEVEL Office.ini"), "DATAPATH=" & Path.GetFileName(DataFolder) & vbCrLf)
 
         Using cn As New OleDb.OleDbConnection("provider=VFPOLEDB.1;data source=" & DataFolder & Path.DirectorySeparatorChar)
             cn.Open()

@@ -31,6 +31,20 @@ Friend Module MessageBoxes
         End SyncLock
     End Function
 
+    Private ReadOnly Answered As New HashSet(Of Form)
+
+    ''' <summary>
+    ''' On the box's own thread: records what it shows (FrShowError: its title and message) and
+    ''' closes it with the answer.
+    ''' </summary>
+    Private Sub Close(ByVal f As Form, ByVal nResult As DialogResult)
+        Dim oText As System.Reflection.FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        SyncLock Shown
+            Shown.Add(If(TypeOf f Is FrShowError, f.Text & ": " & CType(f, FrShowError).TxMessage.Text, If(oText Is Nothing, f.Text, CStr(oText.GetValue(f)))))
+        End SyncLock
+        f.DialogResult = nResult
+    End Sub
+
     Private Sub Answer(ByVal State As Object)
         Dim aForms As New List(Of Form)
         Try
@@ -41,19 +55,18 @@ Friend Module MessageBoxes
             Return
         End Try
         For Each f As Form In aForms
-            Dim sType As String = f.GetType.Name
-            If (sType = "MessageBoxForm" OrElse TypeOf f Is FrShowError OrElse TypeOf f Is FrShowMsg) AndAlso f.Visible AndAlso f.Modal AndAlso f.Tag Is Nothing Then
-                f.Tag = "answered"
-                Dim oText As System.Reflection.FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                SyncLock Shown
-                    Shown.Add(If(oText Is Nothing, f.Text, CStr(oText.GetValue(f))))
-                End SyncLock
-                Dim nResult As DialogResult = DialogResult.OK
-                SyncLock Answers
-                    If Answers.Count > 0 Then nResult = Answers.Dequeue()
-                End SyncLock
-                f.BeginInvoke(New MethodInvoker(Sub() f.DialogResult = nResult))
-            End If
+            Try
+                If (f.GetType.Name = "MessageBoxForm" OrElse TypeOf f Is FrShowError OrElse TypeOf f Is FrShowMsg) AndAlso f.Modal AndAlso Not Answered.Contains(f) Then
+                    Answered.Add(f)
+                    Dim nResult As DialogResult = DialogResult.OK
+                    SyncLock Answers
+                        If Answers.Count > 0 Then nResult = Answers.Dequeue()
+                    End SyncLock
+                    Dim fm As Form = f
+                    fm.BeginInvoke(New MethodInvoker(Sub() Close(fm, nResult)))
+                End If
+            Catch
+            End Try
         Next
     End Sub
 End Module

@@ -5,10 +5,8 @@ Imports System.Reflection
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Answers the modal windows a test opens (the program's dialogs and its message boxes): a
-''' WinForms timer ticks inside their modal loop, hands each new one to the test's action once,
-''' and keeps the text of every message box. A message box the action leaves alone gets OK, or No
-''' when it asks Yes/No.
+''' Answers the program's dialogs a test opens (message boxes are answered by MessageBoxes): a
+''' WinForms timer ticks inside their modal loop and hands each new one to the test's action once.
 ''' </summary>
 Friend Class ModalAnswer
     Implements IDisposable
@@ -16,7 +14,6 @@ Friend Class ModalAnswer
     Private WithEvents Tm As New System.Windows.Forms.Timer
     Private ReadOnly Act As Action(Of Form)
     Private ReadOnly Seen As New List(Of Form)
-    Public ReadOnly Messages As New List(Of String)
 
     Public Sub New(ByVal oAct As Action(Of Form))
         Act = oAct
@@ -24,34 +21,15 @@ Friend Class ModalAnswer
         Tm.Start()
     End Sub
 
-    Public Shared Function IsMessageBox(ByVal f As Form) As Boolean
-        Return f.GetType.Name = "MessageBoxForm"
-    End Function
-
-    Public Shared Function MessageText(ByVal f As Form) As String
-        Dim fi As System.Reflection.FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-        If fi Is Nothing Then Return f.Text
-        Return CStr(fi.GetValue(f))
-    End Function
-
     Private Sub Tm_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Tm.Tick
         Dim aForms As New List(Of Form)
         For Each f As Form In Application.OpenForms
             aForms.Add(f)
         Next
         For Each f As Form In aForms
-            If Not f.Modal OrElse Not f.Visible OrElse Seen.Contains(f) Then Continue For
+            If Not f.Modal OrElse Not f.Visible OrElse Seen.Contains(f) OrElse f.GetType.Name = "MessageBoxForm" Then Continue For
             Seen.Add(f)
-            If IsMessageBox(f) Then Messages.Add(MessageText(f))
-            If Act IsNot Nothing Then Act(f)
-            If IsMessageBox(f) AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
-                Dim fi As System.Reflection.FieldInfo = f.GetType.GetField("msgbox_buttons", BindingFlags.NonPublic Or BindingFlags.Instance)
-                If fi IsNot Nothing AndAlso CType(fi.GetValue(f), MessageBoxButtons) = MessageBoxButtons.YesNo Then
-                    f.DialogResult = DialogResult.No
-                Else
-                    f.DialogResult = DialogResult.OK
-                End If
-            End If
+            Act(f)
         Next
     End Sub
 
@@ -75,10 +53,10 @@ Public Class PatientsTests
     Private OnModal As Action(Of Form)
 
     Public Sub New()
+        Answer = New ModalAnswer(Sub(f) If OnModal IsNot Nothing Then OnModal(f))
         StartFixture.Init()
         If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
         Assert.True(SC.Login("demo", "demo"))
-        Answer = New ModalAnswer(Sub(f) If OnModal IsNot Nothing Then OnModal(f))
         If IdProvider = 0 Then
             ' The practice's set-up before patients: a provider, a referring doctor, an insurance.
             IdProvider = NewPhys("PATPROV", "House", True, False)
@@ -155,7 +133,7 @@ Public Class PatientsTests
         FillPatient(fr, sLastName, sFirstName)
         AddInsurance(fr, "ID-" & sLastName)
         fr.BtSave.PerformClick()
-        Assert.True(fr.IsDisposed, String.Join(" | ", Answer.Messages))
+        Assert.True(fr.IsDisposed, String.Join(" | ", MessageBoxes.Shown))
         Dim dv As DataView = DM.GetData("select ID from PATIENT1 where LASTNAME='" & sLastName & "'")
         Assert.Equal(1, dv.Count)
         Return CInt(dv(0)("ID"))
@@ -228,7 +206,7 @@ Public Class PatientsTests
         Assert.Equal("Springfield", fr.TxCity.Text)
         Assert.Equal("IL", fr.CmState.Text.Trim)
         fr.BtSave.PerformClick()
-        Assert.True(fr.IsDisposed, String.Join(" | ", Answer.Messages))
+        Assert.True(fr.IsDisposed, String.Join(" | ", MessageBoxes.Shown))
 
         Dim rw2 As DataRow = DM.Patient.GetRowById2(nId)
         Assert.Equal("62701", CStr(rw2("ZIPCODE")).Trim)
@@ -244,7 +222,7 @@ Public Class PatientsTests
         Dim fr As FrPatientEdit = OpenPatient(nId)
         fr.CmProvRef.Value = IdReferring
         fr.BtSave.PerformClick()
-        Assert.True(fr.IsDisposed, String.Join(" | ", Answer.Messages))
+        Assert.True(fr.IsDisposed, String.Join(" | ", MessageBoxes.Shown))
         Assert.Equal(IdReferring, CInt(DM.Patient.GetRowById2(nId)("IDPHYSREF")))
 
         Dim rw1 As DataRow = DM.Patient.GetRowById1(nId)
@@ -278,13 +256,11 @@ Public Class PatientsTests
             If CInt(dv(i)("ID")) = IdDelete Then fr.Grid1.SelectRow(i)
         Next
         Assert.Equal(IdDelete, CInt(fr.Grid1.Item(fr.Grid1.CurrentRowIndex, 0)))
-        OnModal = Sub(f)
-                      If ModalAnswer.IsMessageBox(f) AndAlso ModalAnswer.MessageText(f).StartsWith("Delete Patient") Then f.DialogResult = DialogResult.Yes
-                  End Sub
+        MessageBoxes.Queue(DialogResult.Yes)
         fr.BtDelete.PerformClick()
-        OnModal = Nothing
         fr.Close()
-        Assert.Contains(Answer.Messages, Function(s) s.StartsWith("Delete Patient") AndAlso s.Contains("Morrow"))
+        Assert.StartsWith("Delete Patient", MessageBoxes.LastShown())
+        Assert.Contains("Morrow", MessageBoxes.LastShown())
         Assert.Null(DM.Patient.GetRowById1(IdDelete))
         Assert.Null(DM.Patient.GetRowById2(IdDelete))
         Assert.Null(DM.GetInsRowByType(IdDelete, "Primary"))
@@ -298,7 +274,7 @@ Public Class PatientsTests
         FillPatient(fr, "", "Hal")
         fr.BtSave.PerformClick()
         Assert.False(fr.IsDisposed)
-        Assert.Contains("You left following fields empty: Last Name." & vbCr & " Please fill them in before saving patient data.", Answer.Messages)
+        Assert.Equal("You left following fields empty: Last Name." & vbCr & " Please fill them in before saving patient data.", MessageBoxes.LastShown())
         Assert.Equal(0, DM.GetData("select ID from PATIENT1 where FIRSTNAME='Hal'").Count)
         fr.WarnOnDataChanged = False
         fr.Close()

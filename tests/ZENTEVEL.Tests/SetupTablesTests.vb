@@ -80,7 +80,7 @@ Public Class SetupTablesTests
     Private Sub Press(ByVal fr As Form, ByVal sButton As String, ByVal Fill As Action(Of Form))
         Dim IsDone As Boolean = False
         OnModal = Sub(f)
-                      If ModalAnswer.IsMessageBox(f) OrElse IsDone Then Return
+                      If IsDone Then Return
                       IsDone = True
                       FillAndLeave(f, Fill)
                   End Sub
@@ -90,7 +90,7 @@ Public Class SetupTablesTests
             IsDone = True
             FillAndLeave(frEdit, Fill)
         End If
-        Assert.True(IsDone, sButton & " opened no window. " & String.Join(" | ", Answer.Messages))
+        Assert.True(IsDone, sButton & " opened no window. " & String.Join(" | ", MessageBoxes.Shown))
     End Sub
 
     Private Sub FillAndLeave(ByVal f As Form, ByVal Fill As Action(Of Form))
@@ -106,21 +106,18 @@ Public Class SetupTablesTests
 
     Private Sub Add(ByVal fr As Form, ByVal Fill As Action(Of Form), Optional ByVal sButton As String = "BtAdd")
         Press(fr, sButton, Fill)
-        Assert.False(IsRefused, "refused: " & String.Join(" | ", Answer.Messages))
+        Assert.False(IsRefused, "refused: " & String.Join(" | ", MessageBoxes.Shown))
     End Sub
 
     ''' <summary>
     ''' A record the edit form refuses, with the message it shows ("" when it shows none).
     ''' </summary>
     Private Sub Refused(ByVal fr As Form, ByVal Fill As Action(Of Form), ByVal sMessage As String, Optional ByVal sButton As String = "BtAdd")
-        Answer.Messages.Clear()
+        Dim nShown As Integer = MessageBoxes.Shown.Count
         Press(fr, sButton, Fill)
         Assert.True(IsRefused, "saved")
-        If sMessage = "" Then
-            Assert.Empty(Answer.Messages)
-        Else
-            Assert.Contains(sMessage, Answer.Messages)
-        End If
+        Assert.Equal(If(sMessage = "", nShown, nShown + 1), MessageBoxes.Shown.Count)
+        If sMessage <> "" Then Assert.Equal(sMessage, MessageBoxes.LastShown())
     End Sub
 
     Private Sub Edit(ByVal fr As Form, ByVal sCode As String, ByVal Fill As Action(Of Form), Optional ByVal sButton As String = "BtEdit")
@@ -133,11 +130,9 @@ Public Class SetupTablesTests
     ''' </summary>
     Private Sub Delete(ByVal fr As Form, ByVal sCode As String, Optional ByVal sButton As String = "BtDelete")
         SelectRow(fr, sCode)
-        Answer.Messages.Clear()
-        OnModal = Sub(f) If ModalAnswer.IsMessageBox(f) AndAlso ModalAnswer.MessageText(f).Contains("?") Then f.DialogResult = DialogResult.Yes
+        MessageBoxes.Queue(DialogResult.Yes)
         Ctl(Of Button)(fr, sButton).PerformClick()
-        OnModal = Nothing
-        Assert.Contains(Answer.Messages, Function(s) s.Contains("?"))
+        Assert.Contains("?", MessageBoxes.LastShown())
         Application.DoEvents()
     End Sub
 

@@ -12,9 +12,9 @@ Friend Module StartFixture
         MessageBoxes.Start()
         If IsReady Then Return
         ExePath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
-        ' Beside the program, under an upper-case name: the API (ExtAPITests) reaches the same
+        ' Beside the program, under an upper-case name of this test run: the API (ExtAPITests) reaches the same
         ' folder through the ini file, whose DATAPATH the program upper-cases.
-        DataDir = Path.Combine(ExePath, "TESTDATA")
+        DataDir = Path.Combine(ExePath, "TESTDATA" & Process.GetCurrentProcess.Id.ToString)
         If Directory.Exists(DataDir) Then Directory.Delete(DataDir, True)
         Directory.CreateDirectory(DataDir)
         LicFileName = "ZENTEVEL Office.key"

@@ -1,0 +1,202 @@
+''' <summary>
+''' Issue 13: Document Creator through Word (its stand-in, stubs/Word), Import (FrConverter,
+''' ZENTEVELConvert, ConvertCSV, ConvertXML), and the System windows Network, Partners and the
+''' data-in-use list. Document Creator and Import sit behind licence switches that demo mode leaves
+''' off: their own windows and classes are called directly, as the menu would once licensed.
+''' </summary>
+<Collection("ZENTEVEL program")>
+Public Class DocumentsImportTests
+    Implements IDisposable
+
+    Private Answer As ModalAnswer
+    Private OnModal As Action(Of Form)
+    Private ReadOnly Folder As String
+
+    Public Sub New()
+        StartFixture.Init()
+        If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
+        Assert.True(SC.Login("demo", "demo"))
+        US.SetUser(IdUser)
+        Answer = New ModalAnswer(Sub(f) If OnModal IsNot Nothing Then OnModal(f))
+        Folder = Path.Combine(StartFixture.DataDir, "DOCS") & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(Folder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Answer.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' A patient saved to PATIENT1 and PATIENT2 by the program's own insert (ConvertCSV).
+    ''' </summary>
+    Private Function SavePatient(ByVal sLastName As String, ByVal sFirstName As String, ByVal sPAN As String, ByVal nIdProvider As Integer) As Integer
+        Dim oPat As New arPatients.drPatient(PK.GetNewId, sLastName, sFirstName, sPAN)
+        oPat.DOB = New Date(1975, 1, 2)
+        oPat.IdProvider = nIdProvider
+        Assert.True(New ConvertCSV(New ZENTEVELConvert()).SavePatient(oPat))
+        Return oPat.Id
+    End Function
+
+    ''' <summary>
+    ''' A drop-down form field at nPos offering the patient fields, showing sName (as made in Word).
+    ''' </summary>
+    Private Sub AddPatientField(ByVal oWord As Object, ByVal nPos As Integer, ByVal sName As String)
+        Dim aNames As ArrayList = WM.FieldNames.GetAsArrayPatient
+        Dim oField As Object = oWord.ActiveDocument.FormFields.Add(oWord.ActiveDocument.Range(nPos, nPos), 83)
+        For Each s As String In aNames
+            oField.DropDown.ListEntries.Add(s)
+        Next
+        oField.DropDown.Value = aNames.IndexOf(sName) + 1
+    End Sub
+
+    ' Job 23: a template with two patient fields; a letter for a saved patient holds the patient's
+    ' values in its saved document, and the patient's documents record it.
+    <Fact>
+    Public Sub DocumentCreatorWritesALetterForASavedPatient()
+        US.LsPathFileWordTemplates = Folder
+        US.LsPathFileWordDocs = Folder
+        Dim nIdPatient As Integer = SavePatient("Carver", "Clara", "DOCCARV", 0)
+
+        ' Add in Document Creator makes the program's template, a field of each group.
+        OnModal = Sub(f)
+                      Dim fg As FrGetTemplateFileName = TryCast(f, FrGetTemplateFileName)
+                      If fg Is Nothing Then Return
+                      fg.TxPath.Text = Folder
+                      fg.TxFile.Text = "ALLGROUPS.DOC"
+                      fg.BtOk.PerformClick()
+                  End Sub
+        Dim frDocs As New FrDocuments
+        frDocs.AddItem()
+        frDocs.Dispose()
+        Assert.True(WM.CreateWordObject())
+        Assert.True(WM.LoadTemplate(Folder & "ALLGROUPS.DOC"))
+        WM.AnaliseTemplate()
+        WM.CloseTemplate()
+        WM.DisposeWordObject()
+        Assert.True(WM.IsNeedPatient AndAlso WM.IsNeedClaim)
+
+        ' The letter's template, edited in Word: "Dear <First Name> <Last Name>,".
+        Dim oWord As Object = CreateObject("Word.Application")
+        oWord.Documents.Add()
+        oWord.Selection.TypeText("Dear  ," & vbCr & "Your next visit is due." & vbCr)
+        AddPatientField(oWord, 6, WM.FieldNames.PatientLastName)
+        AddPatientField(oWord, 5, WM.FieldNames.PatientFirstName)
+        oWord.ActiveDocument.SaveAs(Folder & "TWOFIELDS.DOC")
+        oWord.Quit()
+
+        ' Document Creator: the template, the patient, the new document's file and type.
+        Dim sLetter As String = Folder & "CARVER.DOC"
+        OnModal = Sub(f)
+                      If TypeOf f Is FrDocuments Then
+                          Dim fd As FrDocuments = CType(f, FrDocuments)
+                          For i As Integer = 0 To CType(fd.GrTemplates.DataSource, DataView).Count - 1
+                              If CStr(fd.GrTemplates(i, 0)) = "TWOFIELDS" Then fd.GrTemplates.CurrentRowIndex = i
+                          Next
+                          fd.BtNext.PerformClick()
+                      ElseIf TypeOf f Is FrDocsSelectPat Then
+                          Dim fs As FrDocsSelectPat = CType(f, FrDocsSelectPat)
+                          For Each rv As DataRowView In CType(fs.Grid1.DataSource, DataView)
+                              If CInt(rv("ID")) = nIdPatient Then rv("_SELECT") = True
+                          Next
+                          fs.BtNext.PerformClick()
+                      ElseIf TypeOf f Is FrGetNewFileName Then
+                          Dim fn As FrGetNewFileName = CType(f, FrGetNewFileName)
+                          fn.TxFile.Text = sLetter
+                          fn.TxType.Text = "Recall letter"
+                          fn.BtSave.PerformClick()
+                      End If
+                  End Sub
+        WM.RunDocumentCreator()
+        OnModal = Nothing
+
+        Assert.True(File.Exists(sLetter), String.Join(" | ", Answer.Messages))
+        Dim sSaved As String = File.ReadAllText(sLetter)
+        Assert.Contains("P=Dear Clara  Carver ,", sSaved)
+        Assert.DoesNotContain("Field=", sSaved)
+        Dim dvDocs As DataView = DM.GetData("select * from PATDOCS where IDPAT=" & nIdPatient.ToString)
+        Assert.Equal(1, dvDocs.Count)
+        Assert.Equal("Recall letter", CStr(dvDocs(0)("NAME")).Trim)
+        Assert.True(File.Exists(CStr(dvDocs(0)("SAVEDPATH")).Trim))
+    End Sub
+
+    ''' <summary>
+    ''' Import with the CSV or XML format chosen, the patients file given, the first provider.
+    ''' </summary>
+    Private Sub RunImport(ByVal IsCSV As Boolean, ByVal sFile As String)
+        Dim fr As New FrConverter
+        fr.Show()
+        If IsCSV Then fr.RbCSV.PerformClick() Else fr.RbXML.PerformClick()
+        fr.ChIsImportPatients.Checked = True
+        fr.TxFilePatients.Text = sFile
+        fr.BtImport.PerformClick()
+        fr.Close()
+    End Sub
+
+    ' Job 24: a CSV file of two patients in the converter's format (its first line names the
+    ' columns ConvertCSV reads) is imported and the patients are found in PATIENT1 and PATIENT2.
+    <Fact>
+    Public Sub ImportReadsTwoPatientsFromACsvFile()
+        Dim sFile As String = Folder & "PATIENTS.CSV"
+        File.WriteAllLines(sFile, New String() {
+            "PATIENT LAST NAME,PATIENT FIRST NAME,PATIENT MI,ADDRESS 1,ADDRESS 2,CITY,STATE,ZIP,DOB,SSN,HOME PHONE,PAN",
+            "Dalton,Dana,J,1 Oak Road,,Springfield,IL,62701,04/05/1970,111223333,2175550101,IMP001",
+            "Ellison,Eric,,2 Pine Road,Apt 3,Peoria,IL,61602,11/12/1985,444556666,3095550102,IMP002"})
+        RunImport(True, sFile)
+
+        For Each sPan As String In New String() {"IMP001", "IMP002"}
+            Dim dv As DataView = DM.GetData("select * from PATIENT1 join PATIENT2 on PATIENT1.ID=PATIENT2.ID where PATIENT1.PAN='" & sPan & "'")
+            Assert.Equal(1, dv.Count)
+        Next
+        Dim rw1 As DataRow = DM.Patient.GetRowById1(DM.Patient.GetIdByPAN("IMP002"))
+        Dim rw2 As DataRow = DM.Patient.GetRowById2(CInt(rw1("ID")))
+        Assert.Equal("Ellison", CStr(rw1("LASTNAME")).Trim)
+        Assert.Equal("Eric", CStr(rw1("FIRSTNAME")).Trim)
+        Assert.Equal("Peoria", CStr(rw2("CITY")).Trim)
+        Assert.Equal(New Date(1985, 11, 12), CDate(rw2("DOB")))
+        Assert.Equal("(309) 555-0102", CStr(rw2("HOMEPHONE")).Trim)
+        Assert.NotNull(DM.GetInsRowByType(CInt(rw1("ID")), "Primary"))
+    End Sub
+
+    ' Job 24: a file in another format is refused with the converter's message and adds no patient.
+    <Fact>
+    Public Sub ImportRefusesAFileInAnotherFormat()
+        Dim nBefore As Integer = DM.GetData("select ID from PATIENT1").Count
+        Dim sFile As String = Folder & "NOTES.CSV"
+        File.WriteAllLines(sFile, New String() {"Name;Phone", "Smith;555", "Jones;556"})
+        RunImport(True, sFile)
+        Assert.Contains("is not a patients file of the import format", MessageBoxes.LastShown())
+
+        File.WriteAllText(Folder & "NOTXML.XML", "PATIENT LAST NAME,PAN" & vbCrLf & "Frost,IMP009")
+        RunImport(False, Folder & "NOTXML.XML")
+        Assert.Contains("is not an XML file of the import format", MessageBoxes.LastShown())
+        Assert.Equal(nBefore, DM.GetData("select ID from PATIENT1").Count)
+    End Sub
+
+    ' Job 7: Partners keeps its options; Network opens on the data folder; a provider's data in use
+    ' lists its patient.
+    <Fact>
+    Public Sub PartnersNetworkAndDataInUse()
+        Dim frP As New FrPartners
+        frP.Show()
+        frP.TxPartFile.Text = Folder & "EXPPARTNER.TXT"
+        frP.BtSave.PerformClick()
+        Assert.Equal(Folder & "EXPPARTNER.TXT", New SysInfo().PartFile)
+
+        Dim frN As New FrNetwork
+        frN.Show()
+        Assert.Equal(DbfDataPath, frN.TxDataPath.Text)
+        frN.BtCancel.PerformClick()
+
+        Dim rw As DataRow = DM.Phys.GetNewRow()
+        rw("CODE") = "DOCPROV" : rw("LASTNAME") = "Irving" : rw("FIRSTNAME") = "Ida" : rw("PROVIDER") = True
+        Dim nIdProv As Integer = DM.Phys.SaveRowById(rw, 0)
+        SavePatient("Hale", "Hugo", "DOCHALE", nIdProv)
+        Dim frU As New FrShowDataInUse("PHYSPROV", nIdProv, "Irving")
+        frU.Show()
+        Dim dvUse As DataView = CType(frU.Grid1.DataSource, DataView)
+        Assert.Equal(1, dvUse.Count)
+        Assert.Equal("Hale", CStr(dvUse(0)("LASTNAME")).Trim)
+        frU.Close()
+    End Sub
+
+End Class
