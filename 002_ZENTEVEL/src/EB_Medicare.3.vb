@@ -245,7 +245,7 @@ Partial Public Class EB_Medicare
                         ' result, so the query is skipped.
                         If Insured1 = False Then
                             dv = Main.DM.GetData("select distinct INSUR.PB33 from PATIENT2 " + _
-                                                 "left join INSURDETAILS PINS on CLAIMS.IDPATIENT=PINS.IDPATIENT and PINS.INSTYPE='Primary' and PINS.ISACTIVE " + _
+                                                 "left join INSURDETAILS PINS on PATIENT2.ID=PINS.IDPATIENT and PINS.INSTYPE='Primary' and PINS.ISACTIVE " + _
                                                  "join INSUR on PINS.IDINSUR=INSUR.ID " + _
                                                  "where PATIENT2.ID in (" & sProvIds & ")")
 
@@ -269,7 +269,7 @@ Partial Public Class EB_Medicare
 
                         If Insured2 = False Then
                             dv = Main.DM.GetData("select distinct INSUR.PB33 from PATIENT2 " + _
-                                                 "left join INSURDETAILS SINS on CLAIMS.IDPATIENT=SINS.IDPATIENT and SINS.INSTYPE='Secondary' and SINS.ISACTIVE " + _
+                                                 "left join INSURDETAILS SINS on PATIENT2.ID=SINS.IDPATIENT and SINS.INSTYPE='Secondary' and SINS.ISACTIVE " + _
                                                  "join INSUR on SINS.IDINSUR=INSUR.ID " + _
                                                  "where PATIENT2.ID in (" & sProvIds & ")")
 
@@ -296,7 +296,7 @@ Partial Public Class EB_Medicare
                 If Insured1 = False Then
                     If sProvIds.Length > 0 Then
                         dv = Main.DM.GetData("select distinct INSUR.PB33 from PATIENT2 " + _
-                                             "left join INSURDETAILS PINS on CLAIMS.IDPATIENT=PINS.IDPATIENT and PINS.INSTYPE='Primary' and PINS.ISACTIVE " + _
+                                             "left join INSURDETAILS PINS on PATIENT2.ID=PINS.IDPATIENT and PINS.INSTYPE='Primary' and PINS.ISACTIVE " + _
                                              "join INSUR on PINS.IDINSUR=INSUR.ID " + _
                                              "where PATIENT2.ID in (" & sProvIds & ")")
 
@@ -319,7 +319,7 @@ Partial Public Class EB_Medicare
                 If Insured2 = False Then
                     If sProvIds.Length > 0 Then
                         dv = Main.DM.GetData("select distinct INSUR.PB33 from PATIENT2 " + _
-                                             "left join INSURDETAILS SINS on CLAIMS.IDPATIENT=SINS.IDPATIENT and SINS.INSTYPE='Secondary' and SINS.ISACTIVE " + _
+                                             "left join INSURDETAILS SINS on PATIENT2.ID=SINS.IDPATIENT and SINS.INSTYPE='Secondary' and SINS.ISACTIVE " + _
                                              "join INSUR on SINS.IDINSUR=INSUR.ID " + _
                                              "where PATIENT2.ID in (" & sProvIds & ")")
 

@@ -511,9 +511,9 @@ Partial Public Class EB_Medicare
             Dim sQual As String = "ZZ"
             If ISA01 Then sQual = "01"
             ' The ISA has fixed widths: IDs padded to 15, the control number 9 digits.
-            Return New String() {"ISA", "00", Space(10), "00", Space(10), "ZZ", Left(cSenderID.PadRight(15), 15), sQual, _
-                Left(cReceiverID.PadRight(15), 15), dDate.ToString("yyMMdd"), dDate.ToString("HHmm"), "U", "00401", _
-                Right(FileTimeNum.PadLeft(9, "0"c), 9), "1", sUsage, ":"}
+            Return New String() {"ISA", "00", Space(10), "00", Space(10), "ZZ", cSenderID.PadRight(15).Substring(0, 15), sQual, _
+                cReceiverID.PadRight(15).Substring(0, 15), dDate.ToString("yyMMdd"), dDate.ToString("HHmm"), "U", "00401", _
+                FileTimeNum.PadLeft(9, "0"c).Substring(FileTimeNum.PadLeft(9, "0"c).Length - 9), "1", sUsage, ":"}
         End Function
     End Class
 
@@ -527,7 +527,7 @@ Partial Public Class EB_Medicare
         End Sub
 
         Protected Overrides Function Elements() As String()
-            Return New String() {"IEA", nGroupsNumber.ToString, Right(FileTimeNum.PadLeft(9, "0"c), 9)}
+            Return New String() {"IEA", nGroupsNumber.ToString, FileTimeNum.PadLeft(9, "0"c).Substring(FileTimeNum.PadLeft(9, "0"c).Length - 9)}
         End Function
     End Class
 

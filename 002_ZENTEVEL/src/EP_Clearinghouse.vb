@@ -496,7 +496,7 @@ Public Class EP_Clearinghouse
     If Not dvTranact.Table.Columns.Contains("_PROCCODE") Then dvTranact.Table.Columns.Add("_PROCCODE")
     For i = 0 To dvTranact.Table.Rows.Count - 1
       rwT = dvTranact.Table.Rows(i)
-      rwT("_PROCCODE") = DM.ProcCode.GetCodeById(CInt(rwT("IDPROCCODE")))
+      rwT("_PROCCODE") = DM.ProcCode.GetCodeById(CInt(rwT("IDPROCCODE"))).Trim
     Next
 
   End Sub

@@ -11,7 +11,7 @@ Partial Public Class FrPatientEdit
 
     Private Sub TxRecall_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxRecall.Validated
         RecallDate = New Date
-        If TxRecall.Value <= Today And TxRecall.Value <> New Date Then
+        If TxRecall.Value <= Today And TxRecall.Value > EMPTYDATE Then
             Me.ToolTip.Show(Space(29) & "Warning!! " & vbCrLf & vbCrLf & _
                                         "Recall date must be greater than today's date. " & vbCrLf & vbCrLf & _
                                         Space(24) & "Please try again", Me, 220, 400, 5000)

@@ -27,6 +27,9 @@ Public Class FrReindex
         BtStart.Visible = Not IsAutoRun
         ' The data files must not be in use while the tables are rebuilt.
         DM.CloseConnection()
+        ' A new structure check for each run: the upgrade flags that the last run's new tables and
+        ' columns raised (BILLTYPES' defaults, CLAIMS' new columns...) are not carried into this one.
+        DS = New DataStructure
         dvTables = DS.GetDataViewTablesList()
         Grid1.TableStyles(0).MappingName = dvTables.Table.TableName
         Grid1.AddTextColumn("TABLENAME", "Table", 120, 150)
@@ -39,6 +42,10 @@ Public Class FrReindex
         Main.WaitDelete()
         Me.Cursor = Cursors.Default
         Me.Activate()
+        ' Read again when shown: Restore Archive sets IsReindex after making the form.
+        IsAutoRun = IsReindex
+        ChShutDown.Visible = Not IsAutoRun
+        BtStart.Visible = Not IsAutoRun
         If IsAutoRun Then
             Me.Refresh()
             RunReindex()

@@ -39,7 +39,8 @@ Public Class Security
         If dv Is Nothing Then Return False
 
         Dim rw As DataRow
-        For Each rw In dv.Table.Rows
+        ' Rows of a copy: the screens empty the shared users table when they close (FrUsers).
+        For Each rw In dv.Table.Copy.Rows
             If CStr(rw("LOGINID")).Trim.ToUpper = sUserId.Trim.ToUpper AndAlso _
                CStr(rw("LOGINPASS")).Trim.ToUpper = sPassword.Trim.ToUpper AndAlso _
                CBool(rw("ENLOGIN")) Then
@@ -76,7 +77,7 @@ Public Class Security
         Dim nId As Integer = CInt(rwUser("ID"))
         Dim dv As DataView = DM.Users.GetDataView()
         Dim rw As DataRow
-        For Each rw In dv.Table.Rows
+        For Each rw In dv.Table.Copy.Rows
             If CInt(rw("ID")) = nId Then
                 rwUser = rw
                 Exit For

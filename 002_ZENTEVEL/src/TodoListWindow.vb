@@ -662,6 +662,9 @@ Partial Public Class TodoListWindow
     End Sub
 
     Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
+        ' Closing the program (CloseZENTEVELOffice sets the flag for its closing events) closes the
+        ' window with the main window; a cancel here would cancel the main window's close.
+        If IsCloseZENTEVELOfficeBegin Then Return
         e.Cancel = True
         MyParent.Hide()
     End Sub

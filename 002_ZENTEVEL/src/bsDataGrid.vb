@@ -135,6 +135,43 @@ Imports System.ComponentModel
 			Styles.Clear()
 		End Sub
 	End Class
+
+	''' <summary>
+	''' True when mono's DataGrid holds no row at all: an empty list and no new-row line (a read-only
+	''' grid, or a list that takes no new rows). Mono then still reads row 0 when the grid takes or
+	''' loses the focus (starting and ending the edit of the current cell) and when the current cell is
+	''' set (IndexOutOfRangeException in GetCellBounds / ScrollToRow); such a grid has no cell for it.
+	''' </summary>
+	Private Function IsWithoutRows() As Boolean
+		If Me.ListManager Is Nothing OrElse Me.ListManager.Count > 0 Then Return False
+		Dim oList As IBindingList = TryCast(Me.ListManager.List, IBindingList)
+		Return Me.ReadOnly OrElse oList Is Nothing OrElse Not oList.AllowNew
+	End Function
+
+	Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
+		If IsWithoutRows() Then Return
+		MyBase.OnEnter(e)
+	End Sub
+
+	''' <summary>
+	''' Also with no list at all (the forms set DataSource to Nothing before disposing the grid): mono
+	''' would end the edit on the list it does not have (NullReferenceException).
+	''' </summary>
+	Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
+		If Me.ListManager Is Nothing OrElse IsWithoutRows() Then Return
+		MyBase.OnLeave(e)
+	End Sub
+
+	Public Shadows Property CurrentCell() As DataGridCell
+		Get
+			Return MyBase.CurrentCell
+		End Get
+		Set(ByVal Value As DataGridCell)
+			If IsWithoutRows() Then Return
+			MyBase.CurrentCell = Value
+		End Set
+	End Property
+
 	Public Sub New()
 		MyBase.New()
 		' Every method works on TableStyles(0), so this single style must stay the first.

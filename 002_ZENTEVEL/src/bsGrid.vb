@@ -418,6 +418,18 @@ Public Class bsGrid
         Sort(Columns(nColumn), System.ComponentModel.ListSortDirection.Ascending)
     End Sub
 
+    ''' <summary>
+    ''' mono's grid looks up the sorted column's property by its exact name (Windows by any case):
+    ''' the column takes the name as the bound list spells it.
+    ''' </summary>
+    Public Overrides Sub Sort(ByVal dataGridViewColumn As DataGridViewColumn, ByVal direction As System.ComponentModel.ListSortDirection)
+        If DataSource IsNot Nothing AndAlso dataGridViewColumn.DataPropertyName <> "" Then
+            Dim pd As System.ComponentModel.PropertyDescriptor = BindingContext(DataSource, DataMember).GetItemProperties().Find(dataGridViewColumn.DataPropertyName, True)
+            If pd IsNot Nothing Then dataGridViewColumn.DataPropertyName = pd.Name
+        End If
+        MyBase.Sort(dataGridViewColumn, direction)
+    End Sub
+
     Public Function IsSomeSelected() As Boolean
         If SelectedRows.Count > 0 Then
             Return True

@@ -42,7 +42,7 @@ Public Class epServiceLines
         Private _AmtPaid As Decimal
         ''' <summary>
         ''' Left unset, this reads as Date's default of 0001-01-01. The claim's DOS starts at
-        ''' 1900-01-01, so the two unset values differ.
+        ''' 12/30/1899, so the two unset values differ.
         ''' </summary>
         Private _DOS As Date
         Private _AdjLine As New epAdjustment
@@ -134,9 +134,9 @@ Public Class epClaim
         Private _AmtAdjustment As Decimal
         Private _AmtPR As Decimal
         ''' <summary>
-        ''' An unset claim date reads as 1900-01-01 rather than Date's default.
+        ''' An unset claim date reads as 12/30/1899 (the program's empty date) rather than Date's default.
         ''' </summary>
-        Private _DOS As Date = New Date(1900, 1, 1)
+        Private _DOS As Date = #12/30/1899#
         ''' <summary>
         ''' Each claim gets a new, empty service line list.
         ''' </summary>

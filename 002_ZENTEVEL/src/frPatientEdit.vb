@@ -48,7 +48,7 @@ Partial Public Class FrPatientEdit
     ''' qualified here, as this declaration does. An unqualified ToolTip in this class means this
     ''' field.
     ''' </summary>
-    Private ToolTip As System.Windows.Forms.ToolTip
+    Private ToolTip As New System.Windows.Forms.ToolTip
     ''' <summary>
     ''' DateTime is a value type, so these four fields start at DateTime.MinValue, not Nothing. In
     ''' VB, assigning Nothing to a DateTime or comparing one with Nothing uses that same value, so

@@ -63,6 +63,7 @@ Namespace OleDb
             Db = New SqliteConnection("Data Source=:memory:")
             Db.Open()
             Exec("PRAGMA case_sensitive_like = 1")
+            Exec("PRAGMA automatic_index = 0") ' SQLite 3.40: an automatic index loses the RTRIM (blank-padded) matches of a LEFT JOIN ... ON col='x'
         End Sub
 
         Private Sub Exec(ByVal sql As String)

@@ -38,10 +38,19 @@ Public Class DataTests
     ''' <summary>
     ''' System > Reindex data, as Menu [79] and the REINDEX argument run it.
     ''' </summary>
+    Private ReindexErrors As String = ""
+
     Private Function Reindex() As Boolean
         IsReindex = True
         Dim fr As New FrReindex
         Dim IsOk As Boolean = fr.RunReindex()
+        ReindexErrors = ""
+        Dim dv As DataView = TryCast(fr.Grid1.DataSource, DataView)
+        If dv IsNot Nothing Then
+            For Each rw As DataRowView In dv
+                If CStr(rw("STATUS")) <> "OK" Then ReindexErrors &= CStr(rw("TABLENAME")) & ": " & CStr(rw("STATUS")) & "; "
+            Next
+        End If
         fr.Dispose()
         IsReindex = False
         Return IsOk
@@ -101,8 +110,8 @@ Public Class DataTests
         Dim sCoPay As String = Fields(ReadDbf("COPAY"))
         Dim nUsers As Integer = DM.GetData("select * from USERS").Count
 
-        Assert.True(Reindex())
-        Assert.True(Reindex())
+        Assert.True(Reindex(), ReindexErrors)
+        Assert.True(Reindex(), ReindexErrors)
 
         Assert.Equal(1, CountPatients("REINDEXED"))
         Assert.Equal(nId, CInt(DM.Patient.GetRowById1(nId)("ID")))
@@ -154,6 +163,7 @@ Public Class DataTests
         ' The program would now start again (Menu [56]); the tests go on.
         Assert.True(IsNeedReRun)
         IsNeedReRun = False
+        IsReindex = False
 
         Assert.Equal(1, CountPatients("ARCHIVED"))
         Assert.Equal(nId, CInt(DM.Patient.GetRowById1(nId)("ID")))
@@ -170,7 +180,7 @@ Public Class DataTests
         Dim b As Byte() = ReadDbf("PATIENT1")
         Assert.Equal(1, RecordState(b, "PACKEDAWAY"))
 
-        Assert.True(Reindex())
+        Assert.True(Reindex(), ReindexErrors)
         b = ReadDbf("PATIENT1")
         Assert.Equal(-1, RecordState(b, "PACKEDAWAY"))
         Assert.Equal(RecordsInFile(b), BitConverter.ToInt32(b, 4))

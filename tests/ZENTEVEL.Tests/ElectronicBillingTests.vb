@@ -16,6 +16,7 @@ Friend Module EBFixture
     Friend Sub Init()
         StartFixture.Init()
         If IsReady Then Return
+        If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
         SC.Login("demo", "demo")
         Dim rwState As DataRow = DM.GetDataRow("select ID from STATES")
         Dim IdState As Integer
@@ -329,7 +330,7 @@ Public Class ElectronicBillingTests
         Assert.Equal(IdProvE, CInt(CType(Params(EP.ROW_PROV), DataRow)("ID")))
         Dim nShown As Integer = MessageBoxes.Shown.Count
         Dim Claims As epClaim = EP.GetClaimsData(sFile, Nothing)
-        Assert.Equal(nShown, MessageBoxes.Shown.Count)
+        Assert.Equal("", If(MessageBoxes.Shown.Count > nShown, MessageBoxes.LastShown(), ""))
         Assert.NotNull(Claims)
         Assert.Equal(1, Claims.Count)
         Assert.Equal(IdClaim2, Claims(0).IdClaim)

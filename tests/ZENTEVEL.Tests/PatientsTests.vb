@@ -56,6 +56,9 @@ Public Class PatientsTests
         Answer = New ModalAnswer(Sub(f) If OnModal IsNot Nothing Then OnModal(f))
         StartFixture.Init()
         If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
+        ' As the main window sets them when it opens (FrMain.FormNew).
+        IsDesign = False
+        IsNotDesign = True
         Assert.True(SC.Login("demo", "demo"))
         If IdProvider = 0 Then
             ' The practice's set-up before patients: a provider, a referring doctor, an insurance.
@@ -123,9 +126,16 @@ Public Class PatientsTests
                       fi.TxCoPayDol.Value = 15D
                       fi.BtOK.PerformClick()
                   End Sub
+        ' The insurance page is opened first, as the user does.
+        Dim c As Control = fr.btAddIns
+        While Not TypeOf c Is TabPage
+            c = c.Parent
+        End While
+        fr.TabControl1.SelectedTab = CType(c, TabPage)
         If Not fr.RbInsuranceYes.Checked Then fr.RbInsuranceYes.PerformClick()
         fr.btAddIns.PerformClick()
         OnModal = Nothing
+        Assert.True(fr.GrInsurance.RowCount = 1, "DBG en=" & fr.btAddIns.Enabled & " vis=" & fr.btAddIns.Visible & " can=" & fr.btAddIns.CanSelect & " rows=" & fr.GrInsurance.RowCount & " yes=" & fr.RbInsuranceYes.Checked & " | " & String.Join(" | ", MessageBoxes.Shown))
     End Sub
 
     Private Function AddPatient(ByVal sLastName As String, ByVal sFirstName As String) As Integer
@@ -161,7 +171,7 @@ Public Class PatientsTests
         Assert.NotEqual(Id1, Id2)
         For Each nId As Integer In New Integer() {Id1, Id2}
             Dim rwIns As DataRow = DM.GetInsRowByType(nId, "Primary")
-            Assert.NotNull(rwIns)
+            Assert.True(rwIns IsNot Nothing, String.Join(" | ", MessageBoxes.Shown))
             Assert.Equal(IdInsurance, CInt(rwIns("IDINSUR")))
             Assert.True(CBool(rwIns("ISACTIVE")))
             Assert.Equal(15D, CDec(rwIns("COPAYDOL")))
@@ -257,7 +267,7 @@ Public Class PatientsTests
         Next
         Assert.Equal(IdDelete, CInt(fr.Grid1.Item(fr.Grid1.CurrentRowIndex, 0)))
         MessageBoxes.Queue(DialogResult.Yes)
-        fr.BtDelete.PerformClick()
+        fr.DeleteItem()
         fr.Close()
         Assert.StartsWith("Delete Patient", MessageBoxes.LastShown())
         Assert.Contains("Morrow", MessageBoxes.LastShown())

@@ -1,0 +1,151 @@
+Imports System.IO
+
+''' <summary>
+''' Issue 5 (jobs 4, 7, 8) and issue 4: every entry of the main window's menus opens its screen,
+''' and a browse grid with no rows takes the focus and closes under mono.
+''' </summary>
+<Collection("ZENTEVEL program")>
+Public Class MainWindowTests
+    Implements IDisposable
+
+    Private ReadOnly Faults As New List(Of String)
+    Private ReadOnly Modals As New List(Of Form)
+    Private Answer As ModalAnswer
+
+    Public Sub New()
+        StartFixture.Init()
+        If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
+        Assert.True(SC.Login("demo", "demo"))
+        ' As the README's start: outside programs (IExplore.exe) are started from the program's folder.
+        Environment.CurrentDirectory = ExePath
+        ' Faults in event handlers (Shown, timers) reach the message loop, not the test's call.
+        AddHandler Application.ThreadException, AddressOf OnFault
+        ' A modal screen is seen, then closed.
+        Answer = New ModalAnswer(Sub(f)
+                                     If TypeOf f Is FrShowError OrElse TypeOf f Is FrShowMsg Then Return
+                                     Modals.Add(f)
+                                     f.DialogResult = DialogResult.Cancel
+                                 End Sub)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Answer.Dispose()
+        RemoveHandler Application.ThreadException, AddressOf OnFault
+    End Sub
+
+    Private Sub OnFault(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
+        Faults.Add(e.Exception.ToString)
+    End Sub
+
+    Private Shared Sub Pump()
+        For i As Integer = 1 To 10
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Next
+    End Sub
+
+    Private Shared Sub CollectItems(ByVal aItems As ToolStripItemCollection, ByVal aFound As List(Of ToolStripMenuItem))
+        For Each oItem As ToolStripItem In aItems
+            Dim mi As ToolStripMenuItem = TryCast(oItem, ToolStripMenuItem)
+            If mi Is Nothing Then Continue For
+            If mi.DropDownItems.Count > 0 Then
+                CollectItems(mi.DropDownItems, aFound)
+            Else
+                aFound.Add(mi)
+            End If
+        Next
+    End Sub
+
+    ' Jobs 4, 7, 8: each menu entry the demo user sees (with the System menu a user given the
+    ' super right sees) opens its screen without a fault; Exit [8] closes the main window last.
+    <Fact>
+    Public Sub EveryMenuEntryOpensItsScreen()
+        Dim rw As DataRow = DM.Users.GetRowById(IdUser)
+        rw("ENSUPER") = True
+        DM.Users.UpdateUserInfoField(rw)
+        DM.Users.SaveRowById(rw, IdUser)
+        Assert.True(SC.Login("demo", "demo"))
+        US.SetUser(IdUser)
+        US.LoadSettings()
+        SH = New Schedules
+        RP = New ReportParams
+        oFrMain = New FrMain
+        oFrMain.Show()
+        Pump()
+
+        Dim aItems As New List(Of ToolStripMenuItem)
+        CollectItems(oFrMain.MainMenuStrip.Items, aItems)
+        Dim aIds As New List(Of Integer)
+        For Each mi As ToolStripMenuItem In aItems
+            aIds.Add(CInt(mi.Tag))
+        Next
+        ' Demo mode leaves the licensed entries off; Information, Options, Other Types are there.
+        Assert.DoesNotContain(85, aIds)
+        Assert.DoesNotContain(81, aIds)
+        Assert.DoesNotContain(113, aIds)
+        Assert.Contains(100, aIds)
+        Assert.Contains(101, aIds)
+
+        Dim aNoScreen As New List(Of Integer)
+        For Each mi As ToolStripMenuItem In aItems
+            Dim nId As Integer = CInt(mi.Tag)
+            ' Exit closes the window (below); Reindex runs in StartTests.
+            If nId = 8 OrElse nId = 79 Then Continue For
+            ' A screen is a window that shows (the To-Do window is hidden and shown again) or a message.
+            Dim aBefore As New List(Of Form)
+            For Each f As Form In Application.OpenForms
+                If f.Visible Then aBefore.Add(f)
+            Next
+            Dim nShown As Integer = MessageBoxes.Shown.Count
+            Modals.Clear()
+            Try
+                mi.PerformClick()
+                Pump()
+            Catch ex As Exception
+                Faults.Add(nId.ToString & ": " & ex.ToString)
+            End Try
+            Dim nNew As Integer = Modals.Count
+            For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+                If aBefore.Contains(f) OrElse f Is oFrMain OrElse Not f.Visible Then Continue For
+                nNew += 1
+                Try
+                    f.Close()
+                    Pump()
+                Catch ex As Exception
+                    Faults.Add(nId.ToString & " closing " & f.Name & ": " & ex.ToString)
+                End Try
+            Next
+            If nNew = 0 AndAlso MessageBoxes.Shown.Count = nShown Then aNoScreen.Add(nId)
+            Assert.True(Faults.Count = 0, nId.ToString & ": " & String.Join(nl, Faults))
+        Next
+        ' Demo Tutorial shows its panel; Help opens the manual outside the program.
+        Assert.True(oFrMain.PnDemoTutorial.Visible, "demo tutorial panel")
+        aNoScreen.Remove(4)
+        aNoScreen.Remove(22)
+        Assert.Empty(aNoScreen)
+
+        CType(aItems.Find(Function(mi) CInt(mi.Tag) = 8), ToolStripMenuItem).PerformClick()
+        Pump()
+        Assert.True(oFrMain.IsDisposed OrElse Not oFrMain.Visible, "main window closed")
+        Assert.True(Faults.Count = 0, String.Join(nl, Faults))
+        ' As Main's next start does.
+        oFrMain = Nothing
+        IsCloseZENTEVELOfficeBegin = False
+        TD = New TodoList
+    End Sub
+
+    ' Issue 4: a browse with an empty list takes the focus (FrCoPay's Shown) and closes.
+    <Fact>
+    Public Sub EmptyBrowseTakesFocus()
+        Dim fr As New FrCoPay(-1, "", "", "")
+        fr.Show()
+        Pump()
+        fr.Grid1.Focus()
+        Pump()
+        Assert.Equal(-1, fr.Grid1.CurrentRowIndex)
+        fr.Close()
+        fr.Dispose()
+        Pump()
+        Assert.True(Faults.Count = 0, String.Join(nl, Faults))
+    End Sub
+End Class
