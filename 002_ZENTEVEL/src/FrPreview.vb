@@ -96,8 +96,9 @@ Public Class FrPreview
         AddHandler pd.PrintPage, lAddressOfSub
         ' The printer is chosen first because PaperSizes lists the sizes of the selected printer.
         pd.PrinterSettings.PrinterName = SI.DefPrinterName
-        ' SI.DefPrinterPage is an index into that list and must be in range for that printer.
-        pd.PrinterSettings.DefaultPageSettings.PaperSize = pd.PrinterSettings.PaperSizes.Item(SI.DefPrinterPage)
+        ' SI.DefPrinterPage is an index into that list and must be in range for that printer. A
+        ' paper of no size (CUPS lists its custom size first, at index 0) keeps the printer's default.
+        If pd.PrinterSettings.PaperSizes.Item(SI.DefPrinterPage).Width > 0 Then pd.PrinterSettings.DefaultPageSettings.PaperSize = pd.PrinterSettings.PaperSizes.Item(SI.DefPrinterPage)
         pd.DefaultPageSettings.Landscape = False
 
         pd.PrinterSettings.MaximumPage = arPages1500Count
@@ -111,7 +112,7 @@ Public Class FrPreview
 
         ' The document's own page settings are a separate object from the printer's defaults, so
         ' the paper size is set on both.
-        pd.DefaultPageSettings.PaperSize = pd.PrinterSettings.PaperSizes.Item(SI.DefPrinterPage)
+        If pd.PrinterSettings.PaperSizes.Item(SI.DefPrinterPage).Width > 0 Then pd.DefaultPageSettings.PaperSize = pd.PrinterSettings.PaperSizes.Item(SI.DefPrinterPage)
     End Sub
 
     Private Sub SetControls()

@@ -274,8 +274,9 @@ Public Class RepSys
         loPrintDialog.Document = Document
 
         loPrintDialog.PrinterSettings.PrinterName = Main.SI.DefPrinterName
-        ' Main.SI.DefPrinterPage must be a valid index into the document's paper-size list.
-        loPrintDialog.PrinterSettings.DefaultPageSettings.PaperSize = Document.PrinterSettings.PaperSizes(Main.SI.DefPrinterPage)
+        ' Main.SI.DefPrinterPage must be a valid index into the document's paper-size list. A paper
+        ' of no size (CUPS lists its custom size first, at index 0) keeps the printer's default.
+        If Document.PrinterSettings.PaperSizes(Main.SI.DefPrinterPage).Width > 0 Then loPrintDialog.PrinterSettings.DefaultPageSettings.PaperSize = Document.PrinterSettings.PaperSizes(Main.SI.DefPrinterPage)
 
         IsPreview = True
 
@@ -326,7 +327,7 @@ Public Class RepSys
         loPrintDialog.AllowSelection = True
 
         loPrintDialog.PrinterSettings.PrinterName = Main.SI.DefPrinterName
-        loPrintDialog.PrinterSettings.DefaultPageSettings.PaperSize = Document.PrinterSettings.PaperSizes(Main.SI.DefPrinterPage)
+        If Document.PrinterSettings.PaperSizes(Main.SI.DefPrinterPage).Width > 0 Then loPrintDialog.PrinterSettings.DefaultPageSettings.PaperSize = Document.PrinterSettings.PaperSizes(Main.SI.DefPrinterPage)
 
         If loPrintDialog.ShowDialog = DialogResult.OK Then
             AddHandler Document.PrintPage, AddressOf RenderPage

@@ -91,6 +91,21 @@ Imports System.ComponentModel
 	End Property
 
 	''' <summary>
+	''' mono's grid, when its list gets a row before the current one (the first row of an empty
+	''' list too), moves the current row before it has a row for the new item, fails inside, and
+	''' from then on ignores every move of the current row (its flags setting_current_cell and
+	''' from_positionchanged_handler stay set). The forms set the source again after each save:
+	''' the flags are cleared then.
+	''' </summary>
+	Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
+		For Each sFlag As String In New String() {"setting_current_cell", "from_positionchanged_handler"}
+			Dim fi As System.Reflection.FieldInfo = GetType(DataGrid).GetField(sFlag, System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance)
+			If fi IsNot Nothing Then fi.SetValue(Me, False)
+		Next
+		MyBase.OnDataSourceChanged(e)
+	End Sub
+
+	''' <summary>
 	''' The designers add several table styles with an empty mapping name to one grid. Mono's
 	''' collection refuses a second style under a name it already holds, so such a style is added
 	''' under a name that matches no table, which leaves it as unused as the empty name does.
@@ -1033,6 +1048,11 @@ Imports System.ComponentModel
 			Case Keys.Alt Or Keys.Shift
 				' just ignore that key combination
 				Return True
+
+			' Mono's grid takes Escape and starts the current cell's edit again, reading a row that
+			' a grid without rows has not (IsWithoutRows).
+			Case Keys.Escape
+				If IsWithoutRows() Then Return True
 
 			' Tab and Shift+Tab leave the grid for the previous or next control instead of moving
 			' between cells.

@@ -564,8 +564,6 @@ Public Class bsDbfDatasetPatient
 
         ' Other code finds the cached table by Table1Name.
         Dataset1.Tables(0).TableName = Table1Name
-        ' Visual FoxPro names the join's two IDs ID_A and ID_B; the cache and its blank rows use ID.
-        If Dataset1.Tables(0).Columns.Contains("ID_A") Then Dataset1.Tables(0).Columns("ID_A").ColumnName = "ID"
         IsLoaded = True
         Return True
 

@@ -28,6 +28,13 @@ Public Class BsRadioButton
 
     End Sub
 
+    Protected Overrides Sub OnClick(ByVal e As System.EventArgs)
+        ' Mono's RadioButton flips Checked on a click when AutoCheck is off, where .NET leaves it to
+        ' the Click handlers; the flip is undone first, so the handlers see the state as on .NET.
+        If Not AutoCheck AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then Checked = Not Checked
+        MyBase.OnClick(e)
+    End Sub
+
     Private Sub BsRadioButton_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         ' Enter moves focus forward to the next tab stop, including nested controls and wrapping
         ' around.

@@ -111,39 +111,6 @@ Friend Module ClaimsFixture
 End Module
 
 ''' <summary>
-''' Answers the message boxes shown while it lives (their text is kept in Texts), as a user
-''' clicking them away. (ElectronicBillingTests uses it; ModalAnswer does the same for every
-''' modal window.)
-''' </summary>
-Friend Class MessageAnswerer
-    Implements IDisposable
-    Private WithEvents Tm As New Timer
-    Friend Texts As New List(Of String)
-
-    Public Sub New()
-        Tm.Interval = 100
-        Tm.Start()
-    End Sub
-
-    Private Sub Tm_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Tm.Tick
-        Dim aForms As New List(Of Form)
-        For Each f As Form In Application.OpenForms
-            aForms.Add(f)
-        Next
-        For Each f As Form In aForms
-            If Not ModalAnswer.IsMessageBox(f) Then Continue For
-            Texts.Add(ModalAnswer.MessageText(f))
-            f.Close()
-        Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Tm.Stop()
-        Tm.Dispose()
-    End Sub
-End Class
-
-''' <summary>
 ''' Issue 7: CMS-1500 and UB-04 claims, their service lines and transactions (jobs 10, 11, 13).
 ''' </summary>
 <Collection("ZENTEVEL program")> _
@@ -166,10 +133,9 @@ Public Class ClaimsTests
         dp.IsCh21 = True
         fr.AddOneLine(dp, IdProc1, 0, 0, 0, 0, 1D, 100D, Today, Today, 1)
         fr.AddOneLine(dp, IdProc2, 0, 0, 0, 0, 2D, 50D, Today, Today, 2)
-        Using oAnswer As New ModalAnswer(Nothing)
-            fr.BtSave.PerformClick()
-            Assert.Empty(oAnswer.Messages)
-        End Using
+        Dim nShown As Integer = MessageBoxes.Shown.Count
+        fr.BtSave.PerformClick()
+        Assert.Empty(MessageBoxes.Since(nShown))
         fr.Close()
         fr.Dispose()
 
@@ -207,11 +173,10 @@ Public Class ClaimsTests
         Dim fr As New FrClaimEdit(0)
         fr.Show()
         fr.TxPAN.ChangeID(IdPatient, True)
-        Using oAnswer As New ModalAnswer(Nothing)
-            fr.BtSave.PerformClick()
-            Assert.Single(oAnswer.Messages)
-            Assert.Contains("You left following fields empty: Procedure.", oAnswer.Messages(0))
-        End Using
+        Dim nShown As Integer = MessageBoxes.Shown.Count
+        fr.BtSave.PerformClick()
+        Assert.Single(MessageBoxes.Since(nShown))
+        Assert.Contains("You left following fields empty: Procedure.", MessageBoxes.LastShown)
         fr.Close()
         fr.Dispose()
         Assert.Equal(nBefore, ClaimIds().Count)
@@ -242,11 +207,10 @@ Public Class ClaimsTests
         fr.CmUBRev1.Value = IdUBRev
         fr.CmHPPS1.Value = IdUBCode
         Assert.Equal(300D, fr.TxDollars1.Value)
-        Using oAnswer As New ModalAnswer(Nothing)
-            fr.BtSave.Focus()
-            fr.BtSave.PerformClick()
-            Assert.Empty(oAnswer.Messages)
-        End Using
+        Dim nShown As Integer = MessageBoxes.Shown.Count
+        fr.BtSave.Focus()
+        fr.BtSave.PerformClick()
+        Assert.Empty(MessageBoxes.Since(nShown))
         Assert.True(fr.IsDisposed OrElse Not fr.Visible)
 
         Dim aAfter As List(Of Integer) = ClaimIds()
@@ -301,10 +265,11 @@ Public Class ClaimsTests
         Dim frPrt As New FrClaimPrt(IdPatient, IdClaim, IdInsur, True)
         frPrt.Show()
         frPrt.ChIsHCFA1500.Checked = True
+        Dim nShown As Integer = MessageBoxes.Shown.Count
         Using oAnswer As New ModalAnswer(Sub(f) If TypeOf f Is FrRpt1500 Then CType(f, FrRpt1500).BtPreview.PerformClick())
             frPrt.BtPrint.PerformClick()
-            Assert.Empty(oAnswer.Messages)
         End Using
+        Assert.Empty(MessageBoxes.Since(nShown))
         Dim frPreview As FrPreview = Nothing
         For Each f As Form In oFrMain.MdiChildren
             If TypeOf f Is FrPreview AndAlso Not aBefore.Contains(f) Then frPreview = CType(f, FrPreview)
@@ -332,11 +297,11 @@ Public Class ClaimsTests
         ' The row the list stands on (its first): the claim deleted.
         Assert.True(fr.Grid1.CurrentRowIndex >= 0)
         IdClaim = CInt(fr.Grid1.Item(fr.Grid1.CurrentRowIndex, 0))
-        Using oAnswer As New ModalAnswer(Sub(f) If ModalAnswer.IsMessageBox(f) Then f.DialogResult = DialogResult.OK)
-            fr.DeleteItem()
-            Assert.Single(oAnswer.Messages)
-            Assert.Equal("Are you sure you want to delete this claim?", oAnswer.Messages(0))
-        End Using
+        Dim nShown As Integer = MessageBoxes.Shown.Count
+        MessageBoxes.Queue(DialogResult.OK)
+        fr.DeleteItem()
+        Assert.Single(MessageBoxes.Since(nShown))
+        Assert.Equal("Are you sure you want to delete this claim?", MessageBoxes.LastShown)
         fr.Dispose()
         Assert.DoesNotContain(IdClaim, ClaimIds())
         Assert.Equal(0, DM.GetData("select ID from TRANSACT where IDCLAIMS=" & IdClaim.ToString).Count)

@@ -109,7 +109,7 @@ Public Class DocumentsImportTests
         WM.RunDocumentCreator()
         OnModal = Nothing
 
-        Assert.True(File.Exists(sLetter), String.Join(" | ", Answer.Messages))
+        Assert.True(File.Exists(sLetter), String.Join(" | ", MessageBoxes.Shown))
         Dim sSaved As String = File.ReadAllText(sLetter)
         Assert.Contains("P=Dear Clara  Carver ,", sSaved)
         Assert.DoesNotContain("Field=", sSaved)

@@ -134,7 +134,7 @@ Public Class MainWindowTests
         TD = New TodoList
     End Sub
 
-    ' Issue 4: a browse with an empty list takes the focus (FrCoPay's Shown) and closes.
+    ' Issue 4: a browse with an empty list takes the focus (FrCoPay's Shown) and a key, and closes.
     <Fact>
     Public Sub EmptyBrowseTakesFocus()
         Dim fr As New FrCoPay(-1, "", "", "")
@@ -142,6 +142,9 @@ Public Class MainWindowTests
         Pump()
         fr.Grid1.Focus()
         Pump()
+        ' Escape in the grid, as a user presses it.
+        Dim msg As Message = Message.Create(fr.Grid1.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero)
+        fr.Grid1.PreProcessMessage(msg)
         Assert.Equal(-1, fr.Grid1.CurrentRowIndex)
         fr.Close()
         fr.Dispose()

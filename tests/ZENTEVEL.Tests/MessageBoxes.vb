@@ -24,6 +24,15 @@ Friend Module MessageBoxes
         End SyncLock
     End Sub
 
+    ''' <summary>
+    ''' What was shown after the first nCount messages.
+    ''' </summary>
+    Friend Function Since(ByVal nCount As Integer) As List(Of String)
+        SyncLock Shown
+            Return Shown.GetRange(nCount, Shown.Count - nCount)
+        End SyncLock
+    End Function
+
     Friend Function LastShown() As String
         SyncLock Shown
             If Shown.Count = 0 Then Return ""

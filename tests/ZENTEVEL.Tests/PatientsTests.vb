@@ -135,7 +135,7 @@ Public Class PatientsTests
         If Not fr.RbInsuranceYes.Checked Then fr.RbInsuranceYes.PerformClick()
         fr.btAddIns.PerformClick()
         OnModal = Nothing
-        Assert.True(fr.GrInsurance.RowCount = 1, "DBG en=" & fr.btAddIns.Enabled & " vis=" & fr.btAddIns.Visible & " can=" & fr.btAddIns.CanSelect & " rows=" & fr.GrInsurance.RowCount & " yes=" & fr.RbInsuranceYes.Checked & " | " & String.Join(" | ", MessageBoxes.Shown))
+        Assert.Equal(1, fr.GrInsurance.RowCount)
     End Sub
 
     Private Function AddPatient(ByVal sLastName As String, ByVal sFirstName As String) As Integer

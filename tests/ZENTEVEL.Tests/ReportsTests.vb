@@ -12,7 +12,7 @@ Imports System.Drawing.Printing
 Public MustInherit Class ReportsFixture
     Private Shared IsReady As Boolean = False
     Friend Shared IdProvider, IdReferring, IdInsur, IdProc1, IdProc2, IdDiag, IdPayType As Integer
-    Friend Shared IdPatient1, IdPatient2, IdClaim1, IdClaim2 As Integer
+    Friend Shared IdPatient1, IdPatient2, IdClaim1, IdClaim2, IdProvEmpty, IdInsurEmpty, IdPriorAut As Integer
     Friend Shared ReadOnly FromDate As New Date(2023, 3, 1)
     Friend Shared ReadOnly ToDate As New Date(2023, 3, 31)
     Friend Shared ReadOnly EmptyFrom As New Date(2001, 1, 1)
@@ -45,7 +45,10 @@ Public MustInherit Class ReportsFixture
     Private Shared Sub AddData()
         IdProvider = AddRow(DM.Phys, "CODE", "RPTPROV", "LASTNAME", "Reed", "FIRSTNAME", "Rita", "PROVIDER", True, "TITLE", "MD")
         IdReferring = AddRow(DM.Phys, "CODE", "RPTREF", "LASTNAME", "Ross", "FIRSTNAME", "Ray", "PROVREF", True)
-        IdInsur = AddRow(DM.Insur, "CODE", "RPTINS", "NAME", "Report Insurance")
+        IdProvEmpty = AddRow(DM.Phys, "CODE", "RPTNONE", "LASTNAME", "Nobody", "FIRSTNAME", "Ned", "PROVIDER", True)
+        AddRow(DM.Phys, "ID", IdProvider, "CODE", "RPTPROV", "LASTNAME", "Reed", "FIRSTNAME", "Rita", "PROVIDER", True, "TITLE", "MD", "TAXID", "361234599")
+        IdInsur = AddRow(DM.Insur, "CODE", "RPTINS", "NAME", "Report Insurance", "IDENTIF", "RPTPAYER")
+        IdInsurEmpty = AddRow(DM.Insur, "CODE", "RPTNOINS", "NAME", "Nobody Insurance")
         IdProc1 = AddRow(DM.ProcCode, "CODE", "R0001", "NAME", "Report visit", "DOLLARS", 100D)
         IdProc2 = AddRow(DM.ProcCode, "CODE", "R0002", "NAME", "Report lab", "DOLLARS", 40D)
         IdPayType = AddRow(DM.PayType, "NAME", "Report write-off")
@@ -58,6 +61,8 @@ Public MustInherit Class ReportsFixture
 
         IdPatient1 = AddPatient("Ashby", "Alice", New Date(1980, 4, 7))
         IdPatient2 = AddPatient("Brook", "Ben", New Date(1975, 4, 12))
+        IdPriorAut = AddRow(DM.PriorAut, "IDPATIENT", IdPatient1, "CODE", "PA-77", "DESCRP", "Report visits", "MAXVISITS", 5D, "MAXDATE", ToDate)
+        TD.SaveNewRow(New TodoListRow With {.IdUser = IdUser, .TaskDate = DOS, .TaskText = "Call Alice Ashby"})
 
         ' Alice: 100 + 40 charged; the insurance pays 80 and writes 20 off, she pays 10.
         IdClaim1 = AddClaim(IdPatient1, New Integer() {IdProc1, IdProc2}, New Decimal() {100D, 40D})
@@ -219,6 +224,60 @@ Public MustInherit Class ReportsFixture
         Return oRun
     End Function
 
+    Private Shared MenuMain As Menu
+
+    ''' <summary>
+    ''' The Reports menu's entry nId (Menu.RunMenu), then Fill on the window it opened (a selection
+    ''' form of type T shown in the main window), or on the modal windows it opens (T: Form).
+    ''' </summary>
+    Friend Shared Function RunMenu(Of T As Form)(ByVal nId As Integer, ByVal Fill As Action(Of T)) As ReportRun
+        If MenuMain Is Nothing Then MenuMain = New Menu(oFrMain, New MenuStrip, False)
+        If GetType(T) Is GetType(Form) Then
+            Return RunReport(Sub() MenuMain.RunMenu(nId), If(Fill Is Nothing, Nothing, Sub(f) Fill(CType(f, T))))
+        End If
+        Return RunReport(Sub()
+                             MenuMain.RunMenu(nId)
+                             Dim fr As T = Nothing
+                             For Each f As Form In Application.OpenForms
+                                 If TypeOf f Is T Then fr = CType(f, T)
+                             Next
+                             Assert.NotNull(fr)
+                             Fill(fr)
+                             If Not fr.IsDisposed Then fr.Close()
+                         End Sub)
+    End Function
+
+    ''' <summary>
+    ''' A list of providers (bsGrid): the provider's row selected, then OK.
+    ''' </summary>
+    Friend Shared Sub RunProviders(ByVal Grid As DataGridView, ByVal BtOk As Button, ByVal nIdProvider As Integer)
+        SelectBound(Grid, Function(o) CType(o, arProviders.drProvider).Id = nIdProvider)
+        BtOk.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Selects the rows of a list whose bound item fits.
+    ''' </summary>
+    Friend Shared Sub SelectBound(ByVal Grid As DataGridView, ByVal IsRow As Func(Of Object, Boolean))
+        For Each r As DataGridViewRow In Grid.Rows
+            r.Selected = IsRow(r.DataBoundItem)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A list with tick boxes (the _SELECT column of its Grid1's rows): the rows with the IDs
+    ''' ticked, the others not, then OK.
+    ''' </summary>
+    Friend Shared Sub TickAndOK(ByVal fr As Form, ByVal sIdColumn As String, ByVal ParamArray aIds() As Integer)
+        Dim Grid As Control = CType(fr.GetType.GetField("_Grid1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fr), Control)
+        Dim oSource As Object = Grid.GetType.GetProperty("DataSource").GetValue(Grid, Nothing)
+        Dim dv As DataView = If(TypeOf oSource Is DataView, CType(oSource, DataView), CType(oSource, DataTable).DefaultView)
+        For Each rw As DataRowView In dv
+            rw("_SELECT") = Array.IndexOf(aIds, CInt(rw(sIdColumn))) >= 0
+        Next
+        CType(fr.GetType.GetField("_BtOk", BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.IgnoreCase).GetValue(fr), Button).PerformClick()
+    End Sub
+
     Private Shared Sub PrintDialogOK(ByVal f As Form)
         If f.AcceptButton IsNot Nothing Then
             f.AcceptButton.PerformClick()
@@ -239,6 +298,17 @@ Public MustInherit Class ReportsFixture
     End Sub
 
     ''' <summary>
+    ''' A run whose preview shows no row of the data: none of the texts given.
+    ''' </summary>
+    Friend Shared Sub AssertShowsNone(ByVal oRun As ReportRun, ByVal ParamArray aTexts() As String)
+        Assert.True(oRun.Messages.Count = 0, String.Join(" | ", oRun.Messages))
+        Assert.True(oRun.Pages > 0)
+        For Each s As String In aTexts
+            Assert.False(oRun.Has(s), "Found """ & s & """ in: " & String.Join(" | ", oRun.Texts))
+        Next
+    End Sub
+
+    ''' <summary>
     ''' A run for no data: no preview, the code's message.
     ''' </summary>
     Friend Shared Sub AssertNoData(ByVal oRun As ReportRun, Optional ByVal sMessage As String = NoData)
@@ -249,7 +319,7 @@ End Class
 
 ''' <summary>
 ''' Issue 11: the Reports menu's reports compute from the saved data and print to the preview
-''' and the printer (jobs 18 to 21).
+''' and the printer (jobs 18 to 21), each run from its menu entry (Menu.RunMenu) as a user runs it.
 ''' </summary>
 <Collection("ZENTEVEL program")>
 Public Class ReportsTests
@@ -273,18 +343,334 @@ Public Class ReportsTests
         Assert.Equal(20D, CDec(oData.Tables("TOTALS").Rows(0)("AMOUNT")))
         Assert.Equal(140D, CDec(oData.Tables("TOTALS").Rows(0)("CHARGE")))
 
-        Dim oRun As ReportRun = RunReport(Sub() RunAdjustments(FromDate, ToDate))
-        AssertShows(oRun, "Ashby, Alice", "20.00", "140.00")
-        AssertNoData(RunReport(Sub() RunAdjustments(EmptyFrom, EmptyTo)))
+        For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
+            Dim oRun As ReportRun = RunMenu(Of FrRptAdjustments)(1001, Sub(fr)
+                                                                           fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
+                                                                           fr.CmProvider.Value = IdProvider
+                                                                           fr.CmInsurance.Value = IdInsur
+                                                                           fr.BtOK.PerformClick()
+                                                                       End Sub)
+            If dFrom = FromDate Then AssertShows(oRun, "Ashby, Alice", "Report write-off", "20.00", "140.00") Else AssertNoData(oRun)
+        Next
     End Sub
 
-    Private Shared Sub RunAdjustments(ByVal dFrom As Date, ByVal dTo As Date)
-        Dim fr As New FrRptAdjustments
-        fr.Show()
-        fr.TxFrom.Value = dFrom : fr.TxTo.Value = dTo
-        fr.CmProvider.Value = IdProvider
-        fr.CmInsurance.Value = IdInsur
-        fr.BtOK.PerformClick()
+    ' [1002] Aging: the provider's open balances by age (the claims are over 90 days old).
+    <Fact>
+    Public Sub Aging()
+        AssertShows(RunMenu(Of FrRptAging)(1002, Sub(fr) RunProviders(fr.Grid1, fr.BtOk, IdProvider)), "Ashby", "30.00")
+        AssertShowsNone(RunMenu(Of FrRptAging)(1002, Sub(fr) RunProviders(fr.Grid1, fr.BtOk, IdProvEmpty)), "Ashby", "Brook")
+    End Sub
+
+    ' [1003] Aging Payments: the month's payments by the age of their claims.
+    <Fact>
+    Public Sub AgingPayments()
+        For Each nYear As Integer In New Integer() {2023, 2001}
+            Dim oRun As ReportRun = RunMenu(Of FrRptAgingPayments)(1003, Sub(fr)
+                                                                              fr.CmMonthFrom.SelectedIndex = 2
+                                                                              fr.TxYearFrom.Value = nYear
+                                                                              RunProviders(fr.Grid1, fr.BtOk, IdProvider)
+                                                                          End Sub)
+            If nYear = 2023 Then AssertShows(oRun, "210.00") Else AssertShowsNone(oRun, "210.00")
+        Next
+    End Sub
+
+    ' [1031] Audit Trail: what the users did in the range (the claims and payments saved today).
+    <Fact>
+    Public Sub AuditTrail()
+        For Each dDay As Date In New Date() {Today, EmptyFrom}
+            Dim oRun As ReportRun = RunMenu(Of FrRptAuditTrail)(1031, Sub(fr)
+                                                                          fr.TxFrom.Value = dDay : fr.TxTo.Value = dDay
+                                                                          fr.BtOk.PerformClick()
+                                                                      End Sub)
+            If dDay = Today Then AssertShows(oRun, "demo") Else AssertShowsNone(oRun, "demo")
+        Next
+    End Sub
+
+    ' [1004] Birthdays: the patients born in the days given (April 1 to 30).
+    <Fact>
+    Public Sub Birthdays()
+        AssertShows(RunMenu(Of FrBirthdays)(1004, Sub(fr) RunDays(fr, "04/01", "04/30")), "Ashby", "Brook", "04/07", "04/12")
+        AssertNoData(RunMenu(Of FrBirthdays)(1004, Sub(fr) RunDays(fr, "12/30", "12/31")), "No data found")
+    End Sub
+
+    Private Shared Sub RunDays(ByVal fr As FrBirthdays, ByVal sFrom As String, ByVal sTo As String)
+        fr.TxFrom.Text = sFrom : fr.TxTo.Text = sTo
+        fr.BtOk.PerformClick()
+    End Sub
+
+    ' [1005] Charges: the provider's charges by date of service, with their procedures.
+    <Fact>
+    Public Sub Charges()
+        For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
+            Dim oRun As ReportRun = RunMenu(Of FrRptCharges)(1005, Sub(fr)
+                                                                       fr.RbProvider.Checked = True : fr.RbDOS.Checked = True
+                                                                       fr.CmProvider.Value = IdProvider
+                                                                       fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
+                                                                       fr.ChProcedures.Checked = False
+                                                                       fr.BtOK.PerformClick()
+                                                                   End Sub)
+            If dFrom = FromDate Then AssertShows(oRun, "Ashby", "Brook", "R0001", "240.00") Else AssertNoData(oRun, "There is no data to print for provider")
+        Next
+    End Sub
+
+    ' [1006] Claims Status: the provider's claims in the range with their payments and balances.
+    <Fact>
+    Public Sub ClaimsStatus()
+        For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
+            Dim oRun As ReportRun = RunMenu(Of FrRptClaimsStatus)(1006, Sub(fr)
+                                                                            fr.RbProvider.Checked = True
+                                                                            fr.CmProvider.Value = IdProvider
+                                                                            fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
+                                                                            fr.ChIsOpenClaims.Checked = False
+                                                                            fr.BtOK.PerformClick()
+                                                                        End Sub)
+            If dFrom = FromDate Then AssertShows(oRun, "Ashby", "Brook", "140.00", "30.00") Else AssertShowsNone(oRun, "Ashby", "Brook")
+        Next
+    End Sub
+
+    ' [1007] Diagnosis Codes: the list of codes.
+    <Fact>
+    Public Sub DiagnosisCodes()
+        AssertShows(RunMenu(Of Form)(1007, Nothing), "R51.9", "Headache")
+    End Sub
+
+    ' [1009] Insurance: the provider's charges by insurance and month.
+    <Fact>
+    Public Sub Insurance()
+        For Each nYear As Integer In New Integer() {2023, 2001}
+            Dim oRun As ReportRun = RunMenu(Of FrInsurance)(1009, Sub(fr)
+                                                                      fr.CmProvider.Value = IdProvider
+                                                                      fr.CmMonthFrom.SelectedIndex = 2 : fr.CmMonthTo.SelectedIndex = 2
+                                                                      fr.TxYearFrom.Value = nYear : fr.TxYearTo.Value = nYear
+                                                                      fr.BtOk.PerformClick()
+                                                                  End Sub)
+            If nYear = 2023 Then AssertShows(oRun, "Report Insurance", "240.00") Else AssertShowsNone(oRun, "240.00")
+        Next
+    End Sub
+
+    ' [1010] Insured: the patients an insurance covers.
+    <Fact>
+    Public Sub Insured()
+        For Each nIdInsur As Integer In New Integer() {IdInsur, IdInsurEmpty}
+            Dim oRun As ReportRun = RunMenu(Of FrInsured)(1010, Sub(fr)
+                                                                    fr.CmInsurance.Value = nIdInsur
+                                                                    fr.BtOk.PerformClick()
+                                                                End Sub)
+            If nIdInsur = IdInsur Then AssertShows(oRun, "Ashby", "Brook", "RPT-Ashby") Else AssertShowsNone(oRun, "Ashby", "Brook")
+        Next
+    End Sub
+
+    ' [1011] Monthly Summary: the provider's month: charges, payments, adjustments.
+    <Fact>
+    Public Sub MonthlySummary()
+        For Each nYear As Integer In New Integer() {2023, 2001}
+            Dim oRun As ReportRun = RunMenu(Of FrMonthlySum)(1011, Sub(fr)
+                                                                       fr.RbProvider.Checked = True
+                                                                       fr.CmProvider.Value = IdProvider
+                                                                       fr.CmMonthFrom.SelectedIndex = 2 : fr.TxYearFrom.Value = nYear
+                                                                       fr.CmMonthYTD.SelectedIndex = 2 : fr.TxYearYTD.Value = nYear
+                                                                       fr.BtOk.PerformClick()
+                                                                   End Sub)
+            If nYear = 2023 Then AssertShows(oRun, "240.00", "210.00", "20.00") Else AssertShowsNone(oRun, "240.00")
+        Next
+    End Sub
+
+    ' [1012] Patient Detail: the chosen patient's data, insurance and claims.
+    <Fact>
+    Public Sub PatientDetail()
+        AssertShows(RunMenu(Of Form)(1012, Sub(f) TickAndOK(f, "ID", IdPatient1)), "Ashby", "Report Insurance", "RPT-Ashby")
+    End Sub
+
+    ' [1013] Patient Ledger: the chosen patients' charges, payments and balance in the range.
+    <Fact>
+    Public Sub PatientLedger()
+        For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
+            Dim oRun As ReportRun = RunMenu(Of FrRptPatientLedger)(1013, Sub(fr)
+                                                                             fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
+                                                                             TickAndOK(fr, "ID", IdPatient1)
+                                                                         End Sub)
+            If dFrom = FromDate Then AssertShows(oRun, "Ashby", "140.00", "80.00", "30.00") Else AssertShowsNone(oRun, "140.00")
+        Next
+    End Sub
+
+    ' [1014] Payments and Adjustments: the provider's payments and adjustments in the range.
+    <Fact>
+    Public Sub PaymentsAndAdjustments()
+        For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
+            Dim oRun As ReportRun = RunMenu(Of Form)(1014, Sub(f)
+                                                               Dim fr As FrRptPayments = CType(f, FrRptPayments)
+                                                               fr.RbFileDate.Checked = True : fr.RbProvider.Checked = True
+                                                               fr.CmProvider.Value = IdProvider
+                                                               fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
+                                                               fr.BtOK.PerformClick()
+                                                           End Sub)
+            If dFrom = FromDate Then AssertShows(oRun, "Ashby", "Brook", "210.00", "20.00") Else AssertNoData(oRun, "There is no data to print for")
+        Next
+    End Sub
+
+    ' [1015] Procedures: the chosen procedures done in the range, with counts and charges.
+    <Fact>
+    Public Sub Procedures()
+        For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
+            Dim oRun As ReportRun = RunMenu(Of FrRptProcedures)(1015, Sub(fr)
+                                                                          fr.RbProcedures.Checked = True
+                                                                          fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
+                                                                          TickAndOK(fr, "ID", IdProc1, IdProc2)
+                                                                      End Sub)
+            If dFrom = FromDate Then AssertShows(oRun, "R0001", "R0002", "200.00", "40.00") Else AssertNoData(oRun)
+        Next
+    End Sub
+
+    ' [1016] Procedures Codes List: the list of procedure codes and fees.
+    <Fact>
+    Public Sub ProcedureCodesList()
+        AssertShows(RunMenu(Of Form)(1016, Nothing), "R0001", "Report visit", "100.00")
+    End Sub
+
+    ' [1017] Recall: the patients whose last visit was in the month, as a telephone list.
+    <Fact>
+    Public Sub Recall()
+        For Each nYear As Integer In New Integer() {2023, 2001}
+            Dim oRun As ReportRun = RunMenu(Of FrRecall)(1017, Sub(fr)
+                                                                   fr.RbLastVisit.Checked = True : fr.RbTelephoneList.Checked = True
+                                                                   fr.CmMonthFrom.SelectedIndex = 2 : fr.TxYearFrom.Value = nYear
+                                                                   fr.BtFind.PerformClick()
+                                                                   TickAndOK(fr, "IDPATIENT", IdPatient1, IdPatient2)
+                                                                   fr.Close()
+                                                               End Sub)
+            If nYear = 2023 Then AssertShows(oRun, "Ashby", "Brook") Else AssertNoData(oRun, "Please select Patient to print.")
+        Next
+    End Sub
+
+    ' [1018] Referrals: the patients referred to the provider in the range.
+    <Fact>
+    Public Sub Referrals()
+        For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
+            Dim oRun As ReportRun = RunMenu(Of FrReferrals)(1018, Sub(fr)
+                                                                      fr.CmProvider.Value = IdProvider
+                                                                      fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
+                                                                      fr.BtOk.PerformClick()
+                                                                  End Sub)
+            If dFrom = FromDate Then AssertShows(oRun, "Ross", "Ashby") Else AssertShowsNone(oRun, "Ashby")
+        Next
+    End Sub
+
+    ' [1021] Super Bill (licence: off in demo mode, so its form is called directly): the chosen
+    ' codes printed for the chosen patient.
+    <Fact>
+    Public Sub SuperBill()
+        Assert.False(LC.EnbSuperBill)
+        Dim oRun As ReportRun = RunReport(Sub()
+                                              Dim fr As New FrSuperBill
+                                              RF.Run(fr)
+                                              fr.RbSelected.Checked = True : fr.RbLastVisit.Checked = True
+                                              SelectBound(fr.Grid1, Function(o) CType(o, arDiagCodes.drDiagCode).Id = IdDiag)
+                                              SelectBound(fr.Grid2, Function(o) CType(o, arProcs.drProc).Id = IdProc1)
+                                              fr.BtOk.PerformClick()
+                                          End Sub, Sub(f) TickAndOK(f, "ID", IdPatient1))
+        AssertShows(oRun, "Super Bill", "Ashby", "R51.9", "R0001")
+    End Sub
+
+    ' [1022] Telephone list: the chosen patients' telephones.
+    <Fact>
+    Public Sub TelephoneList()
+        AssertShows(RunMenu(Of Form)(1022, Sub(f) TickAndOK(f, "ID", IdPatient1, IdPatient2)), "Ashby", "Brook", "555-0105")
+    End Sub
+
+    ' [1024] Transactions: the provider's charges, payments and adjustments in the range.
+    <Fact>
+    Public Sub Transactions()
+        For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
+            Dim oRun As ReportRun = RunMenu(Of Form)(1024, Sub(f)
+                                                               Dim fr As FrRptTransact = CType(f, FrRptTransact)
+                                                               fr.RbDate.Checked = True : fr.RbFileDate.Checked = True
+                                                               fr.RbDetail.Checked = True : fr.RbProvider.Checked = True
+                                                               fr.CmProvider.Value = IdProvider
+                                                               fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
+                                                               fr.BtOK.PerformClick()
+                                                           End Sub)
+            If dFrom = FromDate Then AssertShows(oRun, "Ashby", "Brook", "240.00", "210.00") Else AssertNoData(oRun, "There is no data to print for")
+        Next
+    End Sub
+
+    ' [1025] Users List: the program's users.
+    <Fact>
+    Public Sub UsersList()
+        AssertShows(RunMenu(Of Form)(1025, Nothing), "demo")
+    End Sub
+
+    ' [1026] Referring Physician: the chosen referring doctors and their patients.
+    <Fact>
+    Public Sub ReferringPhysician()
+        AssertShows(RunMenu(Of FrReferringPhysician)(1026, Sub(fr) TickAndOK(fr, "ID", IdReferring)), "Ross", "Ashby", "Brook")
+    End Sub
+
+    ' [1027] Providers: the chosen providers' data.
+    <Fact>
+    Public Sub Providers()
+        AssertShows(RunMenu(Of FrProvidersRep)(1027, Sub(fr) TickAndOK(fr, "ID", IdProvider)), "Reed", "RPTPROV")
+    End Sub
+
+    ' [1028] Credit Balance: the provider's patients who paid more than charged.
+    <Fact>
+    Public Sub CreditBalance()
+        AssertShows(RunMenu(Of FrRptCreditBalance)(1028, Sub(fr) TickAndOK(fr, "ID", IdProvider)), "Brook", "20.00")
+        AssertShowsNone(RunMenu(Of FrRptCreditBalance)(1028, Sub(fr) TickAndOK(fr, "ID", IdProvEmpty)), "Brook")
+    End Sub
+
+    ' [1029] Prior Authorizations: the chosen authorizations with their patient and visits.
+    <Fact>
+    Public Sub PriorAuthorizations()
+        AssertShows(RunMenu(Of FrPriorAutRep)(1029, Sub(fr) TickAndOK(fr, "ID", IdPriorAut)), "PA-77", "Ashby")
+    End Sub
+
+    ' [1030] Sales Tax: the provider's taxed charges in the range.
+    <Fact>
+    Public Sub SalesTax()
+        For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
+            Dim oRun As ReportRun = RunMenu(Of FrRptSalesTax)(1030, Sub(fr)
+                                                                        fr.RbDOS.Checked = True
+                                                                        fr.CmProvider.Value = IdProvider
+                                                                        fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
+                                                                        fr.BtOK.PerformClick()
+                                                                    End Sub)
+            If dFrom = FromDate Then AssertShows(oRun, "Ashby", "240.00") Else AssertShowsNone(oRun, "Ashby")
+        Next
+    End Sub
+
+    ' [107] To Do list: the day's tasks.
+    <Fact>
+    Public Sub ToDoList()
+        For Each dDay As Date In New Date() {DOS, EmptyFrom}
+            Dim oRun As ReportRun = RunMenu(Of FrPrintToDo)(107, Sub(fr)
+                                                                     fr.RbDay.Checked = True
+                                                                     fr.TxDate.Value = dDay
+                                                                     fr.BtOk.PerformClick()
+                                                                 End Sub)
+            If dDay = DOS Then AssertShows(oRun, "Call Alice Ashby") Else AssertShowsNone(oRun, "Call Alice Ashby")
+        Next
+    End Sub
+
+    ' Electronic payments: an 835 file for Alice's claim, viewed before it is saved.
+    <Fact>
+    Public Sub ElectronicPayments()
+        Dim sFile As String = Path.Combine(StartFixture.DataDir, "RPT835.TXT")
+        File.WriteAllText(sFile, _
+            "ISA*00*          *00*          *ZZ*RCV01          *ZZ*SUB01          *230325*1200*U*00401*000000001*0*P*:~" & _
+            "GS*HP*RCV01*SUB01*20230325*1200*1*X*004010X091A1~ST*835*0001~" & _
+            "BPR*I*25*C*CHK************20230325~TRN*1*77701*1999999999~REF*2U*RPTPAYER~" & _
+            "N1*PR*Report Insurance~N1*PE*Reed Rita*FI*361234599~LX*1~" & _
+            "CLP*" & CStr(DM.Patient.GetRowById1(IdPatient1)("PAN")).Trim & "*1*140*25*5*MC*RPTCLAIM~NM1*QC*1*ASHBY*ALICE****MI*RPT-Ashby~" & _
+            "SVC*HC:R0002*40*25**1~DTM*472*20230306~CAS*CO*45*15~" & _
+            "SE*14*0001~GE*1*1~IEA*1*000000001~")
+        Dim oRun As ReportRun = RunReport(Sub()
+                                              Dim fr As New FrEPImport
+                                              RF.Run(fr)
+                                              fr.TxFileName.Text = sFile
+                                              fr.BtOK.PerformClick()
+                                              fr.Close()
+                                          End Sub)
+        AssertShows(oRun, "Electronic Payment", "Report Insurance", "ASHBY", "25.00")
     End Sub
 
 End Class

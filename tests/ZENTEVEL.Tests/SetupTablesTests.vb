@@ -44,7 +44,6 @@ Public Class SetupTablesTests
         Dim mn As Global.ZENTEVEL.Menu = CType(GetType(FrMain).GetField("MenuMain", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oFrMain), Global.ZENTEVEL.Menu)
         Dim fr As Form = NewWindow(Sub() mn.RunMenu(nMenuId))
         Assert.NotNull(fr)
-        DbgFlag(fr, "open")
         Return fr
     End Function
 
@@ -85,15 +84,12 @@ Public Class SetupTablesTests
                       IsDone = True
                       FillAndLeave(f, Fill)
                   End Sub
-        DbgFlag(fr, "before " & sButton)
         Dim frEdit As Form = NewWindow(Sub() Ctl(Of Button)(fr, sButton).PerformClick())
-        DbgFlag(fr, "after click " & sButton)
         OnModal = Nothing
         If Not IsDone AndAlso frEdit IsNot Nothing Then
             IsDone = True
             FillAndLeave(frEdit, Fill)
         End If
- DbgFlag(fr, "after fill " & sButton)
         Assert.True(IsDone, sButton & " opened no window. " & String.Join(" | ", MessageBoxes.Shown))
     End Sub
 
@@ -138,11 +134,6 @@ Public Class SetupTablesTests
         Ctl(Of Button)(fr, sButton).PerformClick()
         Assert.Contains("?", MessageBoxes.LastShown())
         Application.DoEvents()
-    End Sub
-
-    Private Sub DbgFlag(ByVal fr As Form, ByVal sWhere As String)
-        Dim g As Control = Grid(fr)
-        If TypeOf g Is DataGrid Then File.AppendAllText("/tmp/st/flag.log", sWhere & " " & GetType(DataGrid).GetField("setting_current_cell", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(g).ToString & vbLf)
     End Sub
 
     Private Function Grid(ByVal fr As Form) As Control
@@ -190,24 +181,7 @@ Public Class SetupTablesTests
         Dim g As Control = Grid(fr)
         If TypeOf g Is bsDataGrid Then
             CType(g, bsDataGrid).SelectRow(i)
-            Dim dg As DataGrid = CType(g, DataGrid)
-            Dim sEx As String = "flag=" & GetType(DataGrid).GetField("setting_current_cell", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dg).ToString & " "
-            sEx &= " proc=" & GetType(bsDataGrid).GetField("bIsProcessingCell", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dg).ToString
-            Try
-                sEx &= " cs=" & CType(g, bsDataGrid).TableStyles(0).GridColumnStyles(dg.CurrentCell.ColumnNumber).ReadOnly & " col=" & dg.CurrentCell.ColumnNumber & " ts=" & dg.TableStyles.Count & " gcs=" & CType(g, bsDataGrid).TableStyles(0).GridColumnStyles.Count
-            Catch ex As Exception
-                sEx &= ex.ToString
-            End Try
-            Try
-                dg.Select(i)
-                sEx &= "sel ok " & dg.CurrentRowIndex
-                dg.CurrentRowIndex = i
-                sEx &= "cur ok " & dg.CurrentRowIndex
-            Catch ex As Exception
-                sEx &= ex.ToString
-            End Try
-            Assert.True(dg.CurrentRowIndex = i, "DBG " & i & sEx & String.Join(" | ", MessageBoxes.Shown))
-            Assert.True(i = CType(g, bsDataGrid).CurrentRowIndex, "DBG rows=" & GetType(DataGrid).GetProperty("RowsCount", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dg, Nothing).ToString & " ro=" & dg.ReadOnly & " lm=" & CType(GetType(DataGrid).GetProperty("ListManager", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dg, Nothing), CurrencyManager).Count & " rc=" & CType(g, bsDataGrid).RowCount & " handle=" & dg.IsHandleCreated)
+            Assert.Equal(i, CType(g, bsDataGrid).CurrentRowIndex)
         Else
             Dim gv As DataGridView = CType(g, DataGridView)
             gv.ClearSelection()

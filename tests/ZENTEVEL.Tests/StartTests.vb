@@ -21,6 +21,8 @@ Friend Module StartFixture
         DbfDataPath = DataDir & Path.DirectorySeparatorChar
         IsDev = False
         IsUser = True
+        ' As FrMain sets it once it is built: the controls load their data.
+        IsDesign = False
         CN = New Constants
         RM = New ResourceManager
         RF = New RunnedForms()
@@ -63,6 +65,7 @@ Friend Module StartFixture
     End Function
 End Module
 
+<Collection("ZENTEVEL program")>
 Public Class StartTests
 
     ' Job 1: first start on an empty data folder creates the data files and the first user.
