@@ -13,6 +13,7 @@ Public Class FrReindex
     Private IsRunning As Boolean = False
     Private IsDone As Boolean = False
     Private IsAutoRun As Boolean
+    Private LastRefresh As Date = Date.MinValue
 
     Public Sub New()
         MyBase.New()
@@ -65,6 +66,9 @@ Public Class FrReindex
         If nValue > nMax Then nValue = nMax
         PrBar.Maximum = nMax
         PrBar.Value = nValue
+        ' Drawn at most 20 times a second: some callers report every field of every table.
+        If Math.Abs((Date.Now - LastRefresh).TotalMilliseconds) < 50 Then Return
+        LastRefresh = Date.Now
         Application.DoEvents()
     End Sub
 

@@ -620,7 +620,23 @@ Public Class RepSys
             e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
             e.Graphics.TextRenderingHint = TextRenderingHint.AntiAlias
 
-            _RenderCurrentPage(e.Graphics, oPage)
+            If IsPreview Then
+                _RenderCurrentPage(e.Graphics, oPage)
+            Else
+                ' mono's printer pages place text in points, not in the page's hundredths of an inch
+                ' as they do lines: the page is drawn on a picture (3 pixels to the hundredth) first.
+                Using oPicture As New Bitmap(e.PageBounds.Width * 3, e.PageBounds.Height * 3)
+                    oPicture.SetResolution(100, 100)
+                    Using oGraphics As Graphics = Graphics.FromImage(oPicture)
+                        oGraphics.Clear(Color.White)
+                        oGraphics.ScaleTransform(3, 3)
+                        oGraphics.SmoothingMode = SmoothingMode.AntiAlias
+                        oGraphics.TextRenderingHint = TextRenderingHint.AntiAlias
+                        _RenderCurrentPage(oGraphics, oPage)
+                    End Using
+                    e.Graphics.DrawImage(oPicture, 0, 0, e.PageBounds.Width, e.PageBounds.Height)
+                End Using
+            End If
 
             ' After the last page the counter goes back to the first page, so another print pass
             ' of the same document starts over instead of indexing past ENDPage.

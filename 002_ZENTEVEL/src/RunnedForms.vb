@@ -215,6 +215,9 @@ Public Class RunnedForms
         Exit Sub
       End If
     Next
+    ' mono disposes a closed MDI child twice and raises Disposed each time; a form that closes
+    ' itself here from Disposed would call itself without end.
+    If oForm.IsDisposed Then Exit Sub
     oForm.Close()
     oForm.Dispose()
     oForm = Nothing

@@ -90,19 +90,30 @@ Imports System.ComponentModel
 		End Set
 	End Property
 
+	Private tbWatched As DataTable
+
 	''' <summary>
 	''' mono's grid, when its list gets a row before the current one (the first row of an empty
-	''' list too), moves the current row before it has a row for the new item, fails inside, and
-	''' from then on ignores every move of the current row (its flags setting_current_cell and
-	''' from_positionchanged_handler stay set). The forms set the source again after each save:
-	''' the flags are cleared then.
+	''' list too), moves the current row before it has a grid row for the new item and fails
+	''' inside; from then on it ignores every move of the current row (its flags
+	''' setting_current_cell and from_positionchanged_handler stay set) and lists the old rows.
+	''' The table's RowChanged comes after that: the flags are cleared and the rows made again.
 	''' </summary>
 	Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
-		For Each sFlag As String In New String() {"setting_current_cell", "from_positionchanged_handler"}
-			Dim fi As System.Reflection.FieldInfo = GetType(DataGrid).GetField(sFlag, System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance)
-			If fi IsNot Nothing Then fi.SetValue(Me, False)
-		Next
+		If tbWatched IsNot Nothing Then RemoveHandler tbWatched.RowChanged, AddressOf TableRowChanged
+		tbWatched = If(TypeOf DataSource Is DataView, CType(DataSource, DataView).Table, TryCast(DataSource, DataTable))
+		If tbWatched IsNot Nothing Then AddHandler tbWatched.RowChanged, AddressOf TableRowChanged
 		MyBase.OnDataSourceChanged(e)
+	End Sub
+
+	Private Sub TableRowChanged(ByVal sender As Object, ByVal e As DataRowChangeEventArgs)
+		Dim nFlags As System.Reflection.BindingFlags = System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance
+		Dim fiRows As System.Reflection.FieldInfo = GetType(DataGrid).GetField("rows", nFlags)
+		If fiRows Is Nothing OrElse ListManager Is Nothing OrElse fiRows.GetValue(Me) Is Nothing Then Return
+		If CType(fiRows.GetValue(Me), Array).Length >= ListManager.Count Then Return
+		GetType(DataGrid).GetField("setting_current_cell", nFlags).SetValue(Me, False)
+		GetType(DataGrid).GetField("from_positionchanged_handler", nFlags).SetValue(Me, False)
+		ListManager.Refresh()
 	End Sub
 
 	''' <summary>
@@ -1218,8 +1229,9 @@ Imports System.ComponentModel
 	' alias to change to the first row if grid becomes visible
 	'-----------------------------------------------------------------------------
 	Private Sub Grid_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
-		' Runs only once, the first time visibility changes.
-		If IsNotCurrentCell Then
+		' Runs only once, the first time visibility changes with the grid's window made (a grid added
+		' to a form already shown turns visible before that, and mono refuses CurrentCell then).
+		If IsNotCurrentCell AndAlso IsHandleCreated Then
 			IsNotCurrentCell = False
 			If CurrentRowIndex >= 0 Then
 				' Moves the current cell off column 0 and highlights the first row.

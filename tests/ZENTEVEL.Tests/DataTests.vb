@@ -137,7 +137,6 @@ Public Class DataTests
         If Directory.Exists(sArchives) Then Directory.Delete(sArchives, True)
         Dim nId As Integer = AddPatient("ARCHIVED")
 
-        Dim sw As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew
         Dim frB As New FrBackup
         frB.Show()
         frB.TxArchivesPath.Text = sArchives
@@ -147,14 +146,12 @@ Public Class DataTests
         Assert.EndsWith("MED00001.CAB", MessageBoxes.LastShown())
         Assert.True(frB.IsDisposed)
 
-        File.AppendAllText("/tmp/dt-time.txt", "backup " & sw.ElapsedMilliseconds & vbLf)
         Assert.True(DM.Patient.DeleteRowById(nId))
         Assert.Equal(0, CountPatients("ARCHIVED"))
 
         ' Restore Archive lists the archive with what its INFO.TXT says (read back through CABARC).
         Dim frR As New FrRestore
         frR.Show()
-        File.AppendAllText("/tmp/dt-time.txt", "scan " & sw.ElapsedMilliseconds & vbLf)
         Dim dv As DataView = CType(frR.Grid1.DataSource, DataView)
         Assert.Equal(1, dv.Count)
         Assert.Equal("MED00001.CAB", CStr(dv(0)("FILENAME")))
@@ -163,7 +160,6 @@ Public Class DataTests
         MessageBoxes.Queue(DialogResult.Yes)
         frR.BtRestore.PerformClick()
         Assert.True(frR.IsDisposed, String.Join(" | ", MessageBoxes.Shown))
-        File.AppendAllText("/tmp/dt-time.txt", "restore " & sw.ElapsedMilliseconds & vbLf)
         ' The program would now start again (Menu [56]); the tests go on.
         Assert.True(IsNeedReRun)
         IsNeedReRun = False

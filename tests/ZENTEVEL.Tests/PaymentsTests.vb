@@ -116,6 +116,16 @@ Friend Module PaymentsFixture
     ''' The pages a report preview (RepSys) renders, counted by printing its document to a
     ''' preview controller.
     ''' </summary>
+    ''' <summary>
+    ''' As the menu does before a report: a printer is there and is the one the reports use (the
+    ''' first time the program says it takes the default printer and opens the reports set-up).
+    ''' </summary>
+    Friend Sub CheckPrinter()
+        Using oAnswer As New ModalAnswer(Sub(f) If TypeOf f Is FrReportsSetup Then f.Close())
+            Assert.True(Main.IsInstalledPrinters())
+        End Using
+    End Sub
+
     Friend Function PreviewPages(ByVal fr As FrPreviewRepSys) As Integer
         Dim Pages As New Drawing.Printing.PreviewPrintController
         fr.PreviewControl.Document.PrintController = Pages
@@ -359,13 +369,16 @@ Public Class PaymentsTests
         Dim IsAdded, IsListed, IsPreviewed As Boolean
         OnModal = Sub(f)
                       If TypeOf f Is FrStatements Then
+                          ' Later, from the dialog's own loop: Add opens a dialog of its own.
                           Dim fr As FrStatements = CType(f, FrStatements)
-                          fr.BtAdd.PerformClick()
-                          Dim dv As DataView = CType(fr.Grid1.DataSource, DataView)
-                          For Each rw As DataRowView In dv
-                              If CInt(rw("CLAIMSID")) = IdClaim Then IsListed = CBool(rw("_SELECT")) Else rw("_SELECT") = False
-                          Next
-                          fr.BtPrint.PerformClick()
+                          fr.BeginInvoke(New MethodInvoker(Sub()
+                                                               fr.BtAdd.PerformClick()
+                                                               Dim dv As DataView = CType(fr.Grid1.DataSource, DataView)
+                                                               For Each rw As DataRowView In dv
+                                                                   If CInt(rw("CLAIMSID")) = IdClaim Then IsListed = CBool(rw("_SELECT")) Else rw("_SELECT") = False
+                                                               Next
+                                                               fr.BtPrint.PerformClick()
+                                                           End Sub))
                       ElseIf TypeOf f Is FrStatementsAdd Then
                           Dim fr As FrStatementsAdd = CType(f, FrStatementsAdd)
                           For Each rw As DataRowView In CType(fr.Grid1.DataSource, DataView)
@@ -377,6 +390,7 @@ Public Class PaymentsTests
                           CType(f, FrRptStatements).BtPreview.PerformClick()
                       End If
                   End Sub
+        CheckPrinter()
         Statements.Run(oFrMain)
         OnModal = Nothing
         Assert.True(IsAdded)
@@ -401,7 +415,7 @@ Public Class PaymentsTests
                       If TypeOf f Is FrRptLabels Then
                           Dim fr As FrRptLabels = CType(f, FrRptLabels)
                           fr.RbPatients.Checked = True
-                          fr.BtOK.PerformClick()
+                          fr.BeginInvoke(New MethodInvoker(Sub() fr.BtOK.PerformClick()))
                       ElseIf TypeOf f Is FrLabels4Patient Then
                           Dim fr As FrLabels4Patient = CType(f, FrLabels4Patient)
                           For Each rw As DataRowView In CType(fr.Grid1.DataSource, DataView)
@@ -410,6 +424,7 @@ Public Class PaymentsTests
                           fr.BtPrint.PerformClick()
                       End If
                   End Sub
+        CheckPrinter()
         Reports.RptLabels.RunReport()
         OnModal = Nothing
         Assert.True(IsChosen)

@@ -49,8 +49,8 @@ Public MustInherit Class ReportsFixture
         AddRow(DM.Phys, "ID", IdProvider, "CODE", "RPTPROV", "LASTNAME", "Reed", "FIRSTNAME", "Rita", "PROVIDER", True, "TITLE", "MD", "TAXID", "361234599")
         IdInsur = AddRow(DM.Insur, "CODE", "RPTINS", "NAME", "Report Insurance", "IDENTIF", "RPTPAYER")
         IdInsurEmpty = AddRow(DM.Insur, "CODE", "RPTNOINS", "NAME", "Nobody Insurance")
-        IdProc1 = AddRow(DM.ProcCode, "CODE", "R0001", "NAME", "Report visit", "DOLLARS", 100D)
-        IdProc2 = AddRow(DM.ProcCode, "CODE", "R0002", "NAME", "Report lab", "DOLLARS", 40D)
+        IdProc1 = AddRow(DM.ProcCode, "CODE", "R0001", "NAME", "Report visit", "ISDOLLARS", True, "DOLLARS", 100D)
+        IdProc2 = AddRow(DM.ProcCode, "CODE", "R0002", "NAME", "Report lab", "ISDOLLARS", True, "DOLLARS", 40D, "ISTAX", True, "TAX", 3D)
         IdPayType = AddRow(DM.PayType, "NAME", "Report write-off")
         Dim Diag As arDiagCodes.drDiagCode = DM.Diagnos.GetNewDiagCode()
         Diag.Code = "R51.9" : Diag.Name = "Headache" : Diag.SCut = "R519"
@@ -72,6 +72,12 @@ Public MustInherit Class ReportsFixture
         ' Ben: 100 charged, the insurance pays 120 (a credit of 20).
         IdClaim2 = AddClaim(IdPatient2, New Integer() {IdProc1}, New Decimal() {100D})
         AddPaynAdj(IdClaim2, IdPatient2, CN_PAYMENT_1, CN_PRIMARY_1, 120D, New Date(2023, 3, 23), 0)
+        ' Ben leaves a copay of 15 not yet used (the patient's Copay window, New).
+        Dim frCopay As New FrCopayEdit(0, IdPatient2, "", "Brook, Ben", "")
+        frCopay.Show()
+        frCopay.TxDate.Value = New Date(2023, 3, 6)
+        frCopay.TxAmount.Value = 15D
+        frCopay.BtSave.PerformClick()
     End Sub
 
     ''' <summary>
@@ -103,7 +109,7 @@ Public MustInherit Class ReportsFixture
         fr.CmState.Text = "IL"
         fr.CmSex.SelectedIndex = 0
         fr.TxDOB.Value = dDOB
-        fr.TxPhone1.Text = "(312)555-0" & CStr(100 + sLastName.Length)
+        fr.TxPhone1.Value = "(312)555-0" & CStr(100 + sFirstName.Length)
         fr.CmProvider.Value = IdProvider
         fr.CmProvRef.Value = IdReferring
         fr.BtSave.PerformClick()
@@ -171,9 +177,13 @@ Public MustInherit Class ReportsFixture
         Friend Pages As Integer
         Friend Messages As New List(Of String)
 
+        ''' <summary>
+        ''' A text of the pages is sText (a number) or holds it (a text with letters).
+        ''' </summary>
         Friend Function Has(ByVal sText As String) As Boolean
             For Each s As String In Texts
-                If s IsNot Nothing AndAlso s.Contains(sText) Then Return True
+                If s Is Nothing Then Continue For
+                If s.Trim = sText OrElse (sText.Any(Function(c) Char.IsLetter(c)) AndAlso s.Contains(sText)) Then Return True
             Next
             Return False
         End Function
@@ -269,14 +279,27 @@ Public MustInherit Class ReportsFixture
     ''' ticked, the others not, then OK.
     ''' </summary>
     Friend Shared Sub TickAndOK(ByVal fr As Form, ByVal sIdColumn As String, ByVal ParamArray aIds() As Integer)
-        Dim Grid As Control = CType(fr.GetType.GetField("_Grid1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fr), Control)
+        Dim Grid As Control = CType(Member(fr, "Grid1"), Control)
         Dim oSource As Object = Grid.GetType.GetProperty("DataSource").GetValue(Grid, Nothing)
         Dim dv As DataView = If(TypeOf oSource Is DataView, CType(oSource, DataView), CType(oSource, DataTable).DefaultView)
         For Each rw As DataRowView In dv
             rw("_SELECT") = Array.IndexOf(aIds, CInt(rw(sIdColumn))) >= 0
         Next
-        CType(fr.GetType.GetField("_BtOk", BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.IgnoreCase).GetValue(fr), Button).PerformClick()
+        CType(Member(fr, "BtOk"), Button).PerformClick()
     End Sub
+
+    ''' <summary>
+    ''' A control of the form (its WithEvents field, in the form's class or a base form).
+    ''' </summary>
+    Private Shared Function Member(ByVal fr As Form, ByVal sName As String) As Object
+        Dim t As Type = fr.GetType
+        Do While t IsNot Nothing
+            Dim fi As System.Reflection.FieldInfo = t.GetField("_" & sName, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.IgnoreCase Or BindingFlags.DeclaredOnly)
+            If fi IsNot Nothing Then Return fi.GetValue(fr)
+            t = t.BaseType
+        Loop
+        Return Nothing
+    End Function
 
     Private Shared Sub PrintDialogOK(ByVal f As Form)
         If f.AcceptButton IsNot Nothing Then
@@ -339,7 +362,7 @@ Public Class ReportsTests
         Assert.True(oData.LoadData(oParams))
         Assert.Equal(1, oData.Tables("DATA").Rows.Count)
         Assert.Equal("Ashby, Alice", oData.Tables("DATA").Rows(0)("PATIENT"))
-        Assert.Equal("Report write-off", oData.Tables("DATA").Rows(0)("TYPE"))
+        Assert.Equal("Report write-off", CStr(oData.Tables("DATA").Rows(0)("TYPE")).Trim)
         Assert.Equal(20D, CDec(oData.Tables("TOTALS").Rows(0)("AMOUNT")))
         Assert.Equal(140D, CDec(oData.Tables("TOTALS").Rows(0)("CHARGE")))
 
@@ -350,14 +373,14 @@ Public Class ReportsTests
                                                                            fr.CmInsurance.Value = IdInsur
                                                                            fr.BtOK.PerformClick()
                                                                        End Sub)
-            If dFrom = FromDate Then AssertShows(oRun, "Ashby, Alice", "Report write-off", "20.00", "140.00") Else AssertNoData(oRun)
+            If dFrom = FromDate Then AssertShows(oRun, "Ashby, Alice", "Report write-off", "20.00", "140.00", "Totals:") Else AssertNoData(oRun)
         Next
     End Sub
 
     ' [1002] Aging: the provider's open balances by age (the claims are over 90 days old).
     <Fact>
     Public Sub Aging()
-        AssertShows(RunMenu(Of FrRptAging)(1002, Sub(fr) RunProviders(fr.Grid1, fr.BtOk, IdProvider)), "Ashby", "30.00")
+        AssertShows(RunMenu(Of FrRptAging)(1002, Sub(fr) RunProviders(fr.Grid1, fr.BtOk, IdProvider)), "Ashby, Alice", "Brook, Ben", "30", "-20", ">90 days")
         AssertShowsNone(RunMenu(Of FrRptAging)(1002, Sub(fr) RunProviders(fr.Grid1, fr.BtOk, IdProvEmpty)), "Ashby", "Brook")
     End Sub
 
@@ -370,7 +393,7 @@ Public Class ReportsTests
                                                                               fr.TxYearFrom.Value = nYear
                                                                               RunProviders(fr.Grid1, fr.BtOk, IdProvider)
                                                                           End Sub)
-            If nYear = 2023 Then AssertShows(oRun, "210.00") Else AssertShowsNone(oRun, "210.00")
+            If nYear = 2023 Then AssertShows(oRun, "Ashby, Alice", "80.00", "10.00", "120.00", "240", "210") Else AssertShowsNone(oRun, "80.00", "120.00")
         Next
     End Sub
 
@@ -382,7 +405,7 @@ Public Class ReportsTests
                                                                           fr.TxFrom.Value = dDay : fr.TxTo.Value = dDay
                                                                           fr.BtOk.PerformClick()
                                                                       End Sub)
-            If dDay = Today Then AssertShows(oRun, "demo") Else AssertShowsNone(oRun, "demo")
+            If dDay = Today Then AssertShows(oRun, "Log In", "DEMO") Else AssertNoData(oRun)
         Next
     End Sub
 
@@ -394,7 +417,7 @@ Public Class ReportsTests
     End Sub
 
     Private Shared Sub RunDays(ByVal fr As FrBirthdays, ByVal sFrom As String, ByVal sTo As String)
-        fr.TxFrom.Text = sFrom : fr.TxTo.Text = sTo
+        fr.TxFrom.Value = sFrom : fr.TxTo.Value = sTo
         fr.BtOk.PerformClick()
     End Sub
 
@@ -403,13 +426,13 @@ Public Class ReportsTests
     Public Sub Charges()
         For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
             Dim oRun As ReportRun = RunMenu(Of FrRptCharges)(1005, Sub(fr)
-                                                                       fr.RbProvider.Checked = True : fr.RbDOS.Checked = True
+                                                                       fr.RbProvider.PerformClick() : fr.RbDOS.PerformClick()
                                                                        fr.CmProvider.Value = IdProvider
                                                                        fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
                                                                        fr.ChProcedures.Checked = False
                                                                        fr.BtOK.PerformClick()
                                                                    End Sub)
-            If dFrom = FromDate Then AssertShows(oRun, "Ashby", "Brook", "R0001", "240.00") Else AssertNoData(oRun, "There is no data to print for provider")
+            If dFrom = FromDate Then AssertShows(oRun, "Ashby, Alice", "Brook, Ben", "R0001, R0002", "140.00", "100.00", "240") Else AssertNoData(oRun, "There is no data to print for provider")
         Next
     End Sub
 
@@ -469,6 +492,7 @@ Public Class ReportsTests
                                                                        fr.CmProvider.Value = IdProvider
                                                                        fr.CmMonthFrom.SelectedIndex = 2 : fr.TxYearFrom.Value = nYear
                                                                        fr.CmMonthYTD.SelectedIndex = 2 : fr.TxYearYTD.Value = nYear
+                                                                       fr.ChAdjustments.Checked = True
                                                                        fr.BtOk.PerformClick()
                                                                    End Sub)
             If nYear = 2023 Then AssertShows(oRun, "240.00", "210.00", "20.00") Else AssertShowsNone(oRun, "240.00")
@@ -489,7 +513,7 @@ Public Class ReportsTests
                                                                              fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
                                                                              TickAndOK(fr, "ID", IdPatient1)
                                                                          End Sub)
-            If dFrom = FromDate Then AssertShows(oRun, "Ashby", "140.00", "80.00", "30.00") Else AssertShowsNone(oRun, "140.00")
+            If dFrom = FromDate Then AssertShows(oRun, "Ashby, Alice", "Total Charges:", "140.00", "80.00", "10.00", "Report write-off", "Amount Due:", "30") Else AssertShowsNone(oRun, "140.00", "Report write-off")
         Next
     End Sub
 
@@ -499,7 +523,7 @@ Public Class ReportsTests
         For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
             Dim oRun As ReportRun = RunMenu(Of Form)(1014, Sub(f)
                                                                Dim fr As FrRptPayments = CType(f, FrRptPayments)
-                                                               fr.RbFileDate.Checked = True : fr.RbProvider.Checked = True
+                                                               fr.RbFileDate.PerformClick() : fr.RbProvider.PerformClick()
                                                                fr.CmProvider.Value = IdProvider
                                                                fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
                                                                fr.BtOK.PerformClick()
@@ -524,7 +548,7 @@ Public Class ReportsTests
     ' [1016] Procedures Codes List: the list of procedure codes and fees.
     <Fact>
     Public Sub ProcedureCodesList()
-        AssertShows(RunMenu(Of Form)(1016, Nothing), "R0001", "Report visit", "100.00")
+        AssertShows(RunMenu(Of Form)(1016, Nothing), "R0001", "Report visit", "100.00", "R0002", "40.00", "3.00")
     End Sub
 
     ' [1017] Recall: the patients whose last visit was in the month, as a telephone list.
@@ -532,7 +556,7 @@ Public Class ReportsTests
     Public Sub Recall()
         For Each nYear As Integer In New Integer() {2023, 2001}
             Dim oRun As ReportRun = RunMenu(Of FrRecall)(1017, Sub(fr)
-                                                                   fr.RbLastVisit.Checked = True : fr.RbTelephoneList.Checked = True
+                                                                   fr.RbLastVisit.PerformClick() : fr.RbTelephoneList.PerformClick()
                                                                    fr.CmMonthFrom.SelectedIndex = 2 : fr.TxYearFrom.Value = nYear
                                                                    fr.BtFind.PerformClick()
                                                                    TickAndOK(fr, "IDPATIENT", IdPatient1, IdPatient2)
@@ -542,16 +566,16 @@ Public Class ReportsTests
         Next
     End Sub
 
-    ' [1018] Referrals: the patients referred to the provider in the range.
+    ' [1018] Referrals: the provider's patients that came in the range (today), by referring doctor.
     <Fact>
     Public Sub Referrals()
-        For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
+        For Each dFrom As Date In New Date() {Today, EmptyFrom}
             Dim oRun As ReportRun = RunMenu(Of FrReferrals)(1018, Sub(fr)
                                                                       fr.CmProvider.Value = IdProvider
-                                                                      fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
+                                                                      fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom
                                                                       fr.BtOk.PerformClick()
                                                                   End Sub)
-            If dFrom = FromDate Then AssertShows(oRun, "Ross", "Ashby") Else AssertShowsNone(oRun, "Ashby")
+            If dFrom = Today Then AssertShows(oRun, "Ross, Ray", "2") Else AssertShowsNone(oRun, "Ross, Ray")
         Next
     End Sub
 
@@ -563,7 +587,7 @@ Public Class ReportsTests
         Dim oRun As ReportRun = RunReport(Sub()
                                               Dim fr As New FrSuperBill
                                               RF.Run(fr)
-                                              fr.RbSelected.Checked = True : fr.RbLastVisit.Checked = True
+                                              fr.RbSelected.PerformClick()
                                               SelectBound(fr.Grid1, Function(o) CType(o, arDiagCodes.drDiagCode).Id = IdDiag)
                                               SelectBound(fr.Grid2, Function(o) CType(o, arProcs.drProc).Id = IdProc1)
                                               fr.BtOk.PerformClick()
@@ -574,7 +598,7 @@ Public Class ReportsTests
     ' [1022] Telephone list: the chosen patients' telephones.
     <Fact>
     Public Sub TelephoneList()
-        AssertShows(RunMenu(Of Form)(1022, Sub(f) TickAndOK(f, "ID", IdPatient1, IdPatient2)), "Ashby", "Brook", "555-0105")
+        AssertShows(RunMenu(Of Form)(1022, Sub(f) TickAndOK(f, "ID", IdPatient1, IdPatient2)), "Ashby, Alice", "Brook, Ben", "04/07/1980", "(312)555-0105", "(312)555-0103")
     End Sub
 
     ' [1024] Transactions: the provider's charges, payments and adjustments in the range.
@@ -583,8 +607,8 @@ Public Class ReportsTests
         For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
             Dim oRun As ReportRun = RunMenu(Of Form)(1024, Sub(f)
                                                                Dim fr As FrRptTransact = CType(f, FrRptTransact)
-                                                               fr.RbDate.Checked = True : fr.RbFileDate.Checked = True
-                                                               fr.RbDetail.Checked = True : fr.RbProvider.Checked = True
+                                                               fr.RbDate.PerformClick() : fr.RbDOS.PerformClick()
+                                                               fr.RbDetail.PerformClick() : fr.RbProvider.PerformClick()
                                                                fr.CmProvider.Value = IdProvider
                                                                fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
                                                                fr.BtOK.PerformClick()
@@ -596,13 +620,13 @@ Public Class ReportsTests
     ' [1025] Users List: the program's users.
     <Fact>
     Public Sub UsersList()
-        AssertShows(RunMenu(Of Form)(1025, Nothing), "demo")
+        AssertShows(RunMenu(Of Form)(1025, Nothing), "Demo, Demo", "DEMO")
     End Sub
 
-    ' [1026] Referring Physician: the chosen referring doctors and their patients.
+    ' [1026] Referring Physician: the chosen referring doctors' data.
     <Fact>
     Public Sub ReferringPhysician()
-        AssertShows(RunMenu(Of FrReferringPhysician)(1026, Sub(fr) TickAndOK(fr, "ID", IdReferring)), "Ross", "Ashby", "Brook")
+        AssertShows(RunMenu(Of FrReferringPhysician)(1026, Sub(fr) TickAndOK(fr, "ID", IdReferring)), "RPTREF", "Ross", "Ray")
     End Sub
 
     ' [1027] Providers: the chosen providers' data.
@@ -611,10 +635,10 @@ Public Class ReportsTests
         AssertShows(RunMenu(Of FrProvidersRep)(1027, Sub(fr) TickAndOK(fr, "ID", IdProvider)), "Reed", "RPTPROV")
     End Sub
 
-    ' [1028] Credit Balance: the provider's patients who paid more than charged.
+    ' [1028] Credit Balance: the provider's patients' copays not yet used.
     <Fact>
     Public Sub CreditBalance()
-        AssertShows(RunMenu(Of FrRptCreditBalance)(1028, Sub(fr) TickAndOK(fr, "ID", IdProvider)), "Brook", "20.00")
+        AssertShows(RunMenu(Of FrRptCreditBalance)(1028, Sub(fr) TickAndOK(fr, "ID", IdProvider)), "Brook, Ben", "RPTPROV", "03/06/2023", "15", "Totals:")
         AssertShowsNone(RunMenu(Of FrRptCreditBalance)(1028, Sub(fr) TickAndOK(fr, "ID", IdProvEmpty)), "Brook")
     End Sub
 
@@ -629,12 +653,12 @@ Public Class ReportsTests
     Public Sub SalesTax()
         For Each dFrom As Date In New Date() {FromDate, EmptyFrom}
             Dim oRun As ReportRun = RunMenu(Of FrRptSalesTax)(1030, Sub(fr)
-                                                                        fr.RbDOS.Checked = True
+                                                                        fr.RbDOS.PerformClick()
                                                                         fr.CmProvider.Value = IdProvider
                                                                         fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
                                                                         fr.BtOK.PerformClick()
                                                                     End Sub)
-            If dFrom = FromDate Then AssertShows(oRun, "Ashby", "240.00") Else AssertShowsNone(oRun, "Ashby")
+            If dFrom = FromDate Then AssertShows(oRun, "Ashby, Alice", "40.00") Else AssertShowsNone(oRun, "Ashby, Alice")
         Next
     End Sub
 
@@ -651,7 +675,7 @@ Public Class ReportsTests
         Next
     End Sub
 
-    ' Electronic payments: an 835 file for Alice's claim, viewed before it is saved.
+    ' Electronic payments: an 835 file paying Alice's claim, viewed before it is saved.
     <Fact>
     Public Sub ElectronicPayments()
         Dim sFile As String = Path.Combine(StartFixture.DataDir, "RPT835.TXT")
@@ -663,14 +687,15 @@ Public Class ReportsTests
             "CLP*" & CStr(DM.Patient.GetRowById1(IdPatient1)("PAN")).Trim & "*1*140*25*5*MC*RPTCLAIM~NM1*QC*1*ASHBY*ALICE****MI*RPT-Ashby~" & _
             "SVC*HC:R0002*40*25**1~DTM*472*20230306~CAS*CO*45*15~" & _
             "SE*14*0001~GE*1*1~IEA*1*000000001~")
-        Dim oRun As ReportRun = RunReport(Sub()
-                                              Dim fr As New FrEPImport
-                                              RF.Run(fr)
-                                              fr.TxFileName.Text = sFile
-                                              fr.BtOK.PerformClick()
-                                              fr.Close()
-                                          End Sub)
-        AssertShows(oRun, "Electronic Payment", "Report Insurance", "ASHBY", "25.00")
+        ' As the import window's View Report reads the file (FrEPImport.BtOK_Click).
+        Dim oParams As New RptEPayments.RptParams
+        oParams.FileInfo = EP.GetGeneralData(sFile)
+        oParams.Claims = EP.GetClaimsData(sFile, Nothing)
+        Assert.Equal(1, oParams.Claims.Count)
+        Assert.Equal(IdClaim1, oParams.Claims(0).IdClaim)
+        Assert.Equal(25D, oParams.Claims(0).AmtPaid)
+        Dim oRun As ReportRun = RunReport(Sub() Call New RptEPayments(oParams).RunReport())
+        AssertShows(oRun, "Electronic Payment", "Report Insurance", "Ashby, Alice", "R0002", "40.00", "25.00", "15.00", "140.00")
     End Sub
 
 End Class
