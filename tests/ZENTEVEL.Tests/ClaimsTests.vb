@@ -16,7 +16,6 @@ Friend Module ClaimsFixture
         Using oAnswer As New ModalAnswer(Nothing)
             StartFixture.Init()
             ' The program's globals a running program has: licence (demo), user, main window.
-            If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
             Assert.True(SC.Login("demo", "demo"))
             If oFrMain Is Nothing Then
                 US.SetUser(IdUser)

@@ -14,7 +14,6 @@ Public Class DocumentsImportTests
 
     Public Sub New()
         StartFixture.Init()
-        If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
         Assert.True(SC.Login("demo", "demo"))
         US.SetUser(IdUser)
         Answer = New ModalAnswer(Sub(f) If OnModal IsNot Nothing Then OnModal(f))

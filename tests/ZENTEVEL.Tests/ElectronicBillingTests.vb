@@ -16,7 +16,6 @@ Friend Module EBFixture
     Friend Sub Init()
         StartFixture.Init()
         If IsReady Then Return
-        If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
         SC.Login("demo", "demo")
         Dim rwState As DataRow = DM.GetDataRow("select ID from STATES")
         Dim IdState As Integer

@@ -14,7 +14,6 @@ Public Class MainWindowTests
 
     Public Sub New()
         StartFixture.Init()
-        If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
         Assert.True(SC.Login("demo", "demo"))
         ' As the README's start: outside programs (IExplore.exe) are started from the program's folder.
         Environment.CurrentDirectory = ExePath

@@ -55,7 +55,6 @@ Public Class PatientsTests
     Public Sub New()
         Answer = New ModalAnswer(Sub(f) If OnModal IsNot Nothing Then OnModal(f))
         StartFixture.Init()
-        If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
         ' As the main window sets them when it opens (FrMain.FormNew).
         IsDesign = False
         IsNotDesign = True

@@ -25,7 +25,6 @@ Public MustInherit Class ReportsFixture
         If IsReady Then Return
         Using oAnswer As New ModalAnswer(Sub(f) If OnModal IsNot Nothing Then OnModal(f))
             StartFixture.Init()
-            If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
             Assert.True(SC.Login("demo", "demo"))
             If oFrMain Is Nothing Then
                 US.SetUser(IdUser)

@@ -90,7 +90,8 @@ Public Class SetupTablesTests
             IsDone = True
             FillAndLeave(frEdit, Fill)
         End If
-        Assert.True(IsDone, sButton & " opened no window. " & String.Join(" | ", MessageBoxes.Shown))
+        Dim gg As Control = Grid(fr)
+        Assert.True(IsDone, sButton & " opened no window. " & If(TypeOf gg Is DataGridView, "sel=" & CType(gg, DataGridView).SelectedRows.Count & " cur=" & If(CType(gg, DataGridView).CurrentCell Is Nothing, -1, CType(gg, DataGridView).CurrentCell.RowIndex) & " rows=" & CType(gg, DataGridView).Rows.Count & " " & String.Join(";", Rows(fr)), "") & " cm=" & CStr(fr.GetType.GetProperty("CmType", BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Public).GetValue(fr, Nothing).Value))
     End Sub
 
     Private Sub FillAndLeave(ByVal f As Form, ByVal Fill As Action(Of Form))
@@ -221,130 +222,88 @@ Public Class SetupTablesTests
     Private Function NotListed(ByVal aRows As List(Of String), ByVal sValue As String) As Boolean
         Return Not Listed(aRows, sValue)
     End Function
+
+    ''' <summary>
+    ''' The user's round on a screen: adds sCode1 and sCode2, is refused a record with an empty
+    ''' code (sEmpty: the message shown, "" for none; Nothing where the form takes an empty code)
+    ''' and one with sCode1 again (sDuplicate, Nothing where the form has no such check), renames
+    ''' sCode1, deletes sCode2 and opens the screen again. Fill(code, name) fills the edit window
+    ''' and clicks its Save.
+    ''' </summary>
+    Private Sub WorkScreen(ByVal Open As Func(Of Form), ByVal Fill As Func(Of String, String, Action(Of Form)), ByVal sCode1 As String, ByVal sCode2 As String, ByVal sDuplicate As String, Optional ByVal sEmpty As String = "")
+        Dim fr As Form = Open()
+        Add(fr, Fill(sCode1, "One " & sCode1))
+        Add(fr, Fill(sCode2, "Two " & sCode2))
+        If sEmpty IsNot Nothing Then Refused(fr, Fill("", "No code"), sEmpty)
+        If sDuplicate IsNot Nothing Then Refused(fr, Fill(sCode1, "Again"), sDuplicate)
+        Edit(fr, sCode1, Fill(sCode1, "Renamed " & sCode1))
+        Delete(fr, sCode2)
+        Dim aRows As List(Of String) = Reopen(fr, Open)
+        Assert.True(Listed(aRows, sCode1, "Renamed " & sCode1), String.Join(vbLf, aRows))
+        Assert.True(NotListed(aRows, sCode2), String.Join(vbLf, aRows))
+        Assert.True(NotListed(aRows, "No code"), String.Join(vbLf, aRows))
+        Assert.True(NotListed(aRows, "Again"), String.Join(vbLf, aRows))
+    End Sub
+
+    ''' <summary>
+    ''' Fill for the edit windows whose code and name boxes are TxCode and sNameBox.
+    ''' </summary>
+    Private Function FillCodeName(ByVal sNameBox As String) As Func(Of String, String, Action(Of Form))
+        Return Function(sCode, sName) Sub(f)
+                                          Ctl(Of Control)(f, "TxCode").Text = sCode
+                                          Ctl(Of Control)(f, sNameBox).Text = sName
+                                          Ctl(Of Button)(f, "BtSave").PerformClick()
+                                      End Sub
+    End Function
 #End Region
 
     <Fact>
     Public Sub Facility()
-        Dim Fill As Func(Of String, String, Action(Of Form)) = Function(sCode, sName) Sub(f)
-                                                                                         Dim fe As FrFacilityEdit = CType(f, FrFacilityEdit)
-                                                                                         fe.TxCode.Text = sCode
-                                                                                         fe.TxFacility.Text = sName
-                                                                                         fe.BtSave.PerformClick()
-                                                                                     End Sub
-        Dim fr As Form = OpenScreen(9)
-        Add(fr, Fill("FAC1", "North Clinic"))
-        Add(fr, Fill("FAC2", "South Clinic"))
-        Refused(fr, Fill("", "No Code Clinic"), "")
-        Refused(fr, Fill("FAC1", "Again Clinic"), "Code FAC1  already exist, please enter another")
-        Edit(fr, "FAC1", Sub(f)
-                             CType(f, FrFacilityEdit).TxFacility.Text = "North Annex"
-                             CType(f, FrFacilityEdit).BtSave.PerformClick()
-                         End Sub)
-        Delete(fr, "FAC2")
-        Dim aRows As List(Of String) = Reopen(fr, Function() OpenScreen(9))
-        Assert.True(Listed(aRows, "FAC1", "North Annex"), String.Join(vbLf, aRows))
-        Assert.True(NotListed(aRows, "FAC2"))
-        Assert.True(NotListed(aRows, "No Code Clinic"))
-        Assert.True(NotListed(aRows, "Again Clinic"))
+        WorkScreen(Function() OpenScreen(9), FillCodeName("TxFacility"), "FAC1", "FAC2", "Code FAC1  already exist, please enter another")
     End Sub
 
     <Fact>
     Public Sub Insurance()
-        Dim Fill As Func(Of String, String, Action(Of Form)) = Function(sCode, sName) Sub(f)
-                                                                                         Dim fe As FrInsurEdit = CType(f, FrInsurEdit)
-                                                                                         fe.TxCode.Text = sCode
-                                                                                         fe.TxName.Text = sName
-                                                                                         fe.BtSave.PerformClick()
-                                                                                     End Sub
-        Dim fr As Form = OpenScreen(24)
-        Add(fr, Fill("INS1", "First Mutual"))
-        Add(fr, Fill("INS2", "Second Mutual"))
-        Refused(fr, Fill("", "No Code Mutual"), "")
-        Refused(fr, Fill("INS1", "Again Mutual"), "Code INS1 already exist, please enter another")
-        Edit(fr, "INS1", Sub(f)
-                             CType(f, FrInsurEdit).TxName.Text = "First Mutual Plus"
-                             CType(f, FrInsurEdit).BtSave.PerformClick()
-                         End Sub)
-        Delete(fr, "INS2")
-        Dim aRows As List(Of String) = Reopen(fr, Function() OpenScreen(24))
-        Assert.True(Listed(aRows, "INS1", "First Mutual Plus"), String.Join(vbLf, aRows))
-        Assert.True(NotListed(aRows, "INS2"))
-        Assert.True(NotListed(aRows, "No Code Mutual"))
-        Assert.True(NotListed(aRows, "Again Mutual"))
+        WorkScreen(Function() OpenScreen(24), FillCodeName("TxName"), "INS1", "INS2", "Code INS1 already exist, please enter another")
     End Sub
 
     <Fact>
     Public Sub Diagnosis()
-        Dim Fill As Func(Of String, String, Action(Of Form)) = Function(sCode, sName) Sub(f)
-                                                                                         Dim fe As FrDiagCodeEdit = CType(f, FrDiagCodeEdit)
-                                                                                         fe.TxCode.Text = sCode
-                                                                                         fe.TxName.Text = sName
-                                                                                         fe.BtSave.PerformClick()
-                                                                                     End Sub
-        Dim fr As Form = OpenScreen(6)
-        Add(fr, Fill("E11.9", "Diabetes"))
-        Add(fr, Fill("I10", "Hypertension"))
-        Refused(fr, Fill("", "No Code Disease"), "")
-        Refused(fr, Fill("E11.9", "Again Disease"), "Code E11.9  already exist, please enter another")
-        Edit(fr, "E11.9", Sub(f)
-                              CType(f, FrDiagCodeEdit).TxName.Text = "Type 2 diabetes"
-                              CType(f, FrDiagCodeEdit).BtSave.PerformClick()
-                          End Sub)
-        Delete(fr, "I10")
-        Dim aRows As List(Of String) = Reopen(fr, Function() OpenScreen(6))
-        Assert.True(Listed(aRows, "E11.9", "Type 2 diabetes"), String.Join(vbLf, aRows))
-        Assert.True(NotListed(aRows, "I10"))
-        Assert.True(NotListed(aRows, "No Code Disease"))
-        Assert.True(NotListed(aRows, "Again Disease"))
+        WorkScreen(Function() OpenScreen(6), FillCodeName("TxName"), "E11.9", "I10", "Code E11.9  already exist, please enter another")
     End Sub
 
     <Fact>
     Public Sub Clearinghouse()
-        Dim Fill As Func(Of String, String, Action(Of Form)) = Function(sCode, sName) Sub(f)
-                                                                                         Dim fe As FrMedicareEdit = CType(f, FrMedicareEdit)
-                                                                                         fe.TxCode.Text = sCode
-                                                                                         fe.TxReceiver.Text = sName
-                                                                                         fe.BtSave.PerformClick()
-                                                                                     End Sub
-        Dim fr As Form = OpenScreen(28)
-        Add(fr, Fill("CLH1", "First House"))
-        Add(fr, Fill("CLH2", "Second House"))
         ' Its form checks only for an empty code.
-        Refused(fr, Fill("", "No Code House"), "")
-        Edit(fr, "CLH1", Sub(f)
-                             CType(f, FrMedicareEdit).TxReceiver.Text = "First House East"
-                             CType(f, FrMedicareEdit).BtSave.PerformClick()
-                         End Sub)
-        Delete(fr, "CLH2")
-        Dim aRows As List(Of String) = Reopen(fr, Function() OpenScreen(28))
-        Assert.True(Listed(aRows, "CLH1", "First House East"), String.Join(vbLf, aRows))
-        Assert.True(NotListed(aRows, "CLH2"))
-        Assert.True(NotListed(aRows, "No Code House"))
+        WorkScreen(Function() OpenScreen(28), FillCodeName("TxReceiver"), "CLH1", "CLH2", Nothing)
     End Sub
 
     <Fact>
     Public Sub Modifier()
-        Dim Fill As Func(Of String, String, Action(Of Form)) = Function(sCode, sName) Sub(f)
-                                                                                         Dim fe As FrModifierEdit = CType(f, FrModifierEdit)
-                                                                                         fe.TxCode.Text = sCode
-                                                                                         fe.TxName.Text = sName
-                                                                                         fe.BtSave.PerformClick()
-                                                                                     End Sub
-        Dim fr As Form = OpenScreen(54)
-        Add(fr, Fill("M1", "Left side"))
-        Add(fr, Fill("M2", "Right side"))
-        Refused(fr, Fill("", "No Code Side"), "")
-        Refused(fr, Fill("M1", "Again Side"), "Code M1  already exist, please enter another")
-        Edit(fr, "M1", Sub(f)
-                           CType(f, FrModifierEdit).TxName.Text = "Left side only"
-                           CType(f, FrModifierEdit).BtSave.PerformClick()
-                       End Sub)
-        Delete(fr, "M2")
-        Dim aRows As List(Of String) = Reopen(fr, Function() OpenScreen(54))
-        Assert.True(Listed(aRows, "M1", "Left side only"), String.Join(vbLf, aRows))
-        Assert.True(NotListed(aRows, "M2"))
-        Assert.True(NotListed(aRows, "No Code Side"))
-        Assert.True(NotListed(aRows, "Again Side"))
+        WorkScreen(Function() OpenScreen(54), FillCodeName("TxName"), "M1", "M2", "Code M1  already exist, please enter another")
+    End Sub
+
+    <Fact>
+    Public Sub PatientGroups()
+        ' Its form checks only for an empty code.
+        WorkScreen(Function() OpenScreen(86), FillCodeName("TxName"), "PG1", "PG2", Nothing)
+    End Sub
+
+    ' UB-04 codes, admission and billing types are behind the licence (EnbUB04): their forms are
+    ' opened directly.
+    <Fact>
+    Public Sub UB04Codes()
+        WorkScreen(Function() OpenForm(New FrUB04), FillCodeName("TxScut"), "UB1", "UB2", "Code : UB1 is already in use, please enter unique code.")
+    End Sub
+
+    <Fact>
+    Public Sub AdmissionTypes()
+        WorkScreen(Function() OpenForm(New FrAdmTypes), FillCodeName("TxName"), "A1", "A2", "Code A1  already exist, please enter another")
+    End Sub
+
+    <Fact>
+    Public Sub BillingTypes()
+        WorkScreen(Function() OpenForm(New FrBillTypes), FillCodeName("TxName"), "B1", "B2", "Code : B1 is already in use, please enter unique code.")
     End Sub
 
 End Class

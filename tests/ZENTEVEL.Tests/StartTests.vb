@@ -51,6 +51,8 @@ Friend Module StartFixture
         fr.Dispose()
         IsReindex = False
         SI = New SysInfo
+        ' No key file beside the tests: demo mode, as at the program's start.
+        LC = New License(ExePath & LicFileName)
         IsReady = True
     End Sub
 
