@@ -224,6 +224,8 @@ Public Class FrStatements
 
         fr.Dispose()
         fr = Nothing
+        ' Print follows the rows now listed (it starts disabled on an empty list).
+        SetControls()
 
         Grid1.Focus()
 

@@ -86,7 +86,7 @@ Partial Class FrUB04
         '
         Me.BtEdit.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(236, Byte), Integer), CType(CType(233, Byte), Integer), CType(CType(216, Byte), Integer))
         Me.BtEdit.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.BtEdit.Enabled = False
+        Me.BtEdit.Enabled = True
         Me.BtEdit.Hint = ""
         Me.BtEdit.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.BtEdit.Location = New System.Drawing.Point(5, 245)

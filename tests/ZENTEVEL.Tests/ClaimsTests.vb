@@ -17,14 +17,7 @@ Friend Module ClaimsFixture
             StartFixture.Init()
             ' The program's globals a running program has: licence (demo), user, main window.
             Assert.True(SC.Login("demo", "demo"))
-            If oFrMain Is Nothing Then
-                US.SetUser(IdUser)
-                US.LoadSettings()
-                If SH Is Nothing Then SH = New Schedules
-                If RP Is Nothing Then RP = New ReportParams
-                oFrMain = New FrMain
-                oFrMain.Show()
-            End If
+            StartFixture.OpenMainWindow()
             AddData()
         End Using
         IsReady = True

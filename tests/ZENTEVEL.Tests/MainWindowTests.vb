@@ -64,12 +64,10 @@ Public Class MainWindowTests
         DM.Users.UpdateUserInfoField(rw)
         DM.Users.SaveRowById(rw, IdUser)
         Assert.True(SC.Login("demo", "demo"))
-        US.SetUser(IdUser)
-        US.LoadSettings()
-        SH = New Schedules
-        RP = New ReportParams
-        oFrMain = New FrMain
-        oFrMain.Show()
+        ' A new main window, whose menus are built for the right just given.
+        If oFrMain IsNot Nothing Then oFrMain.Close() : oFrMain.Dispose()
+        oFrMain = Nothing
+        StartFixture.OpenMainWindow()
         Pump()
 
         Dim aItems As New List(Of ToolStripMenuItem)
@@ -85,6 +83,10 @@ Public Class MainWindowTests
         Assert.Contains(100, aIds)
         Assert.Contains(101, aIds)
 
+        ' Windows earlier tests left open (the To-Do window) are hidden, so each entry shows its own.
+        For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+            If f IsNot oFrMain AndAlso f.Visible AndAlso Not f.IsMdiChild Then f.Hide()
+        Next
         Dim aNoScreen As New List(Of Integer)
         For Each mi As ToolStripMenuItem In aItems
             Dim nId As Integer = CInt(mi.Tag)

@@ -16,14 +16,7 @@ Friend Module PaymentsFixture
         Assert.True(SC.Login("demo", "demo"))
         If IsReady Then Return
         Using oAnswer As New ModalAnswer(Sub(f) f.Close())
-            If oFrMain Is Nothing Then
-                US.SetUser(IdUser)
-                US.LoadSettings()
-                If SH Is Nothing Then SH = New Schedules
-                If RP Is Nothing Then RP = New ReportParams
-                oFrMain = New FrMain
-                oFrMain.Show()
-            End If
+            StartFixture.OpenMainWindow()
         End Using
         IdProvider = AddRow("PHYS", "CODE", "PAYPROV", "LASTNAME", "Payne", "FIRSTNAME", "Paula", "PROVIDER", True)
         IdInsur = AddRow("INSUR", "CODE", "PAYINS", "NAME", "Payments Insurance", "BILLTYPE", "Paper")
@@ -176,6 +169,7 @@ Public Class PaymentsTests
     ''' Save: one entry on the claim the window stands on.
     ''' </summary>
     Private Sub Post(ByVal fr As FrPatPaynAdj, ByVal nPayer As Integer, ByVal nTran As Integer, ByVal nAmount As Decimal, Optional ByVal nPMType As Integer = 0, Optional ByVal nType As Integer = 0)
+        Assert.True(fr.BtAdd.CanSelect, "Add: enabled " & fr.BtAdd.Enabled & ", main window enabled " & oFrMain.Enabled & ", window enabled " & fr.Enabled & ", claim row " & fr.Grid1.CurrentRowIndex)
         fr.BtAdd.PerformClick()
         Assert.True(fr.BtSave.Enabled)
         fr.CmPayer.Value = nPayer
@@ -366,7 +360,7 @@ Public Class PaymentsTests
         Dim IdPatient As Integer = NewPatient("Statementone")
         Dim IdClaim As Integer = NewClaim(IdPatient, 120D)
         Dim aBefore As New List(Of Form)(oFrMain.MdiChildren)
-        Dim IsAdded, IsListed, IsPreviewed As Boolean
+        Dim IsAdded, IsListed, IsPrintable, IsPreviewed As Boolean
         OnModal = Sub(f)
                       If TypeOf f Is FrStatements Then
                           ' Later, from the dialog's own loop: Add opens a dialog of its own.
@@ -377,7 +371,9 @@ Public Class PaymentsTests
                                                                For Each rw As DataRowView In dv
                                                                    If CInt(rw("CLAIMSID")) = IdClaim Then IsListed = CBool(rw("_SELECT")) Else rw("_SELECT") = False
                                                                Next
-                                                               fr.BtPrint.PerformClick()
+                                                               ' Print is there for the claim just added.
+                                                               IsPrintable = fr.BtPrint.Enabled
+                                                               If IsPrintable Then fr.BtPrint.PerformClick() Else fr.BtClose.PerformClick()
                                                            End Sub))
                       ElseIf TypeOf f Is FrStatementsAdd Then
                           Dim fr As FrStatementsAdd = CType(f, FrStatementsAdd)
@@ -395,6 +391,7 @@ Public Class PaymentsTests
         OnModal = Nothing
         Assert.True(IsAdded)
         Assert.True(IsListed)
+        Assert.True(IsPrintable)
         Assert.True(IsPreviewed)
         Assert.True(CBool(DM.Claims.GetRowById2(IdClaim)("STATSHOW")))
         Dim frPreview As FrPreviewRepSys = NewChild(Of FrPreviewRepSys)(aBefore)

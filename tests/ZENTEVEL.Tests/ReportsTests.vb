@@ -26,14 +26,7 @@ Public MustInherit Class ReportsFixture
         Using oAnswer As New ModalAnswer(Sub(f) If OnModal IsNot Nothing Then OnModal(f))
             StartFixture.Init()
             Assert.True(SC.Login("demo", "demo"))
-            If oFrMain Is Nothing Then
-                US.SetUser(IdUser)
-                US.LoadSettings()
-                If SH Is Nothing Then SH = New Schedules
-                If RP Is Nothing Then RP = New ReportParams
-                oFrMain = New FrMain
-                oFrMain.Show()
-            End If
+            StartFixture.OpenMainWindow()
             ' The first report run finds the CUPS printer (its message, if any, is clicked away).
             Assert.True(IsInstalledPrinters(False))
             AddData()

@@ -247,10 +247,7 @@ Public Class SchedulesTests
         Dim d As Date = Monday(6)
         Book(IdProv1, d, 540, IdPatA)
         Book(IdProv1, d, 600, IdPatB)
-        If oFrMain Is Nothing Then
-            oFrMain = New FrMain
-            oFrMain.Show()
-        End If
+        StartFixture.OpenMainWindow()
 
         ' The printer of the reports set-up (Main.IsInstalledPrinters puts the default one there).
         SI.DefPrinterName = New Printing.PrintDocument().PrinterSettings.PrinterName

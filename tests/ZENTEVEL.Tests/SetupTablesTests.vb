@@ -21,14 +21,7 @@ Public Class SetupTablesTests
         StartFixture.Init()
         If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
         Assert.True(SC.Login("demo", "demo"))
-        If oFrMain Is Nothing Then
-            US.SetUser(IdUser)
-            US.LoadSettings()
-            If SH Is Nothing Then SH = New Schedules
-            If RP Is Nothing Then RP = New ReportParams
-            oFrMain = New FrMain
-            oFrMain.Show()
-        End If
+        StartFixture.OpenMainWindow()
         Answer = New ModalAnswer(Sub(f) If OnModal IsNot Nothing Then OnModal(f))
     End Sub
 
@@ -74,8 +67,8 @@ Public Class SetupTablesTests
 
     ''' <summary>
     ''' Clicks a button of the screen and hands the edit window it opens (a dialog or an MDI
-    ''' window) to Fill, which fills it and clicks its Save. A window its Save leaves open was
-    ''' refused (IsRefused): it is closed as Cancel closes it.
+    ''' window) to Fill, which fills it and clicks its Save. A window its Save leaves open (with no
+    ''' dialog result) was refused (IsRefused): it is closed as Cancel closes it.
     ''' </summary>
     Private Sub Press(ByVal fr As Form, ByVal sButton As String, ByVal Fill As Action(Of Form))
         Dim IsDone As Boolean = False
@@ -90,14 +83,13 @@ Public Class SetupTablesTests
             IsDone = True
             FillAndLeave(frEdit, Fill)
         End If
-        Dim gg As Control = Grid(fr)
-        Assert.True(IsDone, sButton & " opened no window. " & If(TypeOf gg Is DataGridView, "sel=" & CType(gg, DataGridView).SelectedRows.Count & " cur=" & If(CType(gg, DataGridView).CurrentCell Is Nothing, -1, CType(gg, DataGridView).CurrentCell.RowIndex) & " rows=" & CType(gg, DataGridView).Rows.Count & " " & String.Join(";", Rows(fr)), "") & " cm=" & CStr(fr.GetType.GetProperty("CmType", BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Public).GetValue(fr, Nothing).Value))
+        Assert.True(IsDone, sButton & " opened no window. " & String.Join(" | ", MessageBoxes.Shown))
     End Sub
 
     Private Sub FillAndLeave(ByVal f As Form, ByVal Fill As Action(Of Form))
         Fill(f)
         Application.DoEvents()
-        IsRefused = Not f.IsDisposed AndAlso f.Visible
+        IsRefused = Not f.IsDisposed AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None
         If IsRefused Then
             Dim fe As bsFormEdit = TryCast(f, bsFormEdit)
             If fe IsNot Nothing Then fe.WarnOnDataChanged = False
@@ -182,6 +174,13 @@ Public Class SetupTablesTests
         Dim g As Control = Grid(fr)
         If TypeOf g Is bsDataGrid Then
             CType(g, bsDataGrid).SelectRow(i)
+            If CType(g, bsDataGrid).IsUseSelectMode Then
+                ' A grid of check boxes (_SELECT): the row's box alone is ticked.
+                Dim dv As DataView = CType(CType(g, bsDataGrid).DataSource, DataView)
+                For r As Integer = 0 To dv.Count - 1
+                    dv(r).Row("_SELECT") = (r = i)
+                Next
+            End If
             Assert.Equal(i, CType(g, bsDataGrid).CurrentRowIndex)
         Else
             Dim gv As DataGridView = CType(g, DataGridView)
@@ -304,6 +303,22 @@ Public Class SetupTablesTests
     <Fact>
     Public Sub BillingTypes()
         WorkScreen(Function() OpenForm(New FrBillTypes), FillCodeName("TxName"), "B1", "B2", "Code : B1 is already in use, please enter unique code.")
+    End Sub
+
+    <Fact>
+    Public Sub OtherProviders()
+        ' Its form takes an empty code and needs a licence type.
+        Dim Fill As Func(Of String, String, Action(Of Form)) = Function(sCode, sName) Sub(f)
+                                                                                         CType(f, FrPhysRefEdit).CmLicenseType.SelectedIndex = 0
+                                                                                         FillCodeName("TxLastName")(sCode, sName)(f)
+                                                                                     End Sub
+        WorkScreen(Function() OpenScreen(78), Fill, "REF1", "REF2", "Code REF1  already exist, please enter another", Nothing)
+    End Sub
+
+    <Fact>
+    Public Sub Procedure()
+        ' Its form has no check for a repeated code.
+        WorkScreen(Function() OpenScreen(75), FillCodeName("TxName"), "99213", "99214", Nothing)
     End Sub
 
 End Class

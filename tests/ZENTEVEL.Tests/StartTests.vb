@@ -56,6 +56,21 @@ Friend Module StartFixture
         IsReady = True
     End Sub
 
+    ''' <summary>
+    ''' The main window as Main opens it after the login, made again when a test closed it (the
+    ''' windows of the closed one are forgotten with it).
+    ''' </summary>
+    Friend Sub OpenMainWindow()
+        If oFrMain IsNot Nothing AndAlso Not oFrMain.IsDisposed Then Return
+        RF = New RunnedForms()
+        US.SetUser(IdUser)
+        US.LoadSettings()
+        If SH Is Nothing Then SH = New Schedules
+        If RP Is Nothing Then RP = New ReportParams
+        oFrMain = New FrMain
+        oFrMain.Show()
+    End Sub
+
     Friend Function NewUser(ByVal sLogin As String, ByVal sPassword As String, ByVal IsSetup As Boolean) As Integer
         Dim rw As DataRow = DM.Users.GetRowById(0)
         rw("LOGINID") = sLogin : rw("LOGINPASS") = sPassword
@@ -134,12 +149,7 @@ Public Class StartTests
     Public Sub MainWindowOpens()
         StartFixture.Init()
         Assert.True(SC.Login("demo", "demo"))
-        US.SetUser(IdUser)
-        US.LoadSettings()
-        SH = New Schedules
-        RP = New ReportParams
-        oFrMain = New FrMain
-        oFrMain.Show()
+        OpenMainWindow()
         Assert.True(oFrMain.IsMdiContainer)
         oFrMain.Close()
         oFrMain.Dispose()
