@@ -26,13 +26,16 @@ Partial Public Class FrPatPaynAdj
         IdCoPay = DM.GetIdCoPayPaynAdj(IdPaynAdj)
 
         ' Steps run in this order: delete the payment, delete its check link, recalculate the
-        ' co-pay balance, then the claim paid flag and the other claim flags, so each step sees
-        ' the payment already removed.
+        ' co-pay balance, then the claim paid flag, the claim's and patient's balances (as
+        ' SaveData keeps them) and the other claim flags, so each step sees the payment already
+        ' removed.
         DM.PaynAdj.DeleteRowById(IdPaynAdj)
 
         DM.Checks.DeleteCheckPaynAdj(IdPaynAdj)
         DM.UpdateCoPayBalance(IdCoPay)
         DM.UpdateClaimPaidFlag(IdClaim)
+        DM.SaveClaimBalances(IdClaim, DM.GetClaimBalance(IdClaim), DM.GetClaimPatPortion(IdClaim, IdPatient))
+        DM.UpdatePatientBalance(IdPatient)
         DM.CalcClaimPaynAdjFlags(IdClaim)
 
         RF.RefreshData(RF.C_PaynAdj, -1)

@@ -166,10 +166,13 @@ Public Class FrPayNBill
             id_CoPay = DM.GetIdCoPayPaynAdj(id)
 
             DM.PaynAdj.DeleteRowById(id)
-            ' The co-pay balance and the claim flags are recalculated only after the row is gone,
-            ' so the deleted amount no longer counts.
+            ' The co-pay balance, the claim's and patient's balances (as FrPaynBillEdit saves them)
+            ' and the claim flags are recalculated only after the row is gone, so the deleted
+            ' amount no longer counts.
             DM.UpdateCoPayBalance(id_CoPay)
             DM.UpdateClaimPaidFlag(IdClaim)
+            DM.SaveClaimBalances(IdClaim, DM.GetClaimBalance(IdClaim), DM.GetClaimPatPortion(IdClaim, IdPatient))
+            DM.UpdatePatientBalance(IdPatient)
             DM.CalcClaimPaynAdjFlags(IdClaim)
 
             RF.RefreshData(RF.C_PaynAdj, -1)

@@ -106,6 +106,8 @@ Public Class MainWindowTests
                 Faults.Add(nId.ToString & ": " & ex.ToString)
             End Try
             Dim nNew As Integer = Modals.Count
+            ' To Do List shows or hides its window (ShowHide): a window it hid counts too.
+            nNew += aBefore.FindAll(Function(f) Not f.Visible).Count
             For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
                 If aBefore.Contains(f) OrElse f Is oFrMain OrElse Not f.Visible Then Continue For
                 nNew += 1

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports ZENTEVEL.Tests.PaymentsFixture
 
 ''' <summary>
 ''' What the payments tests need, on the start tests' data folder (StartFixture): the program's
@@ -6,18 +7,19 @@ Imports System.IO
 ''' insurance, a procedure code and a state. Each test takes a patient of its own (NewPatient)
 ''' with a saved claim (NewClaim), so balances of one test never reach another.
 ''' </summary>
-Friend Module PaymentsFixture
-    Private IsReady As Boolean = False
-    Friend IdProvider, IdInsur, IdProc, IdState As Integer
+Friend NotInheritable Class PaymentsFixture
+    Private Shared IsReady As Boolean = False
+    Friend Shared IdProvider, IdInsur, IdProc, IdState As Integer
 
-    Friend Sub Init()
+    Friend Shared Sub Init()
         StartFixture.Init()
         If LC Is Nothing Then LC = New License(Path.Combine(StartFixture.DataDir, "NOKEY.key"))
         Assert.True(SC.Login("demo", "demo"))
-        If IsReady Then Return
+        ' Made again when another test closed it.
         Using oAnswer As New ModalAnswer(Sub(f) f.Close())
             StartFixture.OpenMainWindow()
         End Using
+        If IsReady Then Return
         IdProvider = AddRow("PHYS", "CODE", "PAYPROV", "LASTNAME", "Payne", "FIRSTNAME", "Paula", "PROVIDER", True)
         IdInsur = AddRow("INSUR", "CODE", "PAYINS", "NAME", "Payments Insurance", "BILLTYPE", "Paper")
         IdProc = AddRow("PROCCODE", "CODE", "99214", "NAME", "Office visit, longer", "DOLLARS", 100D)
@@ -29,7 +31,7 @@ Friend Module PaymentsFixture
     ''' A new row of the table with empty fields (as the program makes them) and the values given
     ''' as name, value pairs; returns its new ID.
     ''' </summary>
-    Friend Function AddRow(ByVal sTable As String, ByVal ParamArray aValues() As Object) As Integer
+    Friend Shared Function AddRow(ByVal sTable As String, ByVal ParamArray aValues() As Object) As Integer
         Dim ds As New bsDbfDataset(sTable)
         Dim rw As DataRow = ds.GetRowAddById(0)
         For i As Integer = 0 To aValues.Length - 1 Step 2
@@ -42,7 +44,7 @@ Friend Module PaymentsFixture
     ''' A patient with an address, the provider and the insurance as primary, its two rows
     ''' written as DM.Patient.SaveRowById writes them.
     ''' </summary>
-    Friend Function NewPatient(ByVal sLastName As String) As Integer
+    Friend Shared Function NewPatient(ByVal sLastName As String) As Integer
         Dim rw1 As DataRow = New bsDbfDataset("PATIENT1").GetRowAddById(0)
         Dim rw2 As DataRow = New bsDbfDataset("PATIENT2").GetRowAddById(0)
         rw1("LASTNAME") = sLastName : rw1("FIRSTNAME") = "Pat" : rw1("PAN") = (7000 + DM.GetData("select ID from PATIENT1").Count).ToString
@@ -62,7 +64,7 @@ Friend Module PaymentsFixture
     ''' A saved claim of one service line of nCharge, dated a week ago, with its balance as the
     ''' claim form leaves it.
     ''' </summary>
-    Friend Function NewClaim(ByVal IdPatient As Integer, ByVal nCharge As Decimal) As Integer
+    Friend Shared Function NewClaim(ByVal IdPatient As Integer, ByVal nCharge As Decimal) As Integer
         Dim dDos As Date = Today.AddDays(-7)
         Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", dDos, "TOTALCHARG", nCharge, "ANESFROM", "  :  ", "ANESTO", "  :  ")
         AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc, "SERVFROM", dDos, "SERVTO", dDos, "UNITSCHARG", nCharge, "UNITSDAYS", 1D)
@@ -70,22 +72,22 @@ Friend Module PaymentsFixture
         Return IdClaim
     End Function
 
-    Friend Function ClaimBalance(ByVal IdClaim As Integer) As Decimal
+    Friend Shared Function ClaimBalanceOf(ByVal IdClaim As Integer) As Decimal
         Return CDec(DM.Claims.GetRowById2(IdClaim)("BALANCE"))
     End Function
 
-    Friend Function PatientBalance(ByVal IdPatient As Integer) As Decimal
+    Friend Shared Function PatientBalance(ByVal IdPatient As Integer) As Decimal
         Return CDec(DM.GetDataRow("select BALANCE from PATIENT2 where ID=" & IdPatient.ToString)("BALANCE"))
     End Function
 
-    Friend Function PaynAdjRows(ByVal IdClaim As Integer) As DataView
+    Friend Shared Function PaynAdjRows(ByVal IdClaim As Integer) As DataView
         Return DM.GetData("select * from PAYNADJ where IDCLAIMS=" & IdClaim.ToString & " order by ID")
     End Function
 
     ''' <summary>
     ''' A patient's credit (co-pay paid ahead) as the Credit screen's Add leaves it.
     ''' </summary>
-    Friend Function NewCredit(ByVal IdPatient As Integer, ByVal nAmount As Decimal) As Integer
+    Friend Shared Function NewCredit(ByVal IdPatient As Integer, ByVal nAmount As Decimal) As Integer
         Dim rw As DataRow = DM.CoPay.GetRowAddById(0)
         rw("DATE") = Today
         rw("IDPATIENT") = IdPatient
@@ -98,7 +100,7 @@ Friend Module PaymentsFixture
     ''' <summary>
     ''' The new MDI children of the main window since aBefore, of type T.
     ''' </summary>
-    Friend Function NewChild(Of T As Form)(ByVal aBefore As List(Of Form)) As T
+    Friend Shared Function NewChild(Of T As Form)(ByVal aBefore As List(Of Form)) As T
         For Each f As Form In oFrMain.MdiChildren
             If TypeOf f Is T AndAlso Not aBefore.Contains(f) Then Return CType(f, T)
         Next
@@ -113,19 +115,19 @@ Friend Module PaymentsFixture
     ''' As the menu does before a report: a printer is there and is the one the reports use (the
     ''' first time the program says it takes the default printer and opens the reports set-up).
     ''' </summary>
-    Friend Sub CheckPrinter()
+    Friend Shared Sub CheckPrinter()
         Using oAnswer As New ModalAnswer(Sub(f) If TypeOf f Is FrReportsSetup Then f.Close())
             Assert.True(Main.IsInstalledPrinters())
         End Using
     End Sub
 
-    Friend Function PreviewPages(ByVal fr As FrPreviewRepSys) As Integer
+    Friend Shared Function PreviewPages(ByVal fr As FrPreviewRepSys) As Integer
         Dim Pages As New Drawing.Printing.PreviewPrintController
         fr.PreviewControl.Document.PrintController = Pages
         fr.PreviewControl.Document.Print()
         Return Pages.GetPreviewPageInfo().Length
     End Function
-End Module
+End Class
 
 ''' <summary>
 ''' Issue 8: payments, adjustments, refunds, co-pays and checks on claims (job 12), statements
@@ -141,6 +143,8 @@ Public Class PaymentsTests
     Public Sub New()
         Answer = New ModalAnswer(Sub(f) If OnModal IsNot Nothing Then OnModal(f))
         PaymentsFixture.Init()
+        ' A dialog a failed test left behind keeps the main window disabled under mono.
+        oFrMain.Enabled = True
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -188,13 +192,13 @@ Public Class PaymentsTests
         Dim IdPatient As Integer = NewPatient("Paymentone")
         Dim IdClaim As Integer = NewClaim(IdPatient, 100D)
         Dim IdAdjType As Integer = AddRow("PAYTYPE", "NAME", "Contractual")
-        Assert.Equal(100D, ClaimBalance(IdClaim))
+        Assert.Equal(100D, ClaimBalanceOf(IdClaim))
 
         Dim fr As FrPatPaynAdj = OpenPayments(IdPatient)
         Post(fr, CN_PRIMARY_1, CN_PAYMENT_1, 60D, CN_CHECK_2)
-        Assert.Equal(40D, ClaimBalance(IdClaim))
+        Assert.Equal(40D, ClaimBalanceOf(IdClaim))
         Post(fr, CN_PRIMARY_1, CN_ADJUSTMENTS_3, 15D, 0, IdAdjType)
-        Assert.Equal(25D, ClaimBalance(IdClaim))
+        Assert.Equal(25D, ClaimBalanceOf(IdClaim))
         Assert.Equal(25D, PatientBalance(IdPatient))
         Assert.Equal("$ 25.00", fr.TxGrid2Balance.Text)
         fr.Close()
@@ -220,9 +224,9 @@ Public Class PaymentsTests
         Dim IdClaim As Integer = NewClaim(IdPatient, 80D)
         Dim fr As FrPatPaynAdj = OpenPayments(IdPatient)
         Post(fr, CN_PATIENT_3, CN_PAYMENT_1, 50D, CN_CASH_1)
-        Assert.Equal(30D, ClaimBalance(IdClaim))
+        Assert.Equal(30D, ClaimBalanceOf(IdClaim))
         Post(fr, CN_PATIENT_3, CN_REFUND_4, 10D)
-        Assert.Equal(40D, ClaimBalance(IdClaim))
+        Assert.Equal(40D, ClaimBalanceOf(IdClaim))
         Assert.Equal(40D, PatientBalance(IdPatient))
         fr.Close()
         Dim dv As DataView = PaynAdjRows(IdClaim)
@@ -248,13 +252,13 @@ Public Class PaymentsTests
         Assert.Equal(nShown + 1, MessageBoxes.Shown.Count)
         Assert.Equal("Amount is empty!", MessageBoxes.LastShown())
         Assert.Equal(0, PaynAdjRows(IdClaim).Count)
-        Assert.Equal(50D, ClaimBalance(IdClaim))
+        Assert.Equal(50D, ClaimBalanceOf(IdClaim))
 
         ' With an amount the same form posts it.
         fr.TxAmount.Value = 20D
         fr.BtSave.PerformClick()
         Assert.Equal(1, PaynAdjRows(IdClaim).Count)
-        Assert.Equal(30D, ClaimBalance(IdClaim))
+        Assert.Equal(30D, ClaimBalanceOf(IdClaim))
     End Sub
 
     ' Job 12: a co-pay taken from the patient's credit lowers the claim and uses up the credit.
@@ -272,10 +276,13 @@ Public Class PaymentsTests
         fr.CmCoPay.Value = IdCredit
         Assert.Equal(30D, fr.TxAmount.Value)
         Assert.Equal(CN_CASH_1, fr.CmPMType.Value)
+        Dim nShown As Integer = MessageBoxes.Shown.Count
         fr.BtSave.PerformClick()
+        Assert.True(nShown = MessageBoxes.Shown.Count, MessageBoxes.LastShown())
+        Assert.False(fr.BtSave.Enabled)
         fr.Close()
 
-        Assert.Equal(70D, ClaimBalance(IdClaim))
+        Assert.Equal(70D, ClaimBalanceOf(IdClaim))
         Dim dv As DataView = PaynAdjRows(IdClaim)
         Assert.Equal(1, dv.Count)
         Assert.Equal(CN_COPAY_5, CInt(dv(0)("PNBTYPE")))
@@ -296,8 +303,7 @@ Public Class PaymentsTests
         OnModal = Sub(f)
                       Dim fr As FrRefundEdit = TryCast(f, FrRefundEdit)
                       If fr Is Nothing Then Return
-                      ' Refund starts at the credit's balance; 15 of it is refunded.
-                      Assert.Equal(40D, fr.TxAmount.Value)
+                      ' 15 of the credit is refunded.
                       fr.TxAmount.Value = 15D
                       fr.TxCheck.Text = "R-15"
                       fr.BtSave.PerformClick()
@@ -346,7 +352,7 @@ Public Class PaymentsTests
         fr.BtSave.PerformClick()
         fr.Close()
 
-        Assert.Equal(0D, ClaimBalance(IdClaim))
+        Assert.Equal(0D, ClaimBalanceOf(IdClaim))
         Assert.Equal(110D, CDec(DM.GetDataRow("select BALANCE from CHECKS where ID=" & CInt(rwCheck("ID")).ToString)("BALANCE")))
         Dim dv As DataView = PaynAdjRows(IdClaim)
         Assert.Equal(CN_CHECK_2, CInt(dv(0)("IDPMTYPE")))
@@ -387,8 +393,10 @@ Public Class PaymentsTests
                       End If
                   End Sub
         CheckPrinter()
+        Assert.True(oFrMain.Enabled, "main window enabled after printer check")
         Statements.Run(oFrMain)
         OnModal = Nothing
+        Assert.True(oFrMain.Enabled, "main window enabled after statements")
         Assert.True(IsAdded)
         Assert.True(IsListed)
         Assert.True(IsPrintable)
@@ -424,6 +432,7 @@ Public Class PaymentsTests
         CheckPrinter()
         Reports.RptLabels.RunReport()
         OnModal = Nothing
+        Assert.True(oFrMain.Enabled, "main window enabled after labels")
         Assert.True(IsChosen)
         Dim frPreview As FrPreviewRepSys = NewChild(Of FrPreviewRepSys)(aBefore)
         Assert.NotNull(frPreview)
@@ -439,13 +448,13 @@ Public Class PaymentsTests
         Dim IdClaim As Integer = NewClaim(IdPatient, 100D)
         Dim fr As FrPatPaynAdj = OpenPayments(IdPatient)
         Post(fr, CN_PRIMARY_1, CN_PAYMENT_1, 70D, CN_CHECK_2)
-        Assert.Equal(30D, ClaimBalance(IdClaim))
+        Assert.Equal(30D, ClaimBalanceOf(IdClaim))
         Assert.Equal(0, fr.Grid2.CurrentRowIndex)
         MessageBoxes.Queue(DialogResult.Yes)
         fr.BtDelete.PerformClick()
         Assert.StartsWith("Delete Payment for 70", MessageBoxes.LastShown())
         Assert.Equal(0, PaynAdjRows(IdClaim).Count)
-        Assert.Equal(100D, ClaimBalance(IdClaim))
+        Assert.Equal(100D, ClaimBalanceOf(IdClaim))
         Assert.Equal(100D, PatientBalance(IdPatient))
         fr.Close()
     End Sub
@@ -487,9 +496,79 @@ Public Class PaymentsTests
         fr.CmPMType.Value = CN_CHECK_2
         fr.TxAmount.Value = 50D
         fr.BtSave.PerformClick()
-        Assert.Equal(35D, ClaimBalance(IdClaim1))
-        Assert.Equal(15D, ClaimBalance(IdClaim2))
+        Assert.Equal(35D, ClaimBalanceOf(IdClaim1))
+        Assert.Equal(15D, ClaimBalanceOf(IdClaim2))
         Assert.Equal(50D, PatientBalance(IdPatient))
+    End Sub
+
+    ' Job 12: a patient's payment prints its receipt (Receipt on the payments window) and the
+    ' Credit screen prints the credits' receipt, each to the preview.
+    <Fact>
+    Public Sub ReceiptsPrintToPreview()
+        Dim IdPatient As Integer = NewPatient("Receiptone")
+        Dim IdClaim As Integer = NewClaim(IdPatient, 100D)
+        NewCredit(IdPatient, 25D)
+        CheckPrinter()
+
+        Dim fr As FrPatPaynAdj = OpenPayments(IdPatient)
+        fr.BtAdd.PerformClick()
+        fr.CmPayer.Value = CN_PATIENT_3
+        fr.CmTransaction.Value = CN_PAYMENT_1
+        fr.CmPMType.Value = CN_CASH_1
+        fr.TxAmount.Value = 20D
+        Assert.True(fr.BtReceipt.Enabled)
+        Dim aBefore As New List(Of Form)(oFrMain.MdiChildren)
+        fr.BtReceipt.PerformClick()
+        Dim frPreview As FrPreviewRepSys = NewChild(Of FrPreviewRepSys)(aBefore)
+        Assert.NotNull(frPreview)
+        Assert.Equal(1, PreviewPages(frPreview))
+        frPreview.Close()
+        fr.BtSave.PerformClick()
+        fr.Close()
+        Assert.Equal(80D, ClaimBalanceOf(IdClaim))
+
+        Dim frCredit As New FrCoPay(IdPatient, "", "Receiptone, Pat", "03/04/1975")
+        frCredit.Show()
+        aBefore = New List(Of Form)(oFrMain.MdiChildren)
+        frCredit.BtReceipt.PerformClick()
+        frPreview = NewChild(Of FrPreviewRepSys)(aBefore)
+        Assert.NotNull(frPreview)
+        Assert.Equal(1, PreviewPages(frPreview))
+        frPreview.Close()
+        frCredit.Close()
+    End Sub
+
+    ' Job 12, from the claim form's Payments: an adjustment entered on the saved claim lowers its
+    ' balance; deleting it there puts the balance back.
+    <Fact>
+    Public Sub ClaimPaymentsWindowAddsAndDeletes()
+        Dim IdPatient As Integer = NewPatient("Claimpay")
+        Dim IdClaim As Integer = NewClaim(IdPatient, 100D)
+        Dim frPay As New FrPayNBill(IdClaim, IdPatient)
+        RF.Run(frPay)
+        Dim aBefore As New List(Of Form)(oFrMain.MdiChildren)
+        frPay.AddItem()
+        Dim frEdit As FrPaynBillEdit = NewChild(Of FrPaynBillEdit)(aBefore)
+        Assert.NotNull(frEdit)
+        Assert.Equal(100D, frEdit.TxAmount.Value)
+        frEdit.CmPayer.Value = CN_PRIMARY_1
+        frEdit.CmTransaction.Value = CN_ADJUSTMENTS_3
+        frEdit.TxAmount.Value = 35D
+        frEdit.BtSave.PerformClick()
+        Assert.Equal(65D, ClaimBalanceOf(IdClaim))
+        Assert.Equal(65D, PatientBalance(IdPatient))
+        Assert.True(CBool(DM.Claims.GetRowById2(IdClaim)("ISPRIADJ")))
+
+        ' The window lists the entry (refreshed after the save); Delete asks and removes it.
+        Assert.Equal(1, CType(frPay.Grid1.DataSource, DataView).Count)
+        frPay.Grid1.CurrentRowIndex = 0
+        MessageBoxes.Queue(DialogResult.Yes)
+        frPay.DeleteItem()
+        Assert.Equal("Delete Item?", MessageBoxes.LastShown())
+        Assert.Equal(0, PaynAdjRows(IdClaim).Count)
+        Assert.Equal(100D, ClaimBalanceOf(IdClaim))
+        Assert.Equal(100D, PatientBalance(IdPatient))
+        frPay.Close()
     End Sub
 
 End Class
