@@ -82,6 +82,7 @@ Public Class ExtAPITests
         Dim Api As IExtAPI = CreateObject("ZENTEVEL.ExtAPI")
         Assert.True(Api.Login("demo", "demo"), Api.ErrorMessage)
         Dim Patient As blPatients.drPatient = Data.NewPatient("")
+        Patient.PAN = "9001"
         Assert.False(Api.CheckPatient(Patient))
         Assert.True(Api.IsError)
         Assert.Equal(blErrorCodes.EmptyFields, Api.ErrorCode)
