@@ -244,6 +244,40 @@ Public Class ClaimsTests
         Assert.True(CBool(DM.Claims.GetRowById2(IdClaim)("ISPRIBILL")))
     End Sub
 
+    ' Jobs 10 and 14: a claim's 1500 form prints to preview, one page with the claim's data drawn.
+    <Fact>
+    Public Sub Form1500PreviewsTheClaim()
+        ClaimsFixture.Init()
+        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 4, 5), "TOTALCHARG", 100D, "IDDIAGNOS1", IdDiag1, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "IDDIAGNOS", IdDiag1, "SERVFROM", New Date(2024, 4, 5), "SERVTO", New Date(2024, 4, 5), "UNITSCHARG", 100D, "UNITSDAYS", 1D)
+        DM.UpdateClaimBalances(IdClaim, IdPatient)
+
+        ' The printer the program's reports use (set as Main.IsInstalledPrinters sets it).
+        Assert.True(Main.IsInstalledPrinters(False))
+        ' The claim form's Print: the 1500 form ticked, then Preview in the report window.
+        Dim aBefore As New List(Of Form)(oFrMain.MdiChildren)
+        Dim frPrt As New FrClaimPrt(IdPatient, IdClaim, IdInsur, True)
+        frPrt.Show()
+        frPrt.ChIsHCFA1500.Checked = True
+        Dim nShown As Integer = MessageBoxes.Shown.Count
+        Using oAnswer As New ModalAnswer(Sub(f) If TypeOf f Is FrRpt1500 Then CType(f, FrRpt1500).BtPreview.PerformClick())
+            frPrt.BtPrint.PerformClick()
+        End Using
+        Assert.Empty(MessageBoxes.Since(nShown))
+        Dim frPreview As FrPreview = Nothing
+        For Each f As Form In oFrMain.MdiChildren
+            If TypeOf f Is FrPreview AndAlso Not aBefore.Contains(f) Then frPreview = CType(f, FrPreview)
+        Next
+        Assert.NotNull(frPreview)
+        Dim Pages As New Drawing.Printing.PreviewPrintController
+        frPreview.pd.PrintController = Pages
+        frPreview.pd.Print()
+        Assert.Equal(1, Pages.GetPreviewPageInfo().Length)
+        frPreview.Close()
+        ' A preview records no bill.
+        Assert.Equal(0, DM.GetData("select ID from PAYNADJ where IDCLAIMS=" & IdClaim.ToString).Count)
+    End Sub
+
     ' Job 10: the patient's open claims list deletes a claim, with its lines, after the question.
     <Fact>
     Public Sub ClaimsListDeletesAClaim()
