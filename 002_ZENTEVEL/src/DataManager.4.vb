@@ -119,16 +119,7 @@ Partial Friend Class DataManager
     ''' "Independent"); Nothing when there is none.
     ''' </summary>
     Friend Function GetInsRowByType(ByVal IdPatient As Integer, ByVal sInsType As String) As DataRow
-        Dim dt As New DataTable("INSURDETAILS")
-        Using oleCmd As New OleDb.OleDbCommand("select * from INSURDETAILS where IDPATIENT=? and INSTYPE=? order by ID", GetConnection())
-            oleCmd.Parameters.Add("@IDPATIENT", OleDb.OleDbType.Integer).Value = IdPatient
-            oleCmd.Parameters.Add("@INSTYPE", OleDb.OleDbType.VarChar).Value = sInsType
-            Using da As New OleDb.OleDbDataAdapter(oleCmd)
-                da.Fill(dt)
-            End Using
-        End Using
-        If dt.Rows.Count = 0 Then Return Nothing
-        Return dt.Rows(0)
+        Return PnaRow("select * from INSURDETAILS where IDPATIENT=? and INSTYPE=? order by ID", IdPatient, sInsType)
     End Function
     ''' <summary>
     ''' Shows where a set-up record (its table, id and name) is used.
@@ -185,7 +176,7 @@ Partial Friend Class DataManager
     ''' </summary>
     Friend Function GetParIds(ByVal nIdList As Integer) As arIds
         Dim Ids As New arIds(nIdList)
-        Dim dt As DataTable = GetTableByIdParam("select IDPAR,PARORDER from PARIDS where ID=? order by PARORDER", nIdList)
+        Dim dt As DataTable = PnaTable("select IDPAR,PARORDER from PARIDS where ID=? order by PARORDER", nIdList)
         For Each rw As DataRow In dt.Rows
             Ids.AddId(CInt(rw("IDPAR")), CInt(rw("PARORDER")))
         Next
@@ -242,7 +233,7 @@ Partial Friend Class DataManager
 
     Private Function GetBlocks(ByVal sTable As String, ByVal sField As String, ByVal nId As Integer) As String
         Dim sb As New System.Text.StringBuilder
-        For Each rw As DataRow In GetTableByIdParam("select " & sField & " from " & sTable & " where ID=? order by BLOCK", nId).Rows
+        For Each rw As DataRow In PnaTable("select " & sField & " from " & sTable & " where ID=? order by BLOCK", nId).Rows
             sb.Append(rw(sField).ToString.PadRight(C_BLOCK_LEN))
         Next
         Return sb.ToString.TrimEnd
@@ -267,18 +258,4 @@ Partial Friend Class DataManager
         oSQL.AddInteger("@ID", nId)
         oSQL.Execute()
     End Sub
-
-    ''' <summary>
-    ''' The rows of a select command with one integer parameter.
-    ''' </summary>
-    Friend Function GetTableByIdParam(ByVal sSQLcommand As String, ByVal nId As Integer) As DataTable
-        Dim dt As New DataTable("DATATABLE")
-        Using oleCmd As New OleDb.OleDbCommand(sSQLcommand, GetConnection())
-            oleCmd.Parameters.Add("@ID", OleDb.OleDbType.Integer).Value = nId
-            Using da As New OleDb.OleDbDataAdapter(oleCmd)
-                da.Fill(dt)
-            End Using
-        End Using
-        Return dt
-    End Function
 End Class

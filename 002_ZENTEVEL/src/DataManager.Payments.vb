@@ -268,7 +268,7 @@ Partial Friend Class DataManager
     ''' <summary>
     ''' Runs a select whose values are OleDb parameters in the order of the ? marks.
     ''' </summary>
-    Private Function PnaTable(ByVal sSQL As String, ByVal ParamArray aValues() As Object) As DataTable
+    Friend Function PnaTable(ByVal sSQL As String, ByVal ParamArray aValues() As Object) As DataTable
         Dim oCmd As New OleDb.OleDbCommand(sSQL, GetConnection())
         For i As Integer = 0 To aValues.Length - 1
             oCmd.Parameters.AddWithValue("@P" & (i + 1).ToString, aValues(i))

@@ -114,7 +114,7 @@ Partial Public Class FrPatientEdit
         Dim IsKept As Boolean
 
         If IdPatient < 1 Then Return
-        dtOld = DM.GetTableByIdParam("select ID from INSURDETAILS where IDPATIENT=?", IdPatient)
+        dtOld = DM.PnaTable("select ID from INSURDETAILS where IDPATIENT=?", IdPatient)
 
         For Each row In tbInsurance.Rows
             IdIns = CInt(row("ID"))

@@ -41,8 +41,4 @@ Public Class SQL
             Return False
         End Try
     End Function
-
-    Public Function ExecuteNonQuery() As Integer
-        Return oleCmd.ExecuteNonQuery()
-    End Function
 End Class
