@@ -321,4 +321,21 @@ Public Class SetupTablesTests
         WorkScreen(Function() OpenScreen(75), FillCodeName("TxName"), "99213", "99214", Nothing)
     End Sub
 
+    <Fact>
+    Public Sub Providers()
+        ' Its form takes an empty code and needs a first name, an address, a zip, a city and a
+        ' state; the demo mode allows five providers (as Main sets it after the login).
+        If LC.IsDemoMode Then LC.ProvUnlimited = False : LC.ProvNumbers = 5
+        Dim Fill As Func(Of String, String, Action(Of Form)) = Function(sCode, sName) Sub(f)
+                                                                                         Dim fe As FrProviderEdit = CType(f, FrProviderEdit)
+                                                                                         fe.TxFirstName.Text = "Ann"
+                                                                                         fe.TxAddress1.Text = "1 Main St"
+                                                                                         fe.TxZip.Text = "10001"
+                                                                                         fe.TxCity.Text = "New York"
+                                                                                         fe.CmStates.Text = "NY"
+                                                                                         FillCodeName("TxLastName")(sCode, sName)(f)
+                                                                                     End Sub
+        WorkScreen(Function() OpenScreen(76), Fill, "PRV1", "PRV2", "Code PRV1  already exist, please enter another", Nothing)
+    End Sub
+
 End Class
