@@ -336,6 +336,42 @@ Public Class SetupTablesTests
                                                                                          FillCodeName("TxLastName")(sCode, sName)(f)
                                                                                      End Sub
         WorkScreen(Function() OpenScreen(76), Fill, "PRV1", "PRV2", "Code PRV1  already exist, please enter another", Nothing)
+
+    Public Sub FeeSchedules()
+        ' A fee schedule has no code: the grid lists it by its provider and description. Its form
+        ' refuses, with no message, a schedule with no insurance, and has no check for an empty or
+        ' a repeated description. Add and Save need the licence's anaesthesia minutes, which the
+        ' demo mode turns on (as Main does after the login; here for this test alone).
+        Dim IsAnes As Boolean = LC.EnbAnesMinutes
+        If LC.IsDemoMode Then LC.EnbAnesMinutes = True
+        Try
+            Dim rw As DataRow = DM.Phys.GetNewRow()
+            rw("CODE") = "FEEPROV"
+            rw("LASTNAME") = "Fee"
+            rw("FIRSTNAME") = "Fred"
+            rw("PROVIDER") = True
+            Dim IdProv As Integer = DM.Phys.SaveRowById(rw, 0)
+            Dim Fill As Func(Of String, Integer, Action(Of Form)) = Function(sName, nInsur) Sub(f)
+                                                                                              Dim fe As FrFeeEdit = CType(f, FrFeeEdit)
+                                                                                              fe.CmProvider.Value = IdProv
+                                                                                              fe.CmInsurance.Value = nInsur
+                                                                                              fe.TxName.Text = sName
+                                                                                              ' Rate 1: the description's length (15 for "Fee One Renamed").
+                                                                                              fe.TxRate1.Value = sName.Length
+                                                                                              fe.BtSave.PerformClick()
+                                                                                          End Sub
+            Dim fr As Form = OpenScreen(20)
+            Add(fr, Fill("Fee One", C_ID_DEFAULT))
+            Add(fr, Fill("Fee Two", C_ID_DEFAULT))
+            Refused(fr, Fill("No insurance", C_ID_EMPTY), "")
+            Edit(fr, "Fee One", Fill("Fee One Renamed", C_ID_DEFAULT))
+            Delete(fr, "Fee Two")
+            Dim aRows As List(Of String) = Reopen(fr, Function() OpenScreen(20))
+            Assert.True(Listed(aRows, "FEEPROV", "Fee One Renamed", "15"), String.Join(vbLf, aRows))
+            Assert.True(NotListed(aRows, "Fee One") AndAlso NotListed(aRows, "Fee Two") AndAlso NotListed(aRows, "No insurance"), String.Join(vbLf, aRows))
+        Finally
+            LC.EnbAnesMinutes = IsAnes
+        End Try
     End Sub
 
 End Class
