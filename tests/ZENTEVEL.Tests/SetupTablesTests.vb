@@ -336,7 +336,9 @@ Public Class SetupTablesTests
                                                                                          FillCodeName("TxLastName")(sCode, sName)(f)
                                                                                      End Sub
         WorkScreen(Function() OpenScreen(76), Fill, "PRV1", "PRV2", "Code PRV1  already exist, please enter another", Nothing)
+    End Sub
 
+    <Fact>
     Public Sub FeeSchedules()
         ' A fee schedule has no code: the grid lists it by its provider and description. Its form
         ' refuses, with no message, a schedule with no insurance, and has no check for an empty or
