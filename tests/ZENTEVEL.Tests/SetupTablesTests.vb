@@ -376,4 +376,157 @@ Public Class SetupTablesTests
         End Try
     End Sub
 
+    ' Diagnosis and procedure groups: a group is added from the group list's Add entry and named
+    ' in FrPatGroupEdit, whose one check is an empty code (the window stays open, with no message;
+    ' a repeated code is taken). The group's items are ticked in the select window its Add and
+    ' Delete open; a group with items is not deleted.
+    <Fact>
+    Public Sub DiagnosisGroups()
+        Dim frD As Form = OpenScreen(6)
+        Add(frD, FillCodeName("TxName")("J45", "Asthma"))
+        Add(frD, FillCodeName("TxName")("K21", "Reflux"))
+        frD.Close()
+        WorkGroups(Function() OpenScreen(87), "CmbDiagGroup", "DG1", "DG2", "J45", "K21", "Cannot delete DG1 Diagnose group, data in use.")
+    End Sub
+
+    <Fact>
+    Public Sub ProceduresGroups()
+        Dim frP As Form = OpenScreen(75)
+        Add(frP, FillCodeName("TxName")("90658", "Flu shot"))
+        Add(frP, FillCodeName("TxName")("93000", "ECG"))
+        frP.Close()
+        WorkGroups(Function() OpenScreen(88), "CmbProcGroup", "PRG1", "PRG2", "90658", "93000", "Cannot delete PRG1 Procedure group, data in use.")
+    End Sub
+
+    ''' <summary>
+    ''' The round on a group screen: adds groups sCode1 and sCode2 (one with an empty code is
+    ''' refused), renames sCode1 and gives it the items sItem1 and sItem2, takes sItem2 out again,
+    ''' is refused the deletion of sCode1 (sInUse), deletes sCode2 and opens the screen again.
+    ''' </summary>
+    Private Sub WorkGroups(ByVal Open As Func(Of Form), ByVal sCombo As String, ByVal sCode1 As String, ByVal sCode2 As String, ByVal sItem1 As String, ByVal sItem2 As String, ByVal sInUse As String)
+        Dim Tick As Func(Of String, Action(Of Form)) = Function(sItem) Sub(f)
+                                                                           SelectRow(f, sItem)
+                                                                           Ctl(Of Button)(f, "BtOk").PerformClick()
+                                                                       End Sub
+        Dim fr As Form = Open()
+        Dim cb As ComboBox = Ctl(Of ComboBox)(fr, sCombo)
+        Pick(cb, "Add", FillCodeName("TxName")(sCode1, "One " & sCode1))
+        Assert.False(IsRefused)
+        Pick(cb, "Add", FillCodeName("TxName")(sCode2, "Two " & sCode2))
+        Assert.False(IsRefused)
+        Dim nShown As Integer = MessageBoxes.Shown.Count
+        Pick(cb, "Add", FillCodeName("TxName")("", "No code"))
+        Assert.True(IsRefused)
+        Assert.Equal(nShown, MessageBoxes.Shown.Count)
+        Pick(cb, sCode1)
+        Add(fr, FillCodeName("TxName")(sCode1, "Renamed " & sCode1), "BtEditGroup")
+        Add(fr, Tick(sItem1))
+        Add(fr, Tick(sItem2))
+        Add(fr, Tick(sItem2), "BtDelete")
+        Ctl(Of Button)(fr, "BtDeleteGroup").PerformClick()
+        Assert.Equal(sInUse, MessageBoxes.LastShown())
+        Pick(cb, sCode2)
+        MessageBoxes.Queue(DialogResult.Yes)
+        Ctl(Of Button)(fr, "BtDeleteGroup").PerformClick()
+        Assert.Contains("?", MessageBoxes.LastShown())
+
+        fr.Close()
+        Application.DoEvents()
+        DM.CloseConnection()
+        DM = New DataManager
+        fr = Open()
+        cb = Ctl(Of ComboBox)(fr, sCombo)
+        Assert.Equal(-1, cb.FindStringExact(sCode2))
+        Pick(cb, sCode1)
+        Dim sName As String = ""
+        Press(fr, "BtEditGroup", Sub(f) sName = Ctl(Of Control)(f, "TxName").Text.Trim)
+        Assert.Equal("Renamed " & sCode1, sName)
+        Dim aRows As List(Of String) = Rows(fr)
+        fr.Close()
+        Assert.True(Listed(aRows, sItem1) AndAlso NotListed(aRows, sItem2), String.Join(vbLf, aRows))
+    End Sub
+
+    ''' <summary>
+    ''' Picks the entry sItem of the screen's group list as the user picks it; Fill fills the
+    ''' window it opens (the Add entry's) and clicks its Save.
+    ''' </summary>
+    Private Sub Pick(ByVal cb As ComboBox, ByVal sItem As String, Optional ByVal Fill As Action(Of Form) = Nothing)
+        Dim IsDone As Boolean = False
+        OnModal = Sub(f)
+                      If IsDone Then Return
+                      IsDone = True
+                      FillAndLeave(f, Fill)
+                  End Sub
+        Dim i As Integer = cb.FindStringExact(sItem)
+        Assert.True(i >= 0, sItem & " is not listed")
+        cb.SelectedIndex = i
+        OnModal = Nothing
+        Application.DoEvents()
+        Assert.Equal(Fill IsNot Nothing, IsDone)
+    End Sub
+
+    <Fact>
+    Public Sub OtherTypes()
+        ' The lists its form lets change, picked in the screen's list box. The form refuses an
+        ' empty code with no message and has no check for a repeated code.
+        For Each sList As String In {"US States", "Insurance ID Types", "Place of Service", "Provider non-NPI ID"}
+            Dim sType As String = sList
+            WorkScreen(Function()
+                           Dim fr As FrTypes = CType(OpenScreen(105), FrTypes)
+                           fr.CmType.SelectedIndex = fr.CmType.FindStringExact(sType)
+                           Return fr
+                       End Function, FillCodeName("TxName"), "Q1", "Q2", Nothing)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Opens the modal screen as the program does (RF.RunModal) and works it while it is shown.
+    ''' </summary>
+    Private Sub RunModal(ByVal fr As bsFormRf, ByVal Work As Action(Of Form))
+        Dim IsWorked As Boolean = False
+        Using New ModalAnswer(Sub(f)
+                                  If f IsNot fr Then Return
+                                  Try
+                                      Work(f)
+                                  Finally
+                                      IsWorked = True
+                                      f.Close()
+                                  End Try
+                              End Sub)
+            RF.RunModal(fr)
+        End Using
+        Assert.True(IsWorked)
+    End Sub
+
+    <Fact>
+    Public Sub AutoCompletes()
+        ' The note edit window's auto-completes (BtAutoComplete). The form refuses an empty
+        ' shortcut with no message and has no check for a repeated one; it saves it upper-cased.
+        Dim Fill As Func(Of String, String, Action(Of Form)) = Function(sCode, sName) Sub(f)
+                                                                                         Ctl(Of Control)(f, "TxShortcut").Text = sCode
+                                                                                         Ctl(Of Control)(f, "TxPreview").Text = sName
+                                                                                         Ctl(Of Button)(f, "BtSave").PerformClick()
+                                                                                     End Sub
+        Dim oError As Exception = Nothing
+        RunModal(New FrAutoCompletes, Sub(fr)
+                                          Try
+                                              Add(fr, Fill("AC1", "One AC1"))
+                                              Add(fr, Fill("AC2", "Two AC2"))
+                                              Refused(fr, Fill("", "No code"), "")
+                                              Edit(fr, "AC1", Fill("AC1", "Renamed AC1"))
+                                              Delete(fr, "AC2")
+                                          Catch ex As Exception
+                                              oError = ex
+                                          End Try
+                                      End Sub)
+        If oError IsNot Nothing Then Throw oError
+        DM.CloseConnection()
+        DM = New DataManager
+        Dim aRows As List(Of String) = Nothing
+        RunModal(New FrAutoCompletes, Sub(fr) aRows = Rows(fr))
+        Assert.True(Listed(aRows, "AC1", "Renamed AC1"), String.Join(vbLf, aRows))
+        Assert.True(NotListed(aRows, "AC2"), String.Join(vbLf, aRows))
+        Assert.True(NotListed(aRows, "No code"), String.Join(vbLf, aRows))
+    End Sub
+
 End Class
