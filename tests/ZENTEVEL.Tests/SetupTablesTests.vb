@@ -529,4 +529,50 @@ Public Class SetupTablesTests
         Assert.True(NotListed(aRows, "No code"), String.Join(vbLf, aRows))
     End Sub
 
+    <Fact>
+    Public Sub ProcedurePush()
+        ' The procedure screen's Push opens the push groups: a group is added from the list's Add
+        ' entry, its procedures are chosen in FrSelectPushProcs and it is named after their codes;
+        ' a group with procedures is not deleted.
+        Dim frP As Form = OpenScreen(75)
+        Add(frP, FillCodeName("TxName")("90658", "Flu shot"))
+        Add(frP, FillCodeName("TxName")("93000", "ECG"))
+        Dim dv As DataView = CType(CType(Grid(frP), bsDataGrid).DataSource, DataView)
+        Dim Id1 As Integer = CInt(dv(RowOf(frP, "90658"))("ID")), Id2 As Integer = CInt(dv(RowOf(frP, "93000"))("ID"))
+        Dim OpenPush As Func(Of Form) = Function() NewWindow(Sub() Ctl(Of Button)(frP, "BtPush").PerformClick())
+        Dim Procs As Func(Of Integer, Action(Of Form)) = Function(IdSecond) Sub(f)
+                                                                                CType(f, FrSelectPushProcs).CmProcCode1.Value = Id1
+                                                                                CType(f, FrSelectPushProcs).CmProcCode2.Value = IdSecond
+                                                                                Ctl(Of Button)(f, "BtClose").PerformClick()
+                                                                            End Sub
+        Dim fr As Form = OpenPush()
+        Dim cb As ComboBox = Ctl(Of ComboBox)(fr, "CmPushGroups")
+        Pick(cb, "Add", FillCodeName("TxName")("PS1", "One PS1"))
+        Pick(cb, "Add", FillCodeName("TxName")("PS2", "Two PS2"))
+        Pick(cb, "PS1")
+        Add(fr, Procs(Id2), "BtEditProcs")
+        Assert.True(Listed(Rows(fr), "90658") AndAlso Listed(Rows(fr), "93000"), String.Join(vbLf, Rows(fr)))
+        Ctl(Of Button)(fr, "BtDeleteGroup").PerformClick()
+        Assert.Equal("Cannot delete PS1 push group, data in use.", MessageBoxes.LastShown())
+        Add(fr, Procs(0), "BtEditProcs")
+        Pick(cb, "PS2")
+        MessageBoxes.Queue(DialogResult.Yes)
+        Ctl(Of Button)(fr, "BtDeleteGroup").PerformClick()
+        Assert.Contains("?", MessageBoxes.LastShown())
+
+        fr.Close()
+        Application.DoEvents()
+        DM.CloseConnection()
+        DM = New DataManager
+        fr = OpenPush()
+        cb = Ctl(Of ComboBox)(fr, "CmPushGroups")
+        Assert.Equal(-1, cb.FindStringExact("PS2"))
+        Pick(cb, "PS1")
+        Dim sName As String = ""
+        Press(fr, "BtEditGroup", Sub(f) sName = Ctl(Of Control)(f, "TxName").Text.Trim)
+        Assert.Equal("90658", sName)
+        Dim aRows As List(Of String) = Rows(fr)
+        Assert.True(Listed(aRows, "90658") AndAlso NotListed(aRows, "93000"), String.Join(vbLf, aRows))
+    End Sub
+
 End Class
