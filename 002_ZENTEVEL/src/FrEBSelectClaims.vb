@@ -15,6 +15,8 @@ Public Class FrEBSelectClaims
     Private nStartTab As Integer = 0
     Private typeIndex As Integer
     Private IsGridFilled As Boolean = False
+    ' What the claims are selected for, in Electronic's message.
+    Protected sSelectFor As String = "electronic billing"
 
     Public Sub New()
         _New()
@@ -129,7 +131,7 @@ Public Class FrEBSelectClaims
             Me.DialogResult = DialogResult.OK
             Me.Close()
         Else
-            MessageBox.Show("Please select Claims for electronic billing.", C_MED, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Please select Claims for " & sSelectFor & ".", C_MED, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
     End Sub
 
