@@ -194,14 +194,21 @@ Public Class SetupTablesTests
 
     ''' <summary>
     ''' Closes the screen, starts the data connection anew (as a restart does) and opens the
-    ''' screen again; returns what it lists.
+    ''' screen again.
     ''' </summary>
-    Private Function Reopen(ByVal fr As Form, ByVal Open As Func(Of Form)) As List(Of String)
+    Private Function Restart(ByVal fr As Form, ByVal Open As Func(Of Form)) As Form
         fr.Close()
         Application.DoEvents()
         DM.CloseConnection()
         DM = New DataManager
-        Dim frNew As Form = Open()
+        Return Open()
+    End Function
+
+    ''' <summary>
+    ''' Restarts the screen; returns what it lists.
+    ''' </summary>
+    Private Function Reopen(ByVal fr As Form, ByVal Open As Func(Of Form)) As List(Of String)
+        Dim frNew As Form = Restart(fr, Open)
         Dim aRows As List(Of String) = Rows(frNew)
         frNew.Close()
         Return aRows
@@ -430,11 +437,7 @@ Public Class SetupTablesTests
         Ctl(Of Button)(fr, "BtDeleteGroup").PerformClick()
         Assert.Contains("?", MessageBoxes.LastShown())
 
-        fr.Close()
-        Application.DoEvents()
-        DM.CloseConnection()
-        DM = New DataManager
-        fr = Open()
+        fr = Restart(fr, Open)
         cb = Ctl(Of ComboBox)(fr, sCombo)
         Assert.Equal(-1, cb.FindStringExact(sCode2))
         Pick(cb, sCode1)
@@ -560,11 +563,7 @@ Public Class SetupTablesTests
         Ctl(Of Button)(fr, "BtDeleteGroup").PerformClick()
         Assert.Contains("?", MessageBoxes.LastShown())
 
-        fr.Close()
-        Application.DoEvents()
-        DM.CloseConnection()
-        DM = New DataManager
-        fr = OpenPush()
+        fr = Restart(fr, OpenPush)
         cb = Ctl(Of ComboBox)(fr, "CmPushGroups")
         Assert.Equal(-1, cb.FindStringExact("PS2"))
         Pick(cb, "PS1")
