@@ -5,6 +5,7 @@ Imports System.IO
 ''' appointments seen by day, week and provider, and the two schedule reports, through the
 ''' program's own classes and forms on the data replacement.
 ''' </summary>
+<Collection("ZENTEVEL program")>
 Public Class SchedulesTests
 
     Private Shared IdProv1, IdProv2, IdPatA, IdPatB As Integer

@@ -82,6 +82,25 @@ Friend Module StartFixture
     End Function
 End Module
 
+''' <summary>
+''' The tests that share the program's globals. When the last of them is done, the main window
+''' is closed: at the test process's end mono finalizes the data stand-in's SQLite connection,
+''' and a message the window handled after that would run its sign-out check (FrMain.CheckLogOut)
+''' on the closed connection and wait on an error box no one answers.
+''' </summary>
+<CollectionDefinition("ZENTEVEL program")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of ProgramEnd)
+End Class
+
+Public Class ProgramEnd
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If oFrMain IsNot Nothing AndAlso Not oFrMain.IsDisposed Then oFrMain.Close() : oFrMain.Dispose()
+    End Sub
+End Class
+
 <Collection("ZENTEVEL program")>
 Public Class StartTests
 
