@@ -269,6 +269,8 @@ Namespace OleDb
                     Dim c As SqliteCommand = If(t.Deleted(r), dead, live)
                     c.Parameters(0).Value = CLng(r + 1)
                     For k As Integer = 0 To t.Fields.Count - 1
+                        ' Mono.Data.Sqlite keeps the type a parameter's first value gave it: each value gets its own (150.25 after 100 was stored as 150).
+                        c.Parameters(k + 1).ResetDbType()
                         c.Parameters(k + 1).Value = ToSqlite(t.Rows(r)(k), t.Fields(k))
                     Next
                     c.ExecuteNonQuery()

@@ -211,4 +211,21 @@ Public Class DataTests
         Assert.False(New DbfFixer().FixTable("NOSUCHTABLE", DbfDataPath))
     End Sub
 
+    ' Issue 21: a fee with cents, saved after one of whole dollars, reads back with its cents
+    ' once the table is loaded again (the next start; CloseConnection releases the tables).
+    <Fact>
+    Public Sub CentsKeptAfterWholeNumbers()
+        Dim Saved As New List(Of arUbCodes.drUBCode)
+        For Each nFee As Decimal In {100D, 150.25D}
+            Dim UbCode As arUbCodes.drUBCode = DM.UBCodes.GetNewUBCode
+            UbCode.Code = "CENTS"
+            UbCode.Fee = nFee
+            Assert.True(DM.UBCodes.SaveUbCode(UbCode))
+            Saved.Add(UbCode)
+        Next
+        DM.CloseConnection()
+        Assert.Equal(100D, DM.UBCodes.GetUBCode(Saved(0).Id).Fee)
+        Assert.Equal(150.25D, DM.UBCodes.GetUBCode(Saved(1).Id).Fee)
+    End Sub
+
 End Class
