@@ -136,9 +136,16 @@ Partial Public Class FrClaimUB04Edit
     End Sub
 
     Private Sub UpdateTotalCharge()
-        ' The total is the anesthesia dollars plus all six line amounts. Blank lines must hold 0
-        ' so they add nothing.
-        TotalCharge = TxMinutesDlr.Value + TxDollars1.Value + TxDollars2.Value + TxDollars3.Value + TxDollars4.Value + TxDollars5.Value + TxDollars6.Value
+        ' The total is the anesthesia dollars plus the amounts of the lines SaveLine stores (date,
+        ' revenue and HPPS code set): as on the 1500 form, a line without them is dropped with its
+        ' dollars.
+        TotalCharge = TxMinutesDlr.Value
+        If TxTransDate1.Value <> #12/30/1899# And CmUBRev1.Value > 0 And CmHPPS1.Value > 0 Then TotalCharge += TxDollars1.Value
+        If TxTransDate2.Value <> #12/30/1899# And CmUBRev2.Value > 0 And CmHPPS2.Value > 0 Then TotalCharge += TxDollars2.Value
+        If TxTransDate3.Value <> #12/30/1899# And CmUBRev3.Value > 0 And CmHPPS3.Value > 0 Then TotalCharge += TxDollars3.Value
+        If TxTransDate4.Value <> #12/30/1899# And CmUBRev4.Value > 0 And CmHPPS4.Value > 0 Then TotalCharge += TxDollars4.Value
+        If TxTransDate5.Value <> #12/30/1899# And CmUBRev5.Value > 0 And CmHPPS5.Value > 0 Then TotalCharge += TxDollars5.Value
+        If TxTransDate6.Value <> #12/30/1899# And CmUBRev6.Value > 0 And CmHPPS6.Value > 0 Then TotalCharge += TxDollars6.Value
         ' For example, 1234.5 shows as "$1,234.50".
         TxTotalCharge.Text = "$" & TotalCharge.ToString("###,##0.00").Trim
     End Sub
