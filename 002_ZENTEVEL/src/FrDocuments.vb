@@ -124,8 +124,8 @@ Public Class FrDocuments : Inherits ZENTEVEL.bsFormRf
         If Main.WM.CreateWordObject Then
             ' Settings change only after the Word object is created. If that fails, the saved
             ' folder and file stay as they were.
-            Main.US.LsPathFileWordTemplates = System.IO.Path.GetDirectoryName(sFullFileName).Trim.ToUpper + "\"
-            Main.US.LsSavedFileWordTemplate = System.IO.Path.GetFileName(sFullFileName).Trim.ToUpper
+            Main.US.LsPathFileWordTemplates = System.IO.Path.GetDirectoryName(sFullFileName).Trim + Path.DirectorySeparatorChar
+            Main.US.LsSavedFileWordTemplate = System.IO.Path.GetFileName(sFullFileName).Trim
             Main.US.SaveSettings()
             Me.TxTemplatesPath.Text = Main.US.LsPathFileWordTemplates
             ' Points the watcher at the folder of the edited file, which may differ from the one
@@ -146,7 +146,7 @@ Public Class FrDocuments : Inherits ZENTEVEL.bsFormRf
             FrGetFileName.TxPath.Text = Main.US.LsPathFileWordTemplates
             FrGetFileName.TxFile.Text = Main.US.LsSavedFileWordTemplate
         Else
-            FrGetFileName.TxPath.Text = System.IO.Path.GetDirectoryName(CStr(GrTemplates.Item(GrTemplates.CurrentRowIndex, 1))) + "\"
+            FrGetFileName.TxPath.Text = System.IO.Path.GetDirectoryName(CStr(GrTemplates.Item(GrTemplates.CurrentRowIndex, 1))) + Path.DirectorySeparatorChar
             FrGetFileName.TxFile.Text = System.IO.Path.GetFileName(CStr(GrTemplates.Item(GrTemplates.CurrentRowIndex, 1)))
         End If
 
@@ -165,7 +165,7 @@ Public Class FrDocuments : Inherits ZENTEVEL.bsFormRf
             Main.WaitShow()
 
             If Main.WM.CreateWordObject Then
-                Main.US.LsPathFileWordTemplates = Path.GetDirectoryName(sFullNewFileName) + "\"
+                Main.US.LsPathFileWordTemplates = Path.GetDirectoryName(sFullNewFileName) + Path.DirectorySeparatorChar
                 Main.US.LsSavedFileWordTemplate = Path.GetFileName(sFullNewFileName)
                 Main.US.SaveSettings()
                 Me.TxTemplatesPath.Text = Main.US.LsPathFileWordTemplates
@@ -234,9 +234,9 @@ Public Class FrDocuments : Inherits ZENTEVEL.bsFormRf
     '---------------------
     Private Sub TxTemplatesPathLostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxTemplatesPath.LostFocus
         If TxTemplatesPath.Text.Trim.ToUpper <> Main.US.LsPathFileWordTemplates.Trim.ToUpper Then
-            ' Compared and stored in upper case, so a change in letter case alone does not trigger
-            ' a reload.
-            Main.US.LsPathFileWordTemplates = TxTemplatesPath.Text.Trim.ToUpper
+            ' Compared in upper case, so a change in letter case alone does not trigger a reload;
+            ' stored as typed, the folder as it exists.
+            Main.US.LsPathFileWordTemplates = TxTemplatesPath.Text.Trim
             Main.US.SaveSettings()
             Me.ReLoadData()
         End If

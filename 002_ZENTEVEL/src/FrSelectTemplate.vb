@@ -191,8 +191,8 @@ Public Class FrSelectTemplate
         ' the note editor is not opened.
         Note.IdPatient = IdPatient
         If (Grid1.SelectedRows.Count > 0) Then
-            ' Stored trimmed and upper-cased to match the comparison in GridInit.
-            Note.FileName = CType(Grid1.SelectedRows(0).DataBoundItem, arFiles.drFile).Name.Trim.ToUpper
+            ' Stored trimmed, as the file is named (GridInit compares it upper-cased).
+            Note.FileName = CType(Grid1.SelectedRows(0).DataBoundItem, arFiles.drFile).Name.Trim
             Dim Fr As New FrNoteEdit(Note, IdPatient)
             Main.RF.Run(Fr)
         End If

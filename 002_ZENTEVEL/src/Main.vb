@@ -1358,17 +1358,17 @@ Module Main
     End Function
 
     ''' <summary>
-    ''' Blank input becomes ".\" and a trailing backslash is always added, so the result can be
-    ''' joined with a file name directly.
+    ''' Blank input becomes the current folder and a trailing separator is always added, so the
+    ''' result can be joined with a file name directly.
     ''' </summary>
     Friend Function CheckFolderPath(ByVal sPath As String) As String
         Dim sPathCheck As String
         sPathCheck = sPath.Trim
         If sPathCheck.Length = 0 Then
-            sPathCheck = ".\"
+            sPathCheck = "." & Path.DirectorySeparatorChar
         End If
-        If sPathCheck.Substring(sPathCheck.Length - 1) <> "\" Then
-            sPathCheck = sPathCheck & "\"
+        If sPathCheck.Substring(sPathCheck.Length - 1) <> Path.DirectorySeparatorChar Then
+            sPathCheck = sPathCheck & Path.DirectorySeparatorChar
         End If
         Return sPathCheck
     End Function

@@ -198,4 +198,49 @@ Public Class DocumentsImportTests
         frU.Close()
     End Sub
 
+    ' Issue 20 (item 3): Edit keeps Document Creator's folder as it exists, so the next Document
+    ' Creator lists its templates again.
+    <Fact>
+    Public Sub DocumentCreatorListsTemplatesAfterEdit()
+        US.LsPathFileWordTemplates = Folder
+        File.WriteAllText(Folder & "EDITED.DOC", "")
+        Dim frDocs As New FrDocuments
+        frDocs.Show()
+        frDocs.GrTemplates.CurrentRowIndex = CType(frDocs.GrTemplates.DataSource, DataView).Find("EDITED")
+        frDocs.BtEdit.PerformClick()
+        frDocs.Dispose()
+        Assert.Equal(Folder, US.LsPathFileWordTemplates)
+        frDocs = New FrDocuments
+        Assert.NotEqual(-1, CType(frDocs.GrTemplates.DataSource, DataView).Find("EDITED"))
+        frDocs.Dispose()
+    End Sub
+
+    ' Issue 20 (item 3): a notes template added in Select Template (Notes' Add) is listed there, and
+    ' the note made from it opens with the template's name and text.
+    <Fact>
+    Public Sub NoteFromANotesTemplate()
+        StartFixture.OpenMainWindow()
+        US.LsPathFileWordTemplates = Folder
+        Dim nIdPatient As Integer = SavePatient("Nolan", "Nora", "DOCNOLA", 0)
+        Dim frSel As New FrSelectTemplate(DM.Notes.GetNewNote(), nIdPatient)
+        RF.Run(frSel)
+        frSel.BtAdd.PerformClick()
+        Dim frT As FrNotesTemplateEdit = oFrMain.MdiChildren.OfType(Of FrNotesTemplateEdit).Last
+        frT.TxFileName.Text = "FOLLOWUP.TXT"
+        frT.TxNote.Text = "Follow-up visit"
+        frT.TxPreview.Text = "Come back in two weeks."
+        frT.BtSave.PerformClick()
+        Dim Row As DataGridViewRow = frSel.Grid1.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) CType(r.DataBoundItem, arFiles.drFile).Name = "FOLLOWUP.TXT")
+        Assert.NotNull(Row)
+        frSel.Grid1.ClearSelection()
+        Row.Selected = True
+        frSel.BtSave.PerformClick()
+        Dim frNote As FrNoteEdit = oFrMain.MdiChildren.OfType(Of FrNoteEdit).Last
+        Assert.Equal("Follow-up visit", frNote.TxType.Text)
+        Assert.Equal("Come back in two weeks.", frNote.TxPreview.Text.Trim)
+        ' The saved note names the template's file in its folder (MONO_IOMAP would hide a "\").
+        frNote.BtSave.PerformClick()
+        Assert.Equal(Folder & "FOLLOWUP.TXT", CStr(DM.GetDataRow("select FILEFNAME from NOTES where IDPATIENT=" & nIdPatient.ToString)("FILEFNAME")).Trim)
+    End Sub
+
 End Class
