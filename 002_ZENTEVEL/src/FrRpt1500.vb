@@ -360,15 +360,18 @@ Public Class FrRpt1500
         PrintDialog.Document = printdoc
 
         PrintDialog.PrinterSettings.PrinterName = Main.SI.DefPrinterName
-        ' DefPrinterPage is an index into the printer's paper size list.
-        PrintDialog.PrinterSettings.DefaultPageSettings.PaperSize = printdoc.PrinterSettings.PaperSizes(Main.SI.DefPrinterPage)
+        ' DefPrinterPage is an index into the printer's paper size list. A paper of no size (CUPS
+        ' lists its custom size first, at index 0) keeps the printer's default.
+        If printdoc.PrinterSettings.PaperSizes(Main.SI.DefPrinterPage).Width > 0 Then PrintDialog.PrinterSettings.DefaultPageSettings.PaperSize = printdoc.PrinterSettings.PaperSizes(Main.SI.DefPrinterPage)
 
 
         If PrintDialog.ShowDialog() = DialogResult.OK Then
             IsPrinted = True
             Me.Cursor = Cursors.WaitCursor
             PrintInit()
-            AddHandler printdoc.PrintPage, AddressOf Me.PrintPage
+            ' Each page is drawn on a picture first, as RepSys prints its reports.
+            Dim PrintPageOnPicture As Printing.PrintPageEventHandler = Sub(oSender, ePage) RepSys.PrintOnPicture(oSender, ePage, AddressOf Me.PrintPage)
+            AddHandler printdoc.PrintPage, PrintPageOnPicture
             printdoc.DefaultPageSettings.Landscape = False
             printdoc.PrinterSettings.MaximumPage = arPages1500.Count
             printdoc.PrinterSettings.FromPage = 1
@@ -381,7 +384,7 @@ Public Class FrRpt1500
             printdoc.DefaultPageSettings.PaperSize = PrintDialog.PrinterSettings.DefaultPageSettings.PaperSize
 
             printdoc.Print()
-            RemoveHandler printdoc.PrintPage, AddressOf Me.PrintPage
+            RemoveHandler printdoc.PrintPage, PrintPageOnPicture
             ' Runs after Print returns and marks every claim in arPages1500 processed, which
             ' matches the range forced to all pages above.
             If IsDev = False Then UpdateFieldProcess()

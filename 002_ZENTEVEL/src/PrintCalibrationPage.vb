@@ -78,9 +78,10 @@ Public Class PrintCalibrationPage : Implements IDisposable
     Dim PrintDlg As New PrintDialog
     PrintDlg.Document = Pd
     ' Preselects the saved printer. SI.DefPrinterPage is used as an index into PaperSizes, so it
-    ' must be valid for that printer.
+    ' must be valid for that printer; a paper of no size (CUPS lists its custom size first, at
+    ' index 0) keeps the printer's default.
     PrintDlg.PrinterSettings.PrinterName = SI.DefPrinterName
-    PrintDlg.PrinterSettings.DefaultPageSettings.PaperSize = _
+    If PrintDlg.PrinterSettings.PaperSizes(SI.DefPrinterPage).Width > 0 Then PrintDlg.PrinterSettings.DefaultPageSettings.PaperSize = _
                PrintDlg.PrinterSettings.PaperSizes(SI.DefPrinterPage)
 
     If PrintDlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -88,7 +89,9 @@ Public Class PrintCalibrationPage : Implements IDisposable
 
       ' Print runs synchronously, so the handler is attached only for this one job and removed
       ' right after it.
-      AddHandler Pd.PrintPage, AddressOf PrintPage
+      ' The page is drawn on a picture first, as RepSys prints its reports.
+      Dim PrintPageOnPicture As PrintPageEventHandler = Sub(oSender, ePage) RepSys.PrintOnPicture(oSender, ePage, AddressOf PrintPage)
+      AddHandler Pd.PrintPage, PrintPageOnPicture
       Pd.DefaultPageSettings.Landscape = False
       ' The range is fixed to a single page, because PrintPage never asks for more.
       Pd.PrinterSettings.FromPage = 1
@@ -96,7 +99,7 @@ Public Class PrintCalibrationPage : Implements IDisposable
       Pd.PrinterSettings.ToPage = 1
       Pd.PrinterSettings.PrintRange = Printing.PrintRange.AllPages
       Pd.Print()
-      RemoveHandler Pd.PrintPage, AddressOf PrintPage
+      RemoveHandler Pd.PrintPage, PrintPageOnPicture
     End If
     PrintDlg.Dispose()
 

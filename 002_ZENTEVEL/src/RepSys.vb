@@ -623,19 +623,7 @@ Public Class RepSys
             If IsPreview Then
                 _RenderCurrentPage(e.Graphics, oPage)
             Else
-                ' mono's printer pages place text in points, not in the page's hundredths of an inch
-                ' as they do lines: the page is drawn on a picture (3 pixels to the hundredth) first.
-                Using oPicture As New Bitmap(e.PageBounds.Width * 3, e.PageBounds.Height * 3)
-                    oPicture.SetResolution(100, 100)
-                    Using oGraphics As Graphics = Graphics.FromImage(oPicture)
-                        oGraphics.Clear(Color.White)
-                        oGraphics.ScaleTransform(3, 3)
-                        oGraphics.SmoothingMode = SmoothingMode.AntiAlias
-                        oGraphics.TextRenderingHint = TextRenderingHint.AntiAlias
-                        _RenderCurrentPage(oGraphics, oPage)
-                    End Using
-                    e.Graphics.DrawImage(oPicture, 0, 0, e.PageBounds.Width, e.PageBounds.Height)
-                End Using
+                PrintOnPicture(sender, e, Sub(oSender As Object, ePicture As PrintPageEventArgs) _RenderCurrentPage(ePicture.Graphics, oPage))
             End If
 
             ' After the last page the counter goes back to the first page, so another print pass
@@ -651,6 +639,27 @@ Public Class RepSys
         Catch PrEx As Exception
             MsgBox(PrEx.Message.ToString)
         End Try
+    End Sub
+    ''' <summary>
+    ''' mono's printer pages place text in points, not in the page's hundredths of an inch as they
+    ''' do lines, and drop a string whose box is only as tall as its font: a printed page is drawn
+    ''' by its handler on a picture (3 pixels to the hundredth) first, and the handler's
+    ''' HasMorePages is the printed page's.
+    ''' </summary>
+    Friend Shared Sub PrintOnPicture(ByVal sender As Object, ByVal e As PrintPageEventArgs, ByVal PrintPage As PrintPageEventHandler)
+        Using oPicture As New Bitmap(e.PageBounds.Width * 3, e.PageBounds.Height * 3)
+            oPicture.SetResolution(100, 100)
+            Using oGraphics As Graphics = Graphics.FromImage(oPicture)
+                oGraphics.Clear(Color.White)
+                oGraphics.ScaleTransform(3, 3)
+                oGraphics.SmoothingMode = SmoothingMode.AntiAlias
+                oGraphics.TextRenderingHint = TextRenderingHint.AntiAlias
+                Dim ePicture As New PrintPageEventArgs(oGraphics, e.MarginBounds, e.PageBounds, e.PageSettings)
+                PrintPage(sender, ePicture)
+                e.HasMorePages = ePicture.HasMorePages
+            End Using
+            e.Graphics.DrawImage(oPicture, 0, 0, e.PageBounds.Width, e.PageBounds.Height)
+        End Using
     End Sub
     Private Sub _RenderCurrentPage(ByVal loGraphics As Graphics, ByVal loPage As RepSysPage)
 

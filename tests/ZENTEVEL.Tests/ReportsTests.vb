@@ -39,7 +39,7 @@ Public MustInherit Class ReportsFixture
         IdReferring = AddRow(DM.Phys, "CODE", "RPTREF", "LASTNAME", "Ross", "FIRSTNAME", "Ray", "PROVREF", True)
         IdProvEmpty = AddRow(DM.Phys, "CODE", "RPTNONE", "LASTNAME", "Nobody", "FIRSTNAME", "Ned", "PROVIDER", True)
         AddRow(DM.Phys, "ID", IdProvider, "CODE", "RPTPROV", "LASTNAME", "Reed", "FIRSTNAME", "Rita", "PROVIDER", True, "TITLE", "MD", "TAXID", "361234599")
-        IdInsur = AddRow(DM.Insur, "CODE", "RPTINS", "NAME", "Report Insurance", "IDENTIF", "RPTPAYER")
+        IdInsur = AddRow(DM.Insur, "CODE", "RPTINS", "NAME", "Report Insurance", "IDENTIF", "RPTPAYER", "BILLTYPE", "Paper")
         IdInsurEmpty = AddRow(DM.Insur, "CODE", "RPTNOINS", "NAME", "Nobody Insurance")
         IdProc1 = AddRow(DM.ProcCode, "CODE", "R0001", "NAME", "Report visit", "ISDOLLARS", True, "DOLLARS", 100D)
         IdProc2 = AddRow(DM.ProcCode, "CODE", "R0002", "NAME", "Report lab", "ISDOLLARS", True, "DOLLARS", 40D, "ISTAX", True, "TAX", 3D)
@@ -299,6 +299,65 @@ Public MustInherit Class ReportsFixture
         Else
             f.DialogResult = DialogResult.OK
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The print dialog's answer: Print to file, OK; and the file dialog's that follows: sFile (the
+    ''' pages as the printer gets them, PostScript), Save.
+    ''' </summary>
+    Friend Shared Sub PrintDialogToFile(ByVal f As Form, ByVal sFile As String)
+        Dim oDialog As Object = GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic).GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+        If TypeOf oDialog Is PrintDialog Then
+            CType(GetType(PrintDialog).GetField("chkbox_print", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oDialog), CheckBox).Checked = True
+            PrintDialogOK(f)
+        Else
+            CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oDialog), ComboBox).Text = sFile
+            CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oDialog), Button).PerformClick()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A window's Print, then its Close, clicked once the modal answer is given (the print dialog
+    ''' is answered while Print runs).
+    ''' </summary>
+    Friend Shared Sub PrintAndClose(ByVal BtPrint As Button, ByVal BtClose As Button)
+        BtPrint.BeginInvoke(New MethodInvoker(Sub()
+                                                  BtPrint.PerformClick()
+                                                  BtClose.PerformClick()
+                                              End Sub))
+    End Sub
+
+    ''' <summary>
+    ''' The pages printed into sFile as ghostscript (cups-pdf's) shows them, a pixel to the
+    ''' hundredth of an inch.
+    ''' </summary>
+    Friend Shared Function PrintedPages(ByVal sFile As String) As List(Of Bitmap)
+        Using p As Process = Process.Start(New ProcessStartInfo("gs", "-q -dSAFER -sDEVICE=pnggray -r100 -o """ & sFile & "%d.png"" """ & sFile & """") With {.UseShellExecute = False})
+            p.WaitForExit()
+        End Using
+        Dim aPages As New List(Of Bitmap)
+        Do While File.Exists(sFile & (aPages.Count + 1).ToString & ".png")
+            aPages.Add(New Bitmap(sFile & (aPages.Count + 1).ToString & ".png"))
+        Loop
+        Return aPages
+    End Function
+
+    ''' <summary>
+    ''' Every page printed has something in each of the rectangles (hundredths of an inch).
+    ''' </summary>
+    Friend Shared Sub AssertInked(ByVal aPages As List(Of Bitmap), ByVal ParamArray aBoxes() As Rectangle)
+        Assert.NotEmpty(aPages)
+        For Each oPage As Bitmap In aPages
+            For Each rc As Rectangle In aBoxes
+                Dim IsInked As Boolean = False
+                For x As Integer = rc.Left To rc.Right
+                    For y As Integer = rc.Top To rc.Bottom
+                        IsInked = IsInked OrElse oPage.GetPixel(x, y).GetBrightness < 0.5
+                    Next
+                Next
+                Assert.True(IsInked, "Nothing printed at " & rc.ToString)
+            Next
+        Next
     End Sub
 
     ''' <summary>
@@ -688,6 +747,61 @@ Public Class ReportsTests
         Assert.Equal(25D, oParams.Claims(0).AmtPaid)
         Dim oRun As ReportRun = RunReport(Sub() Call New RptEPayments(oParams).RunReport())
         AssertShows(oRun, "Electronic Payment", "Report Insurance", "Ashby, Alice", "R0002", "40.00", "25.00", "15.00", "140.00")
+    End Sub
+
+    ' [21] HCFA 1500 (issue 20): the ticked claims' forms printed (Print, the print dialog's OK),
+    ' each page with its claim's data from the form's top (the insurance) to its foot (box 31).
+    <Fact>
+    Public Sub Form1500Prints()
+        Dim sFile As String = Path.Combine(StartFixture.DataDir, "FORM1500.PS")
+        ' The patients' insurance, as its window keeps it (see AddPatient).
+        DM.Execute("update PATIENT2 set NOINSUR=.F. where ID in (" & IdPatient1.ToString & "," & IdPatient2.ToString & ")")
+        Dim oRun As ReportRun = RunMenu(Of Form)(21, Sub(f)
+                                                      If TypeOf f Is FrLookUpClaims Then
+                                                          CType(f, FrLookUpClaims).BtCheckAll.PerformClick()
+                                                          CType(f, FrLookUpClaims).ChRecordTransaction.Checked = False
+                                                          CType(f, FrLookUpClaims).BtPrint.PerformClick()
+                                                      ElseIf TypeOf f Is FrRpt1500 Then
+                                                          PrintAndClose(CType(f, FrRpt1500).BtPrint, CType(f, FrRpt1500).BtClose)
+                                                      Else
+                                                          PrintDialogToFile(f, sFile)
+                                                      End If
+                                                  End Sub)
+        Assert.Empty(oRun.Messages)
+        Dim aPages As List(Of Bitmap) = PrintedPages(sFile)
+        Assert.Equal(2, aPages.Count)
+        ' The insurance, the patient (box 2), the first service line (box 24), the provider (box 31).
+        AssertInked(aPages, New Rectangle(400, 25, 397, 25), New Rectangle(10, 160, 290, 20), New Rectangle(10, 728, 290, 17), New Rectangle(0, 955, 400, 50))
+    End Sub
+
+    ' UB-04 (issue 20; licence: off in demo mode, so the UB-04 view the menu's lookup hands the 1500
+    ' form's class once licensed is given to it directly): a UB-04 claim's form printed with its data.
+    <Fact>
+    Public Sub FormUB04Prints()
+        Assert.False(LC.EnbUB04)
+        Dim IdClaim As Integer = AddRow(New bsDbfDataset("CLAIMS"), "IDPATIENT", IdPatient2, "ISUB04", True, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 5, 6), "TOTALCHARG", 300D, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        AddRow(New bsDbfDataset("TRANSACT"), "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient2, "IDPROCCODE", IdProc1, "ISUB04", True, "SERVFROM", New Date(2024, 5, 6), "SERVTO", New Date(2024, 5, 6), "UNITSCHARG", 300D, "UNITSDAYS", 1D)
+        Dim dv As DataView = DM.GetData("select ID, IDPATIENT from CLAIMS where ID=" & IdClaim.ToString)
+        dv.Table.Columns.Add("_SELECT", GetType(Boolean))
+        dv(0)("_SELECT") = True
+        Dim sFile As String = Path.Combine(StartFixture.DataDir, "UB04.PS")
+        Dim oRun As ReportRun = RunReport(Sub() Call New Rep1500Form With {.ClaimType = 2}.CreateReport1500Form(dv, PRIMARY, False),
+                                          Sub(f) If TypeOf f Is FrRpt1500 Then PrintAndClose(CType(f, FrRpt1500).BtPrint, CType(f, FrRpt1500).BtClose) Else PrintDialogToFile(f, sFile))
+        Assert.Empty(oRun.Messages)
+        ' The provider (box 1), the patient (box 8), the service line's date and charge, the payer (box 50).
+        AssertInked(PrintedPages(sFile), New Rectangle(12, 2, 200, 20), New Rectangle(19, 88, 150, 18), New Rectangle(452, 288, 300, 18), New Rectangle(8, 688, 200, 18))
+    End Sub
+
+    ' [80] Reports Setup, Print Calibration Page (issue 20): the 1500 form's page, printed from its
+    ' preview, has its texts on its rulers.
+    <Fact>
+    Public Sub CalibrationPagePrints()
+        Dim sFile As String = Path.Combine(StartFixture.DataDir, "CALIBRATION.PS")
+        Using oAnswer As New ModalAnswer(Sub(f) If TypeOf f Is FrPreview Then PrintAndClose(CType(f, FrPreview).BtPrint, CType(f, FrPreview).BtClose) Else PrintDialogToFile(f, sFile))
+            Assert.Empty(RunMenu(Of FrReportsSetup)(80, Sub(fr) fr.BtPrintCalPage.PerformClick()).Messages)
+        End Using
+        ' The title at (400, 30); the label of the last vertical ruler, 54, at (71, 928).
+        AssertInked(PrintedPages(sFile), New Rectangle(400, 30, 150, 20), New Rectangle(71, 928, 20, 12))
     End Sub
 
 End Class
