@@ -26,14 +26,18 @@ Namespace Word
                 oPrint.PrinterSettings.Copies = CShort(Math.Max(1, nCopies))
                 AddHandler oPrint.PrintPage,
                     Sub(sender As Object, e As PrintPageEventArgs)
-                        Dim oArea As RectangleF = e.MarginBounds
+                        ' The page is laid out in points, as Word lays it out: mono's printer pages
+                        ' place text in points in their own unit (hundredths of an inch, as for lines)
+                        ' and drop a string whose box is as tall as its font there.
+                        e.Graphics.PageUnit = GraphicsUnit.Point
+                        Dim oArea As New RectangleF(e.MarginBounds.X * 0.72F, e.MarginBounds.Y * 0.72F, e.MarginBounds.Width * 0.72F, e.MarginBounds.Height * 0.72F)
                         Dim y As Single = oArea.Top
                         If IsFirstPage Then
-                            ' Floating pictures are placed in points from the page's corner.
+                            ' Floating pictures are placed from the page's corner.
                             For Each oPic As Picture In Doc.Pictures
                                 If IO.File.Exists(oPic.FileName) Then
                                     Using oImage As Image = Image.FromFile(oPic.FileName)
-                                        e.Graphics.DrawImage(oImage, oPic.Left * 100 / 72, oPic.Top * 100 / 72, oPic.Width * 100 / 72, oPic.Height * 100 / 72)
+                                        e.Graphics.DrawImage(oImage, oPic.Left, oPic.Top, oPic.Width, oPic.Height)
                                     End Using
                                 End If
                             Next

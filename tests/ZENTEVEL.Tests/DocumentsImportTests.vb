@@ -118,6 +118,40 @@ Public Class DocumentsImportTests
         Assert.True(File.Exists(CStr(dvDocs(0)("SAVEDPATH")).Trim))
     End Sub
 
+    ' Issue 20: a document printed as the patient's Documents page prints it (WordManager.PrintDoc
+    ' on the print dialog's printer, cups-pdf) shows its text in the printed PDF.
+    <Fact>
+    Public Sub PrintedDocumentShowsItsText()
+        Dim sDoc As String = Folder & "PRINTED.DOC"
+        Dim sLine As String = "Your visit is due " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim oWord As Object = CreateObject("Word.Application")
+        oWord.Documents.Add()
+        oWord.Selection.TypeText("Dear Clara," & vbCr & sLine & vbCr)
+        oWord.ActiveDocument.SaveAs(sDoc)
+        oWord.Quit()
+        Dim dStart As Date = Now.AddSeconds(-1)
+        WM.PrintDoc(sDoc, New Printing.PrinterSettings().PrinterName, 1)
+
+        ' The PDFs cups-pdf writes into ~/PDF from now on: one of them holds the document's text.
+        Dim sPdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim sShown As String = ""
+        For i As Integer = 1 To 60
+            If Directory.Exists(sPdfs) Then
+                For Each sPdf As String In Directory.GetFiles(sPdfs, "*.pdf")
+                    If File.GetLastWriteTime(sPdf) < dStart Then Continue For
+                    Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & sPdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                        Dim sText As String = p.StandardOutput.ReadToEnd
+                        If sText.Contains(sLine) Then sShown = sText
+                    End Using
+                Next
+            End If
+            If sShown <> "" Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Assert.Contains("Dear Clara,", sShown)
+        Assert.Contains(sLine, sShown)
+    End Sub
+
     ''' <summary>
     ''' Import with the CSV or XML format chosen, the patients file given, the first provider.
     ''' </summary>
