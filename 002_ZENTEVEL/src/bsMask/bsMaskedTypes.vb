@@ -9,11 +9,12 @@ Namespace bsMask
     End Enum
 
     ''' <summary>
-    ''' Whether bsMask.ProcessKey consumed the key; Unhandled leaves it to the text box.
+    ''' Whether bsMask.ProcessKey consumed the key; Unhandled leaves it to the text box. Handled is
+    ''' first: it is the default value that ProcessKey's Exit Function paths return.
     ''' </summary>
     Public Enum bsMaskedResult
-        Unhandled
         Handled
+        Unhandled
     End Enum
 
     ''' <summary>
