@@ -98,11 +98,16 @@ Imports System.ComponentModel
 	''' inside; from then on it ignores every move of the current row (its flags
 	''' setting_current_cell and from_positionchanged_handler stay set) and lists the old rows.
 	''' The table's RowChanged comes after that: the flags are cleared and the rows made again.
+	''' Mono also keeps the rows selected in the list before (selected_rows) over a new list, and the
+	''' next click unselects them in the new list's rows (IndexOutOfRangeException in
+	''' InvalidateSelection when the list is shorter, as after a delete): they are forgotten here.
 	''' </summary>
 	Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
 		If tbWatched IsNot Nothing Then RemoveHandler tbWatched.RowChanged, AddressOf TableRowChanged
 		tbWatched = If(TypeOf DataSource Is DataView, CType(DataSource, DataView).Table, TryCast(DataSource, DataTable))
 		If tbWatched IsNot Nothing Then AddHandler tbWatched.RowChanged, AddressOf TableRowChanged
+		Dim fiSelected As System.Reflection.FieldInfo = GetType(DataGrid).GetField("selected_rows", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance)
+		If fiSelected IsNot Nothing Then CType(fiSelected.GetValue(Me), Hashtable).Clear()
 		MyBase.OnDataSourceChanged(e)
 	End Sub
 

@@ -301,4 +301,25 @@ Public Class ClaimsTests
         Assert.Equal(0, DM.GetData("select ID from TRANSACT where IDCLAIMS=" & IdClaim.ToString).Count)
     End Sub
 
+    ' Job 12: the Claims browse after a delete of its last row (the row the grid had selected):
+    ' a click on another row selects it.
+    <Fact>
+    Public Sub ClaimsBrowseTakesAClickAfterADelete()
+        ClaimsFixture.Init()
+        For nDay As Integer = 4 To 6
+            AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 2, nDay), "BALANCE", 30D, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        Next
+        Dim fr As New FrClaims
+        RF.Run(fr)
+        Application.DoEvents()
+        fr.Grid1.SelectRow(fr.Grid1.RowCount - 1)
+        MessageBoxes.Queue(DialogResult.OK)
+        fr.BtDelete.PerformClick()
+        Application.DoEvents()
+        Dim rc As Drawing.Rectangle = fr.Grid1.GetCellBounds(1, 1)
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fr.Grid1, New Object() {New MouseEventArgs(MouseButtons.Left, 1, rc.X + 2, rc.Y + 2, 0)})
+        Assert.Equal(1, fr.Grid1.CurrentRowIndex)
+        fr.Close()
+    End Sub
+
 End Class
