@@ -41,7 +41,9 @@ Public Class FrClaimPrt
     End Sub
 
     Private Sub BtPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrint.Click
-        Me.Dispose()
+        ' Hidden, not disposed: mono's modal loop of a disposed dialog never ends (the claim form stays
+        ' disabled behind it). A hidden one ends when this handler returns.
+        Me.Hide()
         If ChIsHCFA1500.Checked = True Then
             Dim s As String = ""
 

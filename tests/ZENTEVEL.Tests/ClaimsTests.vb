@@ -322,4 +322,34 @@ Public Class ClaimsTests
         fr.Close()
     End Sub
 
+    ' Job 15: the claim form's Print, HCFA 1500 Report, Preview: the preview opens in the main
+    ' window beside the claim form, which takes input again, and the preview's Print prints.
+    <Fact>
+    Public Sub ClaimFormPrintPreviewsThe1500()
+        ClaimsFixture.Init()
+        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 5, 6), "TOTALCHARG", 100D, "IDDIAGNOS1", IdDiag1, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "IDDIAGNOS", IdDiag1, "SERVFROM", New Date(2024, 5, 6), "SERVTO", New Date(2024, 5, 6), "UNITSCHARG", 100D, "UNITSDAYS", 1D)
+        DM.UpdateClaimBalances(IdClaim, IdPatient)
+        Assert.True(Main.IsInstalledPrinters(False))
+        Dim fr As New FrClaimEdit(IdClaim)
+        RF.Run(fr)
+        Dim aBefore As New List(Of Form)(oFrMain.MdiChildren)
+        ' Each dialog is answered by a timer of its own (a timer's tick does not come again while
+        ' the dialog it opened runs).
+        Using oPrt As New ModalAnswer(Sub(f) If TypeOf f Is FrClaimPrt Then CType(f, FrClaimPrt).ChIsHCFA1500.Checked = True : CType(f, FrClaimPrt).BtPrint.PerformClick())
+            Using oRpt As New ModalAnswer(Sub(f) If TypeOf f Is FrRpt1500 Then CType(f, FrRpt1500).BtPreview.PerformClick())
+                fr.BtPrint.PerformClick()
+            End Using
+        End Using
+        Dim frPreview As FrPreview = oFrMain.MdiChildren.OfType(Of FrPreview).Single(Function(f) Not aBefore.Contains(f))
+        Assert.True(frPreview.Visible AndAlso fr.Enabled)
+        Using oAnswer As New ModalAnswer(Sub(f) f.AcceptButton.PerformClick())
+            frPreview.BtPrint.PerformClick()
+        End Using
+        ' What the 1500 form's print records once the pages are printed.
+        Assert.True(CBool(DM.Claims.GetRowById2(IdClaim)("PROCESSED")))
+        frPreview.Close()
+        fr.Close()
+    End Sub
+
 End Class
