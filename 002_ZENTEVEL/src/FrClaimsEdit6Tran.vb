@@ -57,7 +57,7 @@ Partial Public Class FrClaimsEdit6Tran
 
     Private MaxTrans As Int32
     Private IsNewDiagnose As Boolean
-    Private DefDiagnosisList As ArrayList
+    Private DefDiagnosisList As New ArrayList
     Private IsPushProc As Boolean
 
     'Required by the Windows Form Designer

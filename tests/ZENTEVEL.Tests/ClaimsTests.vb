@@ -352,4 +352,33 @@ Public Class ClaimsTests
         fr.Close()
     End Sub
 
+    ' Job 10: a saved claim's service line, Edit on the claim form: the line's editor opens with
+    ' its diagnosis, and the units typed there are saved with the claim.
+    <Fact>
+    Public Sub ClaimServiceLineIsEdited()
+        ClaimsFixture.Init()
+        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 6, 7), "TOTALCHARG", 100D, "IDDIAGNOS1", IdDiag1, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "IDDIAGNOS", IdDiag1, "IDSERVPL", CInt(DM.GetDataRow("select ID from SERVPL")("ID")), "SERVFROM", New Date(2024, 6, 7), "SERVTO", New Date(2024, 6, 7), "UNITSCHARG", 100D, "UNITSDAYS", 1D)
+        DM.UpdateClaimBalances(IdClaim, IdPatient)
+        Dim fr As New FrClaimEdit(IdClaim)
+        RF.Run(fr)
+        Dim IdDiagShown As Integer = 0
+        Using oAnswer As New ModalAnswer(Sub(f)
+                                             Dim fe As FrClaimsEdit6Tran = TryCast(f, FrClaimsEdit6Tran)
+                                             If fe Is Nothing Then Return
+                                             IdDiagShown = fe.CmDiagnos1.Value
+                                             fe.TxUnits1.Value = 3D
+                                             fe.BtSave.PerformClick()
+                                         End Sub)
+            fr.BtEdit.PerformClick()
+        End Using
+        Assert.Equal(IdDiag1, IdDiagShown)
+        fr.BtSave.PerformClick()
+        Assert.True(fr.IsDisposed, String.Join(" | ", MessageBoxes.Shown))
+        Dim dvLines As DataView = DM.GetData("select UNITSDAYS, IDDIAGNOS from TRANSACT where IDCLAIMS=" & IdClaim.ToString)
+        Assert.Equal(1, dvLines.Count)
+        Assert.Equal(3D, CDec(dvLines(0)("UNITSDAYS")))
+        Assert.Equal(IdDiag1, CInt(dvLines(0)("IDDIAGNOS")))
+    End Sub
+
 End Class
