@@ -720,6 +720,8 @@ Partial Public Class FrClaimEdit
         ' The claim is saved before printing so the print form works from the stored claim.
         SaveData()
 
+        ' As every report's menu entry does: the report's printer is checked (and chosen) first.
+        If Not IsInstalledPrinters() Then Exit Sub
         frPrt = New FrClaimPrt(IdPatient, Me.IdClaim, Me.CmInsurance.Value, InsurPresent)
         frPrt.ShowDialog()
     End Sub

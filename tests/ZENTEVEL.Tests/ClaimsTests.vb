@@ -330,13 +330,17 @@ Public Class ClaimsTests
         Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 5, 6), "TOTALCHARG", 100D, "IDDIAGNOS1", IdDiag1, "ANESFROM", "  :  ", "ANESTO", "  :  ")
         AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "IDDIAGNOS", IdDiag1, "SERVFROM", New Date(2024, 5, 6), "SERVTO", New Date(2024, 5, 6), "UNITSCHARG", 100D, "UNITSDAYS", 1D)
         DM.UpdateClaimBalances(IdClaim, IdPatient)
-        Assert.True(Main.IsInstalledPrinters(False))
+        ' No report printer chosen yet, as in a new practice's data: the report set-up is shown.
+        SI.DefPrinterName = ""
         Dim fr As New FrClaimEdit(IdClaim)
         RF.Run(fr)
         Dim aBefore As New List(Of Form)(oFrMain.MdiChildren)
         ' Each dialog is answered by a timer of its own (a timer's tick does not come again while
         ' the dialog it opened runs).
-        Using oPrt As New ModalAnswer(Sub(f) If TypeOf f Is FrClaimPrt Then CType(f, FrClaimPrt).ChIsHCFA1500.Checked = True : CType(f, FrClaimPrt).BtPrint.PerformClick())
+        Using oPrt As New ModalAnswer(Sub(f)
+                                          If TypeOf f Is FrReportsSetup Then CType(f, FrReportsSetup).BtClose.PerformClick()
+                                          If TypeOf f Is FrClaimPrt Then CType(f, FrClaimPrt).ChIsHCFA1500.Checked = True : CType(f, FrClaimPrt).BtPrint.PerformClick()
+                                      End Sub)
             Using oRpt As New ModalAnswer(Sub(f) If TypeOf f Is FrRpt1500 Then CType(f, FrRpt1500).BtPreview.PerformClick())
                 fr.BtPrint.PerformClick()
             End Using
