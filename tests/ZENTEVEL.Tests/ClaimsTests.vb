@@ -301,7 +301,7 @@ Public Class ClaimsTests
         Assert.Equal(0, DM.GetData("select ID from TRANSACT where IDCLAIMS=" & IdClaim.ToString).Count)
     End Sub
 
-    ' Job 12: the Claims browse after a delete of its last row (the row the grid had selected):
+    ' Job 10: the Claims browse after a delete of its last row (the row the grid had selected):
     ' a click on another row selects it.
     <Fact>
     Public Sub ClaimsBrowseTakesAClickAfterADelete()
@@ -322,7 +322,7 @@ Public Class ClaimsTests
         fr.Close()
     End Sub
 
-    ' Job 15: the claim form's Print, HCFA 1500 Report, Preview: the preview opens in the main
+    ' Jobs 10 and 14: the claim form's Print, HCFA 1500 Report, Preview: the preview opens in the main
     ' window beside the claim form, which takes input again, and the preview's Print prints.
     <Fact>
     Public Sub ClaimFormPrintPreviewsThe1500()

@@ -46,7 +46,7 @@ Public Class ControlsTests
     End Sub
 
     ' Job 15: the fee schedule's rate box (Set Up > Fee Schedules > Add, anaesthesia minutes on
-    ' as Main sets them in demo mode): End, BackSpace, then "90.00" typed stores 90.00.
+    ' as Main sets them in demo mode), its amount selected: BackSpace, then "90.00" stores 90.00.
     <Fact>
     Public Sub RateTypedAfterABackspaceIsStored()
         StartFixture.Init()
