@@ -301,4 +301,88 @@ Public Class ClaimsTests
         Assert.Equal(0, DM.GetData("select ID from TRANSACT where IDCLAIMS=" & IdClaim.ToString).Count)
     End Sub
 
+    ' Job 10: the Claims browse after a delete of its last row (the row the grid had selected):
+    ' a click on another row selects it.
+    <Fact>
+    Public Sub ClaimsBrowseTakesAClickAfterADelete()
+        ClaimsFixture.Init()
+        For nDay As Integer = 4 To 6
+            AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 2, nDay), "BALANCE", 30D, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        Next
+        Dim fr As New FrClaims
+        RF.Run(fr)
+        Application.DoEvents()
+        fr.Grid1.SelectRow(fr.Grid1.RowCount - 1)
+        MessageBoxes.Queue(DialogResult.OK)
+        fr.BtDelete.PerformClick()
+        Application.DoEvents()
+        Dim rc As Drawing.Rectangle = fr.Grid1.GetCellBounds(1, 1)
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fr.Grid1, New Object() {New MouseEventArgs(MouseButtons.Left, 1, rc.X + 2, rc.Y + 2, 0)})
+        Assert.Equal(1, fr.Grid1.CurrentRowIndex)
+        fr.Close()
+    End Sub
+
+    ' Jobs 10 and 14: the claim form's Print, HCFA 1500 Report, Preview: the preview opens in the main
+    ' window beside the claim form, which takes input again, and the preview's Print prints.
+    <Fact>
+    Public Sub ClaimFormPrintPreviewsThe1500()
+        ClaimsFixture.Init()
+        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 5, 6), "TOTALCHARG", 100D, "IDDIAGNOS1", IdDiag1, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "IDDIAGNOS", IdDiag1, "SERVFROM", New Date(2024, 5, 6), "SERVTO", New Date(2024, 5, 6), "UNITSCHARG", 100D, "UNITSDAYS", 1D)
+        DM.UpdateClaimBalances(IdClaim, IdPatient)
+        ' No report printer chosen yet, as in a new practice's data: the report set-up is shown.
+        SI.DefPrinterName = ""
+        Dim fr As New FrClaimEdit(IdClaim)
+        RF.Run(fr)
+        Dim aBefore As New List(Of Form)(oFrMain.MdiChildren)
+        ' Each dialog is answered by a timer of its own (a timer's tick does not come again while
+        ' the dialog it opened runs).
+        Using oPrt As New ModalAnswer(Sub(f)
+                                          If TypeOf f Is FrReportsSetup Then CType(f, FrReportsSetup).BtClose.PerformClick()
+                                          If TypeOf f Is FrClaimPrt Then CType(f, FrClaimPrt).ChIsHCFA1500.Checked = True : CType(f, FrClaimPrt).BtPrint.PerformClick()
+                                      End Sub)
+            Using oRpt As New ModalAnswer(Sub(f) If TypeOf f Is FrRpt1500 Then CType(f, FrRpt1500).BtPreview.PerformClick())
+                fr.BtPrint.PerformClick()
+            End Using
+        End Using
+        Dim frPreview As FrPreview = oFrMain.MdiChildren.OfType(Of FrPreview).Single(Function(f) Not aBefore.Contains(f))
+        Assert.True(frPreview.Visible AndAlso fr.Enabled)
+        Using oAnswer As New ModalAnswer(Sub(f) f.AcceptButton.PerformClick())
+            frPreview.BtPrint.PerformClick()
+        End Using
+        ' What the 1500 form's print records once the pages are printed.
+        Assert.True(CBool(DM.Claims.GetRowById2(IdClaim)("PROCESSED")))
+        frPreview.Close()
+        fr.Close()
+    End Sub
+
+    ' Job 10: a saved claim's service line, Edit on the claim form: the line's editor opens with
+    ' its diagnosis, and the units typed there are saved with the claim.
+    <Fact>
+    Public Sub ClaimServiceLineIsEdited()
+        ClaimsFixture.Init()
+        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 6, 7), "TOTALCHARG", 100D, "IDDIAGNOS1", IdDiag1, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "IDDIAGNOS", IdDiag1, "IDSERVPL", CInt(DM.GetDataRow("select ID from SERVPL")("ID")), "SERVFROM", New Date(2024, 6, 7), "SERVTO", New Date(2024, 6, 7), "UNITSCHARG", 100D, "UNITSDAYS", 1D)
+        DM.UpdateClaimBalances(IdClaim, IdPatient)
+        Dim fr As New FrClaimEdit(IdClaim)
+        RF.Run(fr)
+        Dim IdDiagShown As Integer = 0
+        Using oAnswer As New ModalAnswer(Sub(f)
+                                             Dim fe As FrClaimsEdit6Tran = TryCast(f, FrClaimsEdit6Tran)
+                                             If fe Is Nothing Then Return
+                                             IdDiagShown = fe.CmDiagnos1.Value
+                                             fe.TxUnits1.Value = 3D
+                                             fe.BtSave.PerformClick()
+                                         End Sub)
+            fr.BtEdit.PerformClick()
+        End Using
+        Assert.Equal(IdDiag1, IdDiagShown)
+        fr.BtSave.PerformClick()
+        Assert.True(fr.IsDisposed, String.Join(" | ", MessageBoxes.Shown))
+        Dim dvLines As DataView = DM.GetData("select UNITSDAYS, IDDIAGNOS from TRANSACT where IDCLAIMS=" & IdClaim.ToString)
+        Assert.Equal(1, dvLines.Count)
+        Assert.Equal(3D, CDec(dvLines(0)("UNITSDAYS")))
+        Assert.Equal(IdDiag1, CInt(dvLines(0)("IDDIAGNOS")))
+    End Sub
+
 End Class
