@@ -255,7 +255,6 @@ Partial Class FrProvTimeEdit
         Me.MinimizeBox = False
         Me.Name = "FrProvTimeEdit"
         Me.Text = "Provider Time"
-        Me.Controls.SetChildIndex(Me.SpBox1, 0)
         Me.Controls.SetChildIndex(Me.BtCancel, 0)
         Me.Controls.SetChildIndex(Me.BtOK, 0)
         Me.ResumeLayout(False)

@@ -146,7 +146,6 @@ Partial Class FrRptSchedGetProv
         Me.MinimizeBox = False
         Me.Name = "FrRptSchedGetProv"
         Me.Text = "Schedules Report Setup"
-        Me.Controls.SetChildIndex(Me.SpBox1, 0)
         Me.Controls.SetChildIndex(Me.BtCancel, 0)
         Me.Controls.SetChildIndex(Me.BtOK, 0)
         Me.ResumeLayout(False)

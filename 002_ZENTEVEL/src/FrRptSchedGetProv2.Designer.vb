@@ -123,7 +123,6 @@ Partial Class FrRptSchedGetProv2
         Me.MinimizeBox = False
         Me.Name = "FrRptSchedGetProv2"
         Me.Text = "Schedules-Hours/Patients Report Setup"
-        Me.Controls.SetChildIndex(Me.SpBox1, 0)
         Me.Controls.SetChildIndex(Me.BtCancel, 0)
         Me.Controls.SetChildIndex(Me.BtOK, 0)
         Me.ResumeLayout(False)

@@ -119,7 +119,6 @@ Partial Class FrSchRepProcedure
         Me.MinimizeBox = False
         Me.Name = "FrSchRepProcedure"
         Me.Text = "Repeat Procedures"
-        Me.Controls.SetChildIndex(Me.SpBox1, 0)
         Me.Controls.SetChildIndex(Me.BtCancel, 0)
         Me.Controls.SetChildIndex(Me.BtOK, 0)
         Me.ResumeLayout(False)

@@ -340,7 +340,6 @@ Partial Class FrSchedPatEdit
         Me.MinimizeBox = False
         Me.Name = "FrSchedPatEdit"
         Me.Text = "Appointment"
-        Me.Controls.SetChildIndex(Me.SpBox1, 0)
         Me.Controls.SetChildIndex(Me.BtCancel, 0)
         Me.Controls.SetChildIndex(Me.BtOK, 0)
         CType(Me.NuOccur, System.ComponentModel.ISupportInitialize).EndInit()

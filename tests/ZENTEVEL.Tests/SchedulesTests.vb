@@ -155,6 +155,21 @@ Public Class SchedulesTests
         ft.Close()
     End Sub
 
+    ' Issue 19: the schedules' dialogs and Repeat Procedures show their fields: the frame lies
+    ' behind every other control.
+    <Fact>
+    Public Sub DialogFrameBehindFields()
+        SchInit()
+        Dim oDay As SchProvDay = SH.GetSchProvDay(IdProv1, Monday(9), -1)
+        Dim dvClaim As DataView = DM.GetData("select * from CLAIMS where ID=0")
+        For Each f As Form In New Form() {New FrSchedPatEdit(oDay, oDay(0)), New FrProvTimeEdit(SH.GetProvSetup(IdProv1), "Alder, Ann"), _
+                New FrRptSchedGetProv, New FrRptSchedGetProv2, New FrSchRepProcedure(oDay(0), dvClaim.AddNew, DM.GetData("select * from TRANSACT where ID=0"))}
+            f.Show()
+            Assert.Equal(f.Controls.Count - 1, f.Controls.GetChildIndex(f.Controls("SpBox1")))
+            f.Dispose()
+        Next
+    End Sub
+
     ' Holiday [23]: a holiday entered in the calendar is stored, makes the day a holiday and
     ' refuses a booking.
     <Fact>
