@@ -63,8 +63,9 @@ Partial Friend Class DataManager
     End Sub
 
     Private Sub _InsertScu(ByVal IdUser As Integer, ByVal IdValue As Integer)
+        Dim nId As Integer = PK.GetNewId
         Using Cmd As New OleDb.OleDbCommand("insert into USERDATA (ID,IDUSERS,TYPE,VALUEID) values (?,?,?,?)", GetConnection)
-            Cmd.Parameters.AddWithValue("?", PK.GetNewId)
+            Cmd.Parameters.AddWithValue("?", nId)
             Cmd.Parameters.AddWithValue("?", IdUser)
             Cmd.Parameters.AddWithValue("?", C_ID_USERALLPROVIDERS)
             Cmd.Parameters.AddWithValue("?", IdValue)

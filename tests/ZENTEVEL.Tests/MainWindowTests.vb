@@ -154,4 +154,22 @@ Public Class MainWindowTests
         Pump()
         Assert.True(Faults.Count = 0, String.Join(nl, Faults))
     End Sub
+
+    ' Issue 19: Security > Users > Add > Save stores the user with its providers (USERDATA).
+    <Fact>
+    Public Sub UserSavesWithProviders()
+        ' The demo mode allows five users (as Main sets it after the login).
+        If LC.IsDemoMode Then LC.ProvUnlimited = False : LC.ProvNumbers = 5
+        StartFixture.OpenMainWindow()
+        Dim fu As New FrUsers
+        RF.Run(fu)
+        fu.BtAdd.PerformClick()
+        Dim fe As FrUserEdit = Application.OpenForms.OfType(Of FrUserEdit).Last
+        fe.TxLastName.Text = "Saver" : fe.TxFirstName.Text = "Sue" : fe.TxLoginId.Text = "SAVER"
+        fe.RbAllProviders.PerformClick()
+        fe.BtSave.PerformClick()
+        Dim nId As Integer = DM.GetDataFieldInt("select max(ID) from USERS")
+        Assert.Equal(1, DM.GetDataCount("select count(*) from USERDATA where IDUSERS=" & nId.ToString))
+        fu.Close()
+    End Sub
 End Class
