@@ -392,7 +392,8 @@ Public Class Schedules
         sql.AddBoolean("@DISSCHED", r.IsDisSched)
         sql.AddBoolean("@ISSETUP", r.IsSetup)
         sql.AddBoolean("@ISWT", r.IsWorkTime)
-        sql.AddInteger("@WTMINUTES", r.WorkMinutesPerDay)
+        sql.AddInteger("@WTMINUTES", Math.Max(0, r.WorkTimeTo - r.WorkTimeFr - _
+            BreakMinutes(r.IsBreak1, r.Break1Fr, r.Break1To, r.IsBreak2, r.Break2Fr, r.Break2To, r.IsBreak3, r.Break3Fr, r.Break3To)))
         sql.AddInteger("@WTFR", r.WorkTimeFr)
         sql.AddInteger("@WTTO", r.WorkTimeTo)
         sql.AddBoolean("@ISBREAK1", r.IsBreak1)
@@ -629,6 +630,17 @@ Public Class Schedules
             Next
             dv.Dispose()
         End If
+        ' The week print (RptSchedules) places a day's cells by position, a time block a row: the
+        ' time between the cells of an appointment outside the working time and the others gets
+        ' cells too.
+        For i As Integer = d.Count - 1 To 1 Step -1
+            For t = d.Item(i).TimeFr - nBlock To d.Item(i - 1).TimeTo Step -nBlock
+                Dim cGap As New SchProvDay.Cell(t)
+                cGap.IsNotWorkingTime = True
+                cGap.IdProv = IdProv : cGap.DayDate = dDate.Date : cGap.ProvName = d.HeaderProvName
+                CType(d, IList).Insert(i, cGap)
+            Next
+        Next
         If d.Count > 0 Then d.IsEmptyDay = False
         Return d
     End Function

@@ -141,6 +141,7 @@ Public Class SchedulesTests
         Assert.Equal(480, oDay(0).TimeFr)
         Assert.Equal(840, oDay(oDay.Count - 1).TimeTo)
         Assert.Equal(360, SH.GetProvTTOneDay(IdProv2, d).WorkingMinutesPerDay)
+        Assert.Equal(360, DM.GetDataFieldInt("select WTMINUTES from SCHEDPROV where IDPROV=" & IdProv2.ToString))
 
         Dim da As rwDayAdj = SH.GetDayAdj(IdProv2, d.AddDays(1))
         da.IsDayOff = True
@@ -293,6 +294,32 @@ Public Class SchedulesTests
         Assert.Equal(2, r2.TotalPatients)
         Assert.Equal(30, r2.TotalBookedMinutes)
         Assert.True(r2.TotalWorkMinutes > 0)
+    End Sub
+
+    ' Issue 19: an appointment before the provider's hours (booked before they changed) leaves the
+    ' week print's rows in place: an 11:00 appointment prints on the 11:00 row.
+    <Fact>
+    Public Sub WeekPrintKeepsRows()
+        SchInit()
+        Dim d As Date = Monday(8)
+        Book(IdProv1, d, 660, IdPatA)
+        Dim c As New SchProvDay.Cell(480)
+        c.IdProv = IdProv1 : c.DayDate = d : c.IdPatient = IdPatB
+        SH.SaveProvTimeCell(c, True)
+        StartFixture.OpenMainWindow()
+        SI.DefPrinterName = New Printing.PrintDocument().PrinterSettings.PrinterName
+        Dim p As New RptSchedules.RptParams
+        p.IsDay = False : p.IsWeek = True
+        p.ReportFrom = SH.GetWeekStart(d) : p.ReportTo = p.ReportFrom.AddDays(6)
+        p.IdProviders = New ArrayList From {IdProv1}
+        Dim r As New RptSchedules(p)
+        r.RunReport()
+        Dim oRepSys As RepSys = CType(GetType(RptSchedules).GetField("RepSys", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(r), RepSys)
+        Dim aTexts As New List(Of RepSysText)
+        For Each oPage As RepSysPage In oRepSys.Pages
+            aTexts.AddRange(oPage.Texts.Cast(Of RepSysText))
+        Next
+        Assert.Equal(aTexts.Find(Function(t) t.Text = GetLongTimeFromMinutes(660)).Y1, aTexts.Find(Function(t) t.Text = "Able, Alice").Y1)
     End Sub
 
 End Class
