@@ -294,6 +294,9 @@ Partial Friend Class FrMain
 
             TD.Run()
         End If
+        ' Shown (by RePos) before the window was made, the tutorial panel lies under the MDI area
+        ' under mono until it is brought to the front.
+        PnDemoTutorial.BringToFront()
 
         Me.Refresh()
     End Sub

@@ -172,4 +172,20 @@ Public Class MainWindowTests
         Assert.Equal(1, DM.GetDataCount("select count(*) from USERDATA where IDUSERS=" & nId.ToString))
         fu.Close()
     End Sub
+
+    ' Issue 19: in demo mode the tutorial panel is seen in front of the MDI area; Hide hides it.
+    <Fact>
+    Public Sub DemoTutorialSeen()
+        If oFrMain IsNot Nothing Then oFrMain.Close() : oFrMain.Dispose()
+        oFrMain = Nothing
+        IsDemoTutorial = True
+        StartFixture.OpenMainWindow()
+        Pump()
+        Using bmp As New Bitmap(1, 1)
+            Graphics.FromImage(bmp).CopyFromScreen(oFrMain.PnDemoTutorial.PointToScreen(New Point(5, 5)), Point.Empty, New Size(1, 1))
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(0, 0).ToArgb)
+        End Using
+        oFrMain.BtHideDemoTutorial.PerformClick()
+        Assert.False(oFrMain.PnDemoTutorial.Visible)
+    End Sub
 End Class
