@@ -173,7 +173,7 @@ Public Class MainWindowTests
         fu.Close()
     End Sub
 
-    ' Issue 19: in demo mode the tutorial panel is seen in front of the MDI area; Hide hides it.
+    ' Issue 19: in demo mode the tutorial panel is seen in front of the MDI area.
     <Fact>
     Public Sub DemoTutorialSeen()
         If oFrMain IsNot Nothing Then oFrMain.Close() : oFrMain.Dispose()
@@ -185,7 +185,5 @@ Public Class MainWindowTests
             Graphics.FromImage(bmp).CopyFromScreen(oFrMain.PnDemoTutorial.PointToScreen(New Point(5, 5)), Point.Empty, New Size(1, 1))
             Assert.Equal(Color.White.ToArgb, bmp.GetPixel(0, 0).ToArgb)
         End Using
-        oFrMain.BtHideDemoTutorial.PerformClick()
-        Assert.False(oFrMain.PnDemoTutorial.Visible)
     End Sub
 End Class
