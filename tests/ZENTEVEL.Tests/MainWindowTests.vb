@@ -154,4 +154,36 @@ Public Class MainWindowTests
         Pump()
         Assert.True(Faults.Count = 0, String.Join(nl, Faults))
     End Sub
+
+    ' Issue 19: Security > Users > Add > Save stores the user with its providers (USERDATA).
+    <Fact>
+    Public Sub UserSavesWithProviders()
+        ' The demo mode allows five users (as Main sets it after the login).
+        If LC.IsDemoMode Then LC.ProvUnlimited = False : LC.ProvNumbers = 5
+        StartFixture.OpenMainWindow()
+        Dim fu As New FrUsers
+        RF.Run(fu)
+        fu.BtAdd.PerformClick()
+        Dim fe As FrUserEdit = Application.OpenForms.OfType(Of FrUserEdit).Last
+        fe.TxLastName.Text = "Saver" : fe.TxFirstName.Text = "Sue" : fe.TxLoginId.Text = "SAVER"
+        fe.RbAllProviders.PerformClick()
+        fe.BtSave.PerformClick()
+        Dim nId As Integer = DM.GetDataFieldInt("select max(ID) from USERS")
+        Assert.Equal(1, DM.GetDataCount("select count(*) from USERDATA where IDUSERS=" & nId.ToString))
+        fu.Close()
+    End Sub
+
+    ' Issue 19: in demo mode the tutorial panel is seen in front of the MDI area.
+    <Fact>
+    Public Sub DemoTutorialSeen()
+        If oFrMain IsNot Nothing Then oFrMain.Close() : oFrMain.Dispose()
+        oFrMain = Nothing
+        IsDemoTutorial = True
+        StartFixture.OpenMainWindow()
+        Pump()
+        Using bmp As New Bitmap(1, 1)
+            Graphics.FromImage(bmp).CopyFromScreen(oFrMain.PnDemoTutorial.PointToScreen(New Point(5, 5)), Point.Empty, New Size(1, 1))
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(0, 0).ToArgb)
+        End Using
+    End Sub
 End Class

@@ -141,6 +141,7 @@ Public Class SchedulesTests
         Assert.Equal(480, oDay(0).TimeFr)
         Assert.Equal(840, oDay(oDay.Count - 1).TimeTo)
         Assert.Equal(360, SH.GetProvTTOneDay(IdProv2, d).WorkingMinutesPerDay)
+        Assert.Equal(360, DM.GetDataFieldInt("select WTMINUTES from SCHEDPROV where IDPROV=" & IdProv2.ToString))
 
         Dim da As rwDayAdj = SH.GetDayAdj(IdProv2, d.AddDays(1))
         da.IsDayOff = True
@@ -153,6 +154,21 @@ Public Class SchedulesTests
         ft.Show()
         Assert.True(ft.Grid1.arData.Count >= 2)
         ft.Close()
+    End Sub
+
+    ' Issue 19: the schedules' dialogs and Repeat Procedures show their fields: the frame lies
+    ' behind every other control.
+    <Fact>
+    Public Sub DialogFrameBehindFields()
+        SchInit()
+        Dim oDay As SchProvDay = SH.GetSchProvDay(IdProv1, Monday(9), -1)
+        Dim dvClaim As DataView = DM.GetData("select * from CLAIMS where ID=0")
+        For Each f As Form In New Form() {New FrSchedPatEdit(oDay, oDay(0)), New FrProvTimeEdit(SH.GetProvSetup(IdProv1), "Alder, Ann"), _
+                New FrRptSchedGetProv, New FrRptSchedGetProv2, New FrSchRepProcedure(oDay(0), dvClaim.AddNew, DM.GetData("select * from TRANSACT where ID=0"))}
+            f.Show()
+            Assert.Equal(f.Controls.Count - 1, f.Controls.GetChildIndex(f.Controls("SpBox1")))
+            f.Dispose()
+        Next
     End Sub
 
     ' Holiday [23]: a holiday entered in the calendar is stored, makes the day a holiday and
@@ -278,6 +294,32 @@ Public Class SchedulesTests
         Assert.Equal(2, r2.TotalPatients)
         Assert.Equal(30, r2.TotalBookedMinutes)
         Assert.True(r2.TotalWorkMinutes > 0)
+    End Sub
+
+    ' Issue 19: an appointment before the provider's hours (booked before they changed) leaves the
+    ' week print's rows in place: an 11:00 appointment prints on the 11:00 row.
+    <Fact>
+    Public Sub WeekPrintKeepsRows()
+        SchInit()
+        Dim d As Date = Monday(8)
+        Book(IdProv1, d, 660, IdPatA)
+        Dim c As New SchProvDay.Cell(480)
+        c.IdProv = IdProv1 : c.DayDate = d : c.IdPatient = IdPatB
+        SH.SaveProvTimeCell(c, True)
+        StartFixture.OpenMainWindow()
+        SI.DefPrinterName = New Printing.PrintDocument().PrinterSettings.PrinterName
+        Dim p As New RptSchedules.RptParams
+        p.IsDay = False : p.IsWeek = True
+        p.ReportFrom = SH.GetWeekStart(d) : p.ReportTo = p.ReportFrom.AddDays(6)
+        p.IdProviders = New ArrayList From {IdProv1}
+        Dim r As New RptSchedules(p)
+        r.RunReport()
+        Dim oRepSys As RepSys = CType(GetType(RptSchedules).GetField("RepSys", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(r), RepSys)
+        Dim aTexts As New List(Of RepSysText)
+        For Each oPage As RepSysPage In oRepSys.Pages
+            aTexts.AddRange(oPage.Texts.Cast(Of RepSysText))
+        Next
+        Assert.Equal(aTexts.Find(Function(t) t.Text = GetLongTimeFromMinutes(660)).Y1, aTexts.Find(Function(t) t.Text = "Able, Alice").Y1)
     End Sub
 
 End Class
