@@ -28,6 +28,7 @@ Public Class FrUsers
 
 
         Me.Text = "Users Info and Rights"
+        IsUseDataUsers = True
         PcUgol.Image = IC.Ugol
 
         Me.Left += GetRandPos()
@@ -117,6 +118,14 @@ Public Class FrUsers
         dvUsers.Sort = "[LOGINID]"
         Return True
     End Function
+
+    Public Overrides Sub ReLoadData()
+        IsGridFilled = False
+        If LoadData() Then
+            Grid1.DataSource = dvUsers
+            IsGridFilled = True
+        End If
+    End Sub
 
     Private Sub GridInit()
         Grid1.TableStyles(0).MappingName = dvUsers.Table.TableName
@@ -242,6 +251,7 @@ Public Class FrUsers
         dvUsers.Table.Clear()
         dvUsers.Dispose()
         dvUsers = Nothing
+        RF.Close(Me)
     End Sub
 
 

@@ -52,6 +52,8 @@ Public Class RunnedForms
     Dim i As Integer
     Dim lForm As bsFormRf
 
+    If sData.IndexOf(C_Providers) > -1 Or sData.IndexOf(C_Users) > -1 Then SC.RefreshUsers()
+
     For i = 0 To List.Count - 1
       lForm = CType(Item(i).oForm, bsFormRf)
       ' Each check is independent. A form that uses several of the changed data kinds gets
@@ -85,8 +87,6 @@ Public Class RunnedForms
       If sData.IndexOf(C_States) > -1 Then lForm.ReLoadData()
 
     Next
-
-    If sData.IndexOf(C_Providers) > -1 Or sData.IndexOf(C_Users) > -1 Then SC.RefreshUsers()
 
     ' Closing waits until the loop has ended, so removing entries cannot shift the indices being
     ' walked.

@@ -170,6 +170,8 @@ Public Class MainWindowTests
         fe.BtSave.PerformClick()
         Dim nId As Integer = DM.GetDataFieldInt("select max(ID) from USERS")
         Assert.Equal(1, DM.GetDataCount("select count(*) from USERDATA where IDUSERS=" & nId.ToString))
+        ' The open Users list shows the saved user (it went empty).
+        Assert.Equal(DM.GetDataCount("select count(*) from USERS"), CType(fu.Grid1.DataSource, DataView).Count)
         fu.Close()
     End Sub
 
