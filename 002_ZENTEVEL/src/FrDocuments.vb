@@ -51,6 +51,8 @@ Public Class FrDocuments : Inherits ZENTEVEL.bsFormRf
         ' are attached once here and removed in FormHandleDestroyed.
         FileWatcher = New System.IO.FileSystemWatcher
         FileWatcher.EnableRaisingEvents = False
+        ' Its events run on the form's thread, so a reload never races the form's own.
+        FileWatcher.SynchronizingObject = Me
 
         AddHandler FileWatcher.Created, AddressOf FileWatcherTickCreated
         AddHandler FileWatcher.Renamed, AddressOf FileWatcherTickRenamed
@@ -443,8 +445,7 @@ Public Class FrDocuments : Inherits ZENTEVEL.bsFormRf
     End Sub
     '-----------------------
     Public Sub RefreshData()
-        ' Called from the watcher's events, which run on a thread-pool thread because no
-        ' SynchronizingObject is set.
+        ' Called from the watcher's events, which run on the form's thread (SynchronizingObject).
         IsGridFilled = False
         Me.LoadData()
 
@@ -453,8 +454,7 @@ Public Class FrDocuments : Inherits ZENTEVEL.bsFormRf
     End Sub
     '-----------------------
     Private Sub SetDataGridSource(ByVal dv As DataView)
-        ' True when called from a watcher event. Invoke blocks until the UI thread has set the
-        ' source.
+        ' Invoke blocks until the UI thread has set the source.
         If Me.GrTemplates.InvokeRequired Then
             Dim d As New SetDataSourceDelegate(AddressOf SetDataSourceCallback)
 

@@ -123,7 +123,8 @@ Public Class DocumentsImportTests
     <Fact>
     Public Sub PrintedDocumentShowsItsText()
         Dim sDoc As String = Folder & "PRINTED.DOC"
-        Dim sLine As String = "Your visit is due " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        ' Digits only: pdftotext gives "ff" as a ligature.
+        Dim sLine As String = "Your visit is due " & (Now.Ticks Mod 100000000).ToString
         Dim oWord As Object = CreateObject("Word.Application")
         oWord.Documents.Add()
         oWord.Selection.TypeText("Dear Clara," & vbCr & sLine & vbCr)
