@@ -1650,6 +1650,17 @@ Imports System.ComponentModel
 		Private _visible As Boolean = True
 		Private _headertext As String
 
+		''' <summary>
+		''' Mono's DataGridBoolColumn starts with editing_row 0 (not -1), so it draws row 0 from its
+		''' edit state, an empty box, until a cell of the column is edited: the first row's tick is
+		''' not shown.
+		''' </summary>
+		Public Sub New()
+			MyBase.New()
+			Dim fiEditingRow As System.Reflection.FieldInfo = GetType(DataGridBoolColumn).GetField("editing_row", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance)
+			If fiEditingRow IsNot Nothing Then fiEditingRow.SetValue(Me, -1)
+		End Sub
+
 		Public Property HeaderText() As String
 			Get
 				If _visible = True Then

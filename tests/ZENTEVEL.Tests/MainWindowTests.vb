@@ -156,6 +156,7 @@ Public Class MainWindowTests
     End Sub
 
     ' Issue 19: Security > Users > Add > Save stores the user with its providers (USERDATA).
+    ' Issue 23: the Users list draws the first row's ticks.
     <Fact>
     Public Sub UserSavesWithProviders()
         ' The demo mode allows five users (as Main sets it after the login).
@@ -163,6 +164,13 @@ Public Class MainWindowTests
         StartFixture.OpenMainWindow()
         Dim fu As New FrUsers
         RF.Run(fu)
+        Pump()
+        ' The first row (DEMO, who has the Claims right) draws its Claims tick: black pixels (mono drew row 0's boxes empty).
+        Dim rc As Rectangle = fu.Grid1.GetCellBounds(0, 5)
+        Using bmp As New Bitmap(rc.Width, rc.Height)
+            Graphics.FromImage(bmp).CopyFromScreen(fu.Grid1.PointToScreen(rc.Location), Point.Empty, rc.Size)
+            Assert.Contains(Color.Black.ToArgb, Enumerable.Range(0, rc.Width * rc.Height).Select(Function(i) bmp.GetPixel(i Mod rc.Width, i \ rc.Width).ToArgb))
+        End Using
         fu.BtAdd.PerformClick()
         Dim fe As FrUserEdit = Application.OpenForms.OfType(Of FrUserEdit).Last
         fe.TxLastName.Text = "Saver" : fe.TxFirstName.Text = "Sue" : fe.TxLoginId.Text = "SAVER"
