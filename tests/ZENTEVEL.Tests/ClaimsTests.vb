@@ -100,6 +100,16 @@ Friend Module ClaimsFixture
         Next
         Return Ids
     End Function
+
+    ''' <summary>
+    ''' A saved 1500 claim of the patient on dDos: diagnosis 1 and one 100.00 line of procedure 1.
+    ''' </summary>
+    Friend Function AddClaim1500(ByVal dDos As Date) As Integer
+        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", dDos, "TOTALCHARG", 100D, "IDDIAGNOS1", IdDiag1, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "IDDIAGNOS", IdDiag1, "IDSERVPL", CInt(DM.GetDataRow("select ID from SERVPL")("ID")), "SERVFROM", dDos, "SERVTO", dDos, "UNITSCHARG", 100D, "UNITSDAYS", 1D)
+        DM.UpdateClaimBalances(IdClaim, IdPatient)
+        Return IdClaim
+    End Function
 End Module
 
 ''' <summary>
@@ -199,6 +209,10 @@ Public Class ClaimsTests
         fr.CmUBRev1.Value = IdUBRev
         fr.CmHPPS1.Value = IdUBCode
         Assert.Equal(300D, fr.TxDollars1.Value)
+        ' A line with dollars but no revenue code is dropped with its dollars, as the 1500 form drops
+        ' a line without its procedure: the stored total is the stored line's.
+        fr.TxTransDate2.Value = Today
+        fr.TxDollars2.Value = 85D
         Dim nShown As Integer = MessageBoxes.Shown.Count
         fr.BtSave.Focus()
         fr.BtSave.PerformClick()
@@ -214,6 +228,7 @@ Public Class ClaimsTests
         Assert.Equal(300D, CDec(rwClaim("TOTALCHARG")))
         Dim dvLines As DataView = DM.GetData("select * from TRANSACT where IDCLAIMS=" & IdClaim.ToString)
         Assert.Equal(1, dvLines.Count)
+        Assert.Equal(300D, CDec(dvLines(0)("UNITSCHARG")))
         Assert.Equal(IdUBRev, CInt(dvLines(0)("IDUBREV")))
         Assert.Equal(IdUBCode, CInt(dvLines(0)("IDUBCODE")))
     End Sub
@@ -242,40 +257,6 @@ Public Class ClaimsTests
         Assert.Equal(80D, CDec(dvTran(0)("AMOUNT")))
         frClaim.Dispose()
         Assert.True(CBool(DM.Claims.GetRowById2(IdClaim)("ISPRIBILL")))
-    End Sub
-
-    ' Jobs 10 and 14: a claim's 1500 form prints to preview, one page with the claim's data drawn.
-    <Fact>
-    Public Sub Form1500PreviewsTheClaim()
-        ClaimsFixture.Init()
-        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 4, 5), "TOTALCHARG", 100D, "IDDIAGNOS1", IdDiag1, "ANESFROM", "  :  ", "ANESTO", "  :  ")
-        AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "IDDIAGNOS", IdDiag1, "SERVFROM", New Date(2024, 4, 5), "SERVTO", New Date(2024, 4, 5), "UNITSCHARG", 100D, "UNITSDAYS", 1D)
-        DM.UpdateClaimBalances(IdClaim, IdPatient)
-
-        ' The printer the program's reports use (set as Main.IsInstalledPrinters sets it).
-        Assert.True(Main.IsInstalledPrinters(False))
-        ' The claim form's Print: the 1500 form ticked, then Preview in the report window.
-        Dim aBefore As New List(Of Form)(oFrMain.MdiChildren)
-        Dim frPrt As New FrClaimPrt(IdPatient, IdClaim, IdInsur, True)
-        frPrt.Show()
-        frPrt.ChIsHCFA1500.Checked = True
-        Dim nShown As Integer = MessageBoxes.Shown.Count
-        Using oAnswer As New ModalAnswer(Sub(f) If TypeOf f Is FrRpt1500 Then CType(f, FrRpt1500).BtPreview.PerformClick())
-            frPrt.BtPrint.PerformClick()
-        End Using
-        Assert.Empty(MessageBoxes.Since(nShown))
-        Dim frPreview As FrPreview = Nothing
-        For Each f As Form In oFrMain.MdiChildren
-            If TypeOf f Is FrPreview AndAlso Not aBefore.Contains(f) Then frPreview = CType(f, FrPreview)
-        Next
-        Assert.NotNull(frPreview)
-        Dim Pages As New Drawing.Printing.PreviewPrintController
-        frPreview.pd.PrintController = Pages
-        frPreview.pd.Print()
-        Assert.Equal(1, Pages.GetPreviewPageInfo().Length)
-        frPreview.Close()
-        ' A preview records no bill.
-        Assert.Equal(0, DM.GetData("select ID from PAYNADJ where IDCLAIMS=" & IdClaim.ToString).Count)
     End Sub
 
     ' Job 10: the patient's open claims list deletes a claim, with its lines, after the question.
@@ -327,9 +308,7 @@ Public Class ClaimsTests
     <Fact>
     Public Sub ClaimFormPrintPreviewsThe1500()
         ClaimsFixture.Init()
-        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 5, 6), "TOTALCHARG", 100D, "IDDIAGNOS1", IdDiag1, "ANESFROM", "  :  ", "ANESTO", "  :  ")
-        AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "IDDIAGNOS", IdDiag1, "SERVFROM", New Date(2024, 5, 6), "SERVTO", New Date(2024, 5, 6), "UNITSCHARG", 100D, "UNITSDAYS", 1D)
-        DM.UpdateClaimBalances(IdClaim, IdPatient)
+        Dim IdClaim As Integer = AddClaim1500(New Date(2024, 5, 6))
         ' No report printer chosen yet, as in a new practice's data: the report set-up is shown.
         SI.DefPrinterName = ""
         Dim fr As New FrClaimEdit(IdClaim)
@@ -347,6 +326,14 @@ Public Class ClaimsTests
         End Using
         Dim frPreview As FrPreview = oFrMain.MdiChildren.OfType(Of FrPreview).Single(Function(f) Not aBefore.Contains(f))
         Assert.True(frPreview.Visible AndAlso fr.Enabled)
+        ' One page with the claim's data drawn; a preview records no bill.
+        Dim oPrinter As Drawing.Printing.PrintController = frPreview.pd.PrintController
+        Dim Pages As New Drawing.Printing.PreviewPrintController
+        frPreview.pd.PrintController = Pages
+        frPreview.pd.Print()
+        frPreview.pd.PrintController = oPrinter
+        Assert.Equal(1, Pages.GetPreviewPageInfo().Length)
+        Assert.Equal(0, DM.GetData("select ID from PAYNADJ where IDCLAIMS=" & IdClaim.ToString).Count)
         Using oAnswer As New ModalAnswer(Sub(f) f.AcceptButton.PerformClick())
             frPreview.BtPrint.PerformClick()
         End Using
@@ -361,9 +348,7 @@ Public Class ClaimsTests
     <Fact>
     Public Sub ClaimServiceLineIsEdited()
         ClaimsFixture.Init()
-        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 6, 7), "TOTALCHARG", 100D, "IDDIAGNOS1", IdDiag1, "ANESFROM", "  :  ", "ANESTO", "  :  ")
-        AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "IDDIAGNOS", IdDiag1, "IDSERVPL", CInt(DM.GetDataRow("select ID from SERVPL")("ID")), "SERVFROM", New Date(2024, 6, 7), "SERVTO", New Date(2024, 6, 7), "UNITSCHARG", 100D, "UNITSDAYS", 1D)
-        DM.UpdateClaimBalances(IdClaim, IdPatient)
+        Dim IdClaim As Integer = AddClaim1500(New Date(2024, 6, 7))
         Dim fr As New FrClaimEdit(IdClaim)
         RF.Run(fr)
         Dim IdDiagShown As Integer = 0

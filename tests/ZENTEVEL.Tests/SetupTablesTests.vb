@@ -574,26 +574,4 @@ Public Class SetupTablesTests
         Assert.True(Listed(aRows, "90658") AndAlso NotListed(aRows, "93000"), String.Join(vbLf, aRows))
     End Sub
 
-    ' Issue 21: a UB-04 line with dollars but no revenue code is dropped with its dollars, as the
-    ' 1500 form drops a line without its procedure: the stored total is its stored lines' sum.
-    <Fact>
-    Public Sub UB04TotalIsItsStoredLines()
-        ClaimsFixture.Init()
-        Dim nBefore As Integer = ClaimIds().Count
-        Dim fr As New FrClaimUB04Edit(0, IdPatient)
-        fr.Show()
-        fr.CmDiagnos1.Value = IdDiag1
-        fr.TxTransDate1.Value = Today
-        fr.CmUBRev1.Value = IdUBRev
-        fr.CmHPPS1.Value = IdUBCode
-        fr.TxTransDate2.Value = Today
-        fr.TxDollars2.Value = 85D
-        fr.BtSave.PerformClick()
-        Assert.Equal(nBefore + 1, ClaimIds().Count)
-        Dim IdClaim As Integer = ClaimIds()(nBefore)
-        Dim dvLines As DataView = DM.GetData("select UNITSCHARG from TRANSACT where IDCLAIMS=" & IdClaim.ToString)
-        Assert.Equal(1, dvLines.Count)
-        Assert.Equal(CDec(dvLines(0)("UNITSCHARG")), CDec(DM.Claims.GetRowById2(IdClaim)("TOTALCHARG")))
-    End Sub
-
 End Class
