@@ -156,7 +156,7 @@ Public Class MainWindowTests
     End Sub
 
     ' Issue 19: Security > Users > Add > Save stores the user with its providers (USERDATA).
-    ' Issue 23: the Users list draws the first row's ticks.
+    ' Its Users list draws the first row's ticks and shows the saved user.
     <Fact>
     Public Sub UserSavesWithProviders()
         ' The demo mode allows five users (as Main sets it after the login).
