@@ -274,9 +274,9 @@ Public Class FrDocuments : Inherits ZENTEVEL.bsFormRf
                 Main.US.LsPathFileWordTemplates = Main.ExePath
             End If
             Me.TxTemplatesPath.Text = Main.US.LsPathFileWordTemplates
-            ' On Windows, a three-letter extension pattern also matches longer extensions that
-            ' start with it, so "*.DOC" lists .DOCX files too. Matching ignores case.
-            fTemplatesList = Directory.GetFiles(Me.TxTemplatesPath.Text, "*.DOC")
+            ' As "*.DOC" does on Windows, longer extensions that start with .DOC are listed too, so
+            ' .DOCX files are. Matching ignores case.
+            fTemplatesList = Array.FindAll(Directory.GetFiles(Me.TxTemplatesPath.Text), Function(f) Path.GetExtension(f).ToUpper.StartsWith(".DOC"))
         Catch ex As Exception
             ' Any failure leaves an empty list. The function still returns True.
             fTemplatesList = Nothing

@@ -261,7 +261,7 @@ Public Class FrSelectTemplate
                 ' program folder, so later preview, delete and copy also use that folder.
                 Main.US.LsPathFileWordTemplates = Main.ExePath
             End If
-            arrFilesInFolder = IO.Directory.GetFiles(Main.US.LsPathFileWordTemplates, "*.TXT")
+            arrFilesInFolder = Array.FindAll(IO.Directory.GetFiles(Main.US.LsPathFileWordTemplates), Function(f) IO.Path.GetExtension(f).ToUpper = ".TXT")
         Catch ex As Exception
             ' Any error from the folder check or the listing leaves the list empty. LoadData still
             ' returns True, so GridInit always runs.

@@ -234,11 +234,11 @@ Public Class DocumentsImportTests
     End Sub
 
     ' Issue 20 (item 3): Edit keeps Document Creator's folder as it exists, so the next Document
-    ' Creator lists its templates again.
+    ' Creator lists its templates again. Issue 24: a name in lower case is listed too.
     <Fact>
     Public Sub DocumentCreatorListsTemplatesAfterEdit()
         US.LsPathFileWordTemplates = Folder
-        File.WriteAllText(Folder & "EDITED.DOC", "")
+        File.WriteAllText(Folder & "edited.doc", "")
         Dim frDocs As New FrDocuments
         frDocs.Show()
         frDocs.GrTemplates.CurrentRowIndex = CType(frDocs.GrTemplates.DataSource, DataView).Find("EDITED")
@@ -251,7 +251,8 @@ Public Class DocumentsImportTests
     End Sub
 
     ' Issue 20 (item 3): a notes template added in Select Template (Notes' Add) is listed there, and
-    ' the note made from it opens with the template's name and text.
+    ' the note made from it opens with the template's name and text. Issue 24: the name "plan"
+    ' is saved as "plan.txt", which is listed.
     <Fact>
     Public Sub NoteFromANotesTemplate()
         StartFixture.OpenMainWindow()
@@ -261,11 +262,11 @@ Public Class DocumentsImportTests
         RF.Run(frSel)
         frSel.BtAdd.PerformClick()
         Dim frT As FrNotesTemplateEdit = oFrMain.MdiChildren.OfType(Of FrNotesTemplateEdit).Last
-        frT.TxFileName.Text = "FOLLOWUP.TXT"
+        frT.TxFileName.Text = "plan"
         frT.TxNote.Text = "Follow-up visit"
         frT.TxPreview.Text = "Come back in two weeks."
         frT.BtSave.PerformClick()
-        Dim Row As DataGridViewRow = frSel.Grid1.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) CType(r.DataBoundItem, arFiles.drFile).Name = "FOLLOWUP.TXT")
+        Dim Row As DataGridViewRow = frSel.Grid1.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) CType(r.DataBoundItem, arFiles.drFile).Name = "plan.txt")
         Assert.NotNull(Row)
         frSel.Grid1.ClearSelection()
         Row.Selected = True
@@ -275,7 +276,7 @@ Public Class DocumentsImportTests
         Assert.Equal("Come back in two weeks.", frNote.TxPreview.Text.Trim)
         ' The saved note names the template's file in its folder (MONO_IOMAP would hide a "\").
         frNote.BtSave.PerformClick()
-        Assert.Equal(Folder & "FOLLOWUP.TXT", CStr(DM.GetDataRow("select FILEFNAME from NOTES where IDPATIENT=" & nIdPatient.ToString)("FILEFNAME")).Trim)
+        Assert.Equal(Folder & "plan.txt", CStr(DM.GetDataRow("select FILEFNAME from NOTES where IDPATIENT=" & nIdPatient.ToString)("FILEFNAME")).Trim)
     End Sub
 
 End Class
