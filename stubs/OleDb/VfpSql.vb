@@ -82,7 +82,10 @@ Namespace OleDb
                     While j < n AndAlso (Char.IsDigit(sql(j)) OrElse sql(j) = "."c)
                         j += 1
                     End While
-                    toks.Add(New Tok(TokKind.Num, sql.Substring(i, j - i)))
+                    Dim num As String = sql.Substring(i, j - i)
+                    ' A whole number as a column (0 AS SUMDUE) is numeric, a Decimal column as the provider gives it.
+                    If Not num.Contains(".") AndAlso RegularExpressions.Regex.IsMatch(sql.Substring(j), "^\s+AS\s", RegularExpressions.RegexOptions.IgnoreCase) Then num &= ".0"
+                    toks.Add(New Tok(TokKind.Num, num))
                     i = j
                 ElseIf Char.IsLetter(c) OrElse c = "_"c Then
                     Dim j As Integer = i

@@ -207,7 +207,7 @@ Namespace OleDb
                 Case "C"c
                     Dim s As String = VfpFunctions.Text(v)
                     Return If(s.Length >= f.Width, s.Substring(0, f.Width), s.PadRight(f.Width))
-                Case "N"c, "F"c, "Y"c : Return Math.Round(DbfTable.ToDecimal(v), f.Dec, MidpointRounding.AwayFromZero)
+                Case "N"c, "F"c, "Y"c : Return Math.Round(DbfTable.ToDecimal(v), f.Dec, MidpointRounding.AwayFromZero) + New Decimal(0, 0, 0, False, CByte(f.Dec)) ' with the field's decimals (35.10)
                 Case "B"c : Return CDbl(DbfTable.ToDecimal(v))
                 Case "I"c : Return CInt(DbfTable.ToDecimal(v))
                 Case "L"c : Return DbfTable.ToBool(v)

@@ -431,7 +431,7 @@ Public Class ReportsTests
     ' [1002] Aging: the provider's open balances by age (the claims are over 90 days old).
     <Fact>
     Public Sub Aging()
-        AssertShows(RunMenu(Of FrRptAging)(1002, Sub(fr) RunProviders(fr.Grid1, fr.BtOk, IdProvider)), "Ashby, Alice", "Brook, Ben", "30", "-20", ">90 days")
+        AssertShows(RunMenu(Of FrRptAging)(1002, Sub(fr) RunProviders(fr.Grid1, fr.BtOk, IdProvider)), "Ashby, Alice", "Brook, Ben", "30.00", "-20.00", ">90 days")
         AssertShowsNone(RunMenu(Of FrRptAging)(1002, Sub(fr) RunProviders(fr.Grid1, fr.BtOk, IdProvEmpty)), "Ashby", "Brook")
     End Sub
 
@@ -444,7 +444,7 @@ Public Class ReportsTests
                                                                               fr.TxYearFrom.Value = nYear
                                                                               RunProviders(fr.Grid1, fr.BtOk, IdProvider)
                                                                           End Sub)
-            If nYear = 2023 Then AssertShows(oRun, "Ashby, Alice", "80.00", "10.00", "120.00", "240", "210") Else AssertShowsNone(oRun, "80.00", "120.00")
+            If nYear = 2023 Then AssertShows(oRun, "Ashby, Alice", "80.00", "10.00", "120.00", "240.00", "210.00") Else AssertShowsNone(oRun, "80.00", "120.00")
         Next
     End Sub
 
@@ -483,7 +483,7 @@ Public Class ReportsTests
                                                                        fr.ChProcedures.Checked = False
                                                                        fr.BtOK.PerformClick()
                                                                    End Sub)
-            If dFrom = FromDate Then AssertShows(oRun, "Ashby, Alice", "Brook, Ben", "R0001, R0002", "140.00", "100.00", "240") Else AssertNoData(oRun, "There is no data to print for provider")
+            If dFrom = FromDate Then AssertShows(oRun, "Ashby, Alice", "Brook, Ben", "R0001, R0002", "140.00", "100.00", "240.00") Else AssertNoData(oRun, "There is no data to print for provider")
         Next
     End Sub
 
@@ -564,7 +564,7 @@ Public Class ReportsTests
                                                                              fr.TxFrom.Value = dFrom : fr.TxTo.Value = dFrom.AddMonths(1).AddDays(-1)
                                                                              TickAndOK(fr, "ID", IdPatient1)
                                                                          End Sub)
-            If dFrom = FromDate Then AssertShows(oRun, "Ashby, Alice", "Total Charges:", "140.00", "80.00", "10.00", "Report write-off", "Amount Due:", "30") Else AssertShowsNone(oRun, "140.00", "Report write-off")
+            If dFrom = FromDate Then AssertShows(oRun, "Ashby, Alice", "Total Charges:", "140.00", "80.00", "10.00", "Report write-off", "Amount Due:", "30.00") Else AssertShowsNone(oRun, "140.00", "Report write-off")
         Next
     End Sub
 
@@ -724,6 +724,14 @@ Public Class ReportsTests
                                                                  End Sub)
             If dDay = DOS Then AssertShows(oRun, "Call Alice Ashby") Else AssertShowsNone(oRun, "Call Alice Ashby")
         Next
+    End Sub
+
+    ' Statement (issue 25): Alice's Due line (the day's sum, in the SUMDUE column the statement selects
+    ' as 0) and her payments print with their two decimals, as the amounts' fields keep them.
+    <Fact>
+    Public Sub StatementPrintsCents()
+        Dim ar As New ArrayList From {New Reports().GetRepStatementOnePatient(IdClaim1.ToString)}
+        AssertShows(RunReport(Sub() Call New FrRptStatements(ar, False).ShowDialog(), Sub(f) CType(f, FrRptStatements).BtPreview.PerformClick()), "30.00", "-80.00")
     End Sub
 
     ' Electronic payments: an 835 file paying Alice's claim, viewed before it is saved.

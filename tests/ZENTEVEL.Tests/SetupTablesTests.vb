@@ -376,7 +376,7 @@ Public Class SetupTablesTests
             Edit(fr, "Fee One", Fill("Fee One Renamed", C_ID_DEFAULT))
             Delete(fr, "Fee Two")
             Dim aRows As List(Of String) = Reopen(fr, Function() OpenScreen(20))
-            Assert.True(Listed(aRows, "FEEPROV", "Fee One Renamed", "15"), String.Join(vbLf, aRows))
+            Assert.True(Listed(aRows, "FEEPROV", "Fee One Renamed", "15.00"), String.Join(vbLf, aRows))
             Assert.True(NotListed(aRows, "Fee One") AndAlso NotListed(aRows, "Fee Two") AndAlso NotListed(aRows, "No insurance"), String.Join(vbLf, aRows))
         Finally
             LC.EnbAnesMinutes = IsAnes
