@@ -105,4 +105,13 @@ Partial Public Class bsFormRf
     Return Mybase.ProcessCmdKey(msg, keyData)
   End Function
 
+  ''' <summary>
+  ''' mono's Form.WmClose calls this as a form closes and so validates every box of it, also boxes
+  ''' never entered (their Validated handlers ran). On Windows a closing dialog validates none; a
+  ''' box is validated as the focus leaves it.
+  ''' </summary>
+  Public Overrides Function ValidateChildren() As Boolean
+    Return Modal OrElse MyBase.ValidateChildren()
+  End Function
+
 End Class

@@ -370,4 +370,49 @@ Public Class ClaimsTests
         Assert.Equal(IdDiag1, CInt(dvLines(0)("IDDIAGNOS")))
     End Sub
 
+    ' Job 10: a new claim's Add, two lines dated two days back and today, Save in the lines form: the
+    ' lines are taken with no message for the empty lines 3 to 6; a date more than 32 days back in
+    ' line 2's box, which the user leaves, is still refused.
+    <Fact>
+    Public Sub NewClaimLinesSaveWithoutDateMessage()
+        ClaimsFixture.Init()
+        ResetPatientDefaults()
+        Dim nBackDays As Integer = SI.BackDays
+        SI.BackDays = 32
+        Dim fr As New FrClaimEdit(0)
+        RF.Run(fr)
+        fr.TxPAN.ChangeID(IdPatient, True)
+        Dim nShown As Integer = MessageBoxes.Shown.Count
+        Dim aLeft As List(Of String) = Nothing
+        Using oAnswer As New ModalAnswer(Sub(f)
+                                             Dim fe As FrClaimsEdit6Tran = TryCast(f, FrClaimsEdit6Tran)
+                                             If fe Is Nothing Then Return
+                                             fe.TxDateFrom1.Focus()
+                                             fe.TxDateFrom1.Value = Today.AddDays(-2)
+                                             fe.CmProcCode1.Focus()
+                                             fe.CmProcCode1.Value = IdProc1
+                                             fe.TxDateFrom2.Focus()
+                                             fe.TxDateFrom2.Value = Today.AddDays(-40)
+                                             fe.CmProcCode2.Focus()
+                                             aLeft = MessageBoxes.Since(nShown)
+                                             fe.TxDateFrom2.Focus()
+                                             fe.TxDateFrom2.Value = Today
+                                             fe.CmProcCode2.Focus()
+                                             fe.CmProcCode2.Value = IdProc2
+                                             fe.CmServPl.Value = CInt(DM.GetDataRow("select ID from SERVPL")("ID"))
+                                             fe.BtSave.Focus()
+                                             nShown = MessageBoxes.Shown.Count
+                                             fe.BtSave.PerformClick()
+                                         End Sub)
+            fr.BtAdd.PerformClick()
+        End Using
+        SI.BackDays = nBackDays
+        Assert.Contains("Past date for more than 32 days is not allowed!", aLeft)
+        Assert.Empty(MessageBoxes.Since(nShown))
+        fr.BtSave.PerformClick()
+        fr.Close()
+        Dim aIds As List(Of Integer) = ClaimIds()
+        Assert.Equal(2, DM.GetData("select ID from TRANSACT where IDCLAIMS=" & aIds(aIds.Count - 1).ToString).Count)
+    End Sub
+
 End Class
