@@ -45,6 +45,9 @@ Namespace OleDb
             "ALLTRIM", "LTRIM", "RTRIM", "TRIM", "UPPER", "LOWER", "STR", "SUBSTR", "LEFT", "RIGHT", "VFPLEFT", "VFPRIGHT",
             "PADR", "PADL", "SPACE", "DTOC", "DTOS", "TRANSF", "TRANSFORM", "CHR", "CHAR"}, StringComparer.OrdinalIgnoreCase)
 
+        ''' <summary>An AS right after the position given (the number before it is a named column).</summary>
+        Private Shared ReadOnly AsAfter As New RegularExpressions.Regex("\G\s+AS\s", RegularExpressions.RegexOptions.IgnoreCase)
+
         ''' <summary>Visual FoxPro names that SQLite knows under another name (or reads as a keyword).</summary>
         Private Shared ReadOnly Renames As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
             {"CNT", "COUNT"}, {"TRIM", "RTRIM"}, {"NVL", "IFNULL"}, {"LEFT", "VFPLEFT"}, {"RIGHT", "VFPRIGHT"},
@@ -84,7 +87,7 @@ Namespace OleDb
                     End While
                     Dim num As String = sql.Substring(i, j - i)
                     ' A whole number as a column (0 AS SUMDUE) is numeric, a Decimal column as the provider gives it.
-                    If Not num.Contains(".") AndAlso RegularExpressions.Regex.IsMatch(sql.Substring(j), "^\s+AS\s", RegularExpressions.RegexOptions.IgnoreCase) Then num &= ".0"
+                    If Not num.Contains(".") AndAlso AsAfter.IsMatch(sql, j) Then num &= ".0"
                     toks.Add(New Tok(TokKind.Num, num))
                     i = j
                 ElseIf Char.IsLetter(c) OrElse c = "_"c Then
