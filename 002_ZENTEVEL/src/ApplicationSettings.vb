@@ -46,6 +46,8 @@ Friend Class ApplicationSettings
         Catch e As Exception
             LoadFromFile = False
             ShowError(e.ToString & vbCr & vbCr & GetStack)
+        Finally
+            If oReader IsNot Nothing Then oReader.Close()
         End Try
         cIniFile = ""
 
