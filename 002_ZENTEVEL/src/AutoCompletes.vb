@@ -68,6 +68,7 @@ Public Class AutoCompletes
             Main.DM.Execute("delete from AUTOCOMPL where ID=" + AutoComplete.Id.ToString)
         End If
 
+        Return True
     End Function
 
     Public Function SaveAutoComplete(ByVal AutoComplete As arAutoCompletes.drAutoComplete) As Boolean
