@@ -84,6 +84,10 @@ Public Class spCmbDiagGroup
 
     End Function
 
+    Private Sub spCmbDiagGroup_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Not Main.DM Is Nothing Then RemoveHandler Main.DM.DiagGroup.DataChanged, AddressOf DiagGroupChanged
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -318,6 +322,10 @@ Public Class spCmbFacility
         Return id
     End Function
 
+    Private Sub spCmbFacility_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Not Main.DM Is Nothing Then RemoveHandler Main.DM.Facility.DataChanged, AddressOf FacilityChanged
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -374,6 +382,10 @@ Public Class spCmbFacility2
 
     Public Shadows Sub FacilityChanged(ByVal type As bsDbfDataset.DataChangeType, ByVal rowid As Integer)
         Me.ReloadData()
+    End Sub
+
+    Private Sub spCmbFacility2_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Not Main.DM Is Nothing Then RemoveHandler Main.DM.Facility.DataChanged, AddressOf FacilityChanged
     End Sub
 
 End Class
@@ -856,7 +868,7 @@ Public Class spCmbInsurance33Ref
         Dim arIdTypes As arInsIdTypes
 
         dt.Columns.Add("ID")
-        dt.Columns.Add("ORDER")
+        dt.Columns.Add("ORDER", GetType(Integer))
         dt.Columns.Add("NAME")
         dt.Columns.Add("CODE")
 
