@@ -135,6 +135,11 @@ Public Class Checks
         drc = New arChecks.drCheck
         If dr IsNot Nothing Then
             drc.Id = dr("ID")
+            drc.Name = dr("NAME")
+            drc.Datex = dr("DATE")
+            drc.IdPayType = dr("IDPAYTYPE")
+            drc.Amount = dr("AMOUNT")
+            drc.Balance = dr("BALANCE")
         End If
         Return drc
     End Function
