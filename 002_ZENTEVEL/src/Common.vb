@@ -77,18 +77,22 @@ Public Class SysInfo
     End Sub
 
     Public Sub SaveData()
-        DM.Execute("update SYSINFO set " & _
-                                "RATE1='" & Rate1.Trim() & "'," & _
-                                "RATE2='" & Rate2.Trim() & "'," & _
-                                "RATE3='" & Rate3.Trim() & "'," & _
-                                "RATE4='" & Rate4.Trim() & "'," & _
-                                "RATE5='" & Rate5.Trim() & "'," & _
+        Dim sql As New SQL("update SYSINFO set " & _
+                                "RATE1=?,RATE2=?,RATE3=?,RATE4=?,RATE5=?," & _
                                 "ISFUTURE=" & bts(IsFuture) & "," & _
                                 "BACKDAYS=" & BackDays.ToString())
+        sql.AddString("@RATE1", Rate1.Trim())
+        sql.AddString("@RATE2", Rate2.Trim())
+        sql.AddString("@RATE3", Rate3.Trim())
+        sql.AddString("@RATE4", Rate4.Trim())
+        sql.AddString("@RATE5", Rate5.Trim())
+        sql.Execute()
         If ApplicationDm.cPrinterName = "" Then
-            DM.Execute("update SYSINFO set " & _
-                                    "DEFPRN='" & DefPrinterName.Trim() & "'," & _
+            sql = New SQL("update SYSINFO set " & _
+                                    "DEFPRN=?," & _
                                     "DEFPRNPAGE=" & DefPrinterPage.ToString())
+            sql.AddString("@DEFPRN", DefPrinterName.Trim())
+            sql.Execute()
         End If
         DM.Execute("update SYSINFO set " & _
                                 "YTD=" & DtoC(YTD) & "," & _
@@ -98,37 +102,46 @@ Public Class SysInfo
                                 "ISPAN2=" & bts(IsPAN2) & "," & _
                                 "ISSITES=" & bts(IsSites))
 
-        DM.Execute("update SYSINFO set " & _
-                                "RECEIVER='" & Receiver & "'," & _
-                                "RECEIVERID='" & ReceiverId & "'," & _
-                                "SUBMITTER='" & Submitter & "'," & _
+        sql = New SQL("update SYSINFO set " & _
+                                "RECEIVER=?,RECEIVERID=?,SUBMITTER=?," & _
                                 "TYPE=" & MedicareType.ToString() & "," & _
-                                "AREACODE='" & AreaCode.Trim() & "'")
-        DM.Execute("update SYSINFO set " & _
+                                "AREACODE=?")
+        sql.AddString("@RECEIVER", Receiver)
+        sql.AddString("@RECEIVERID", ReceiverId)
+        sql.AddString("@SUBMITTER", Submitter)
+        sql.AddString("@AREACODE", AreaCode.Trim())
+        sql.Execute()
+        sql = New SQL("update SYSINFO set " & _
                                 "ISNPI2=" & bts(IsNPI2) & "," & _
                                 "ISDIFFCLM=" & bts(IsDiffClaims) & "," & _
                                 "ISDISCHECK=" & bts(IsDisCheckPatient) & "," & _
-                                "PARTFILE='" & PartFile & "'," & _
-                                "PARTPROG='" & PartProg & "'," & _
+                                "PARTFILE=?,PARTPROG=?," & _
                                 "ISPART=" & bts(IsPart) & "," & _
-                                "PARTARG='" & PartArg & "'")
+                                "PARTARG=?")
+        sql.AddString("@PARTFILE", PartFile)
+        sql.AddString("@PARTPROG", PartProg)
+        sql.AddString("@PARTARG", PartArg)
+        sql.Execute()
         SaveMPMediData()
     End Sub
     Public Sub SaveArchivesData()
-        DM.Execute("update SYSINFO set " & _
-                                "ARCPATH='" & ArchivesPath.Trim() & "', " & _
-                                "ARCCOM='" & ArchivesComment.Trim() & "'")
+        Dim sql As New SQL("update SYSINFO set ARCPATH=?, ARCCOM=?")
+        sql.AddString("@ARCPATH", ArchivesPath.Trim())
+        sql.AddString("@ARCCOM", ArchivesComment.Trim())
+        sql.Execute()
     End Sub
     Public Sub SaveCredentials()
-        DM.Execute("update SYSINFO set " & _
-                                "CREDNAME='" & CredentialName.Trim() & "', " & _
-                                "SITEID='" & SiteId.Trim() & "', " & _
-                                "CREDKEY='" & CredentialKey.Trim() & "'")
+        Dim sql As New SQL("update SYSINFO set CREDNAME=?, SITEID=?, CREDKEY=?")
+        sql.AddString("@CREDNAME", CredentialName.Trim())
+        sql.AddString("@SITEID", SiteId.Trim())
+        sql.AddString("@CREDKEY", CredentialKey.Trim())
+        sql.Execute()
     End Sub
     Public Sub SaveMPMediData()
-        DM.Execute("update SYSINFO set " & _
-                                "EDIACCTID = '" & MPMediAccountId.Trim() & "' , " & _
-                                "EDIPWD = '" & MPMediPassword & "'")
+        Dim sql As New SQL("update SYSINFO set EDIACCTID = ? , EDIPWD = ?")
+        sql.AddString("@EDIACCTID", MPMediAccountId.Trim())
+        sql.AddString("@EDIPWD", MPMediPassword)
+        sql.Execute()
     End Sub
 
     Public Sub LoadData()
