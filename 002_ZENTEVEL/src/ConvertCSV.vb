@@ -195,7 +195,7 @@ Partial Public Class ConvertCSV
             " totalcharg, statshow, dos, balance, ispribill, issecbill, ispatbill," & _
             "ispripaid, issecpaid, ispatpaid, ispriadj, issecadj, ispaynrec, isnotbill," & _
             " patport,islawbill, islawpaid, ispatreass, idprioraut, locdate, idadmhr," & _
-            " idadmtype, isub04,idbilltype, totminutes, dateproc, idordprov, idrendprov," & _
+            " idadmtype, isub04,idbilltype, totminutes, dateproc, idordprov," & _
             " isrenaspro, idinsur, acuteman,isterbill, isindbill, isterpaid, isindpaid," & _
             " isteradj, isindadj, notbillpat, iddiagnos1,iddiagnos2, iddiagnos3, iddiagnos4," & _
             " iddiagnos5, iddiagnos6, idrefprov, idsvprov, condindex, box10d, box19, isxrays, idrendprov) " & _
@@ -206,7 +206,7 @@ Partial Public Class ConvertCSV
             "?,?,?,?,?,?,?,?,?,?," & _
             "?,?,?,?,?,?,?,?,?,?," & _
             "?,?,?,?,?,?,?,?,?,?," & _
-            "?,?,?,?,?,?,?)"
+            "?,?,?,?,?,?)"
 
         Dim cmdIns As OleDb.OleDbCommand = New OleDb.OleDbCommand(s, Main.DM.GetConnection)
         cmdIns.Parameters.Add("@CHARGES1", OleDbType.Numeric).Value = 0
@@ -263,7 +263,6 @@ Partial Public Class ConvertCSV
         cmdIns.Parameters.Add("@TOTMINUTES", OleDbType.Numeric).Value = 0
         cmdIns.Parameters.Add("@DATEPROC", OleDbType.Date).Value = #1/1/1900#
         cmdIns.Parameters.Add("@IDORDPROV", OleDbType.Integer).Value = 0
-        cmdIns.Parameters.Add("@idrendprov", OleDbType.Integer).Value = 0
         cmdIns.Parameters.Add("@isrenaspro", OleDbType.Boolean).Value = False
         cmdIns.Parameters.Add("@IdInsur", OleDbType.Integer).Value = Me.IdInsur
         cmdIns.Parameters.Add("@acuteman", OleDbType.Date).Value = #1/1/1900#
@@ -861,9 +860,9 @@ Partial Public Class ConvertCSV
                 oPats.AddPatient(IdNew)
                 oPats.ItemLast.FullName = sName.ToUpper
                 ' The name must contain a comma. Without one, the LastName Substring(0, -1)
-                ' throws. The first name keeps any space after the comma: "SMITH, JOHN" gives "
-                ' JOHN".
-                oPats.ItemLast.FirstName = sName.Substring(sName.IndexOf(",") + 1)
+                ' throws. Spaces around the first name are trimmed: "SMITH, JOHN" gives
+                ' "JOHN".
+                oPats.ItemLast.FirstName = sName.Substring(sName.IndexOf(",") + 1).Trim
                 oPats.ItemLast.LastName = sName.Substring(0, sName.IndexOf(","))
                 oPats.ItemLast.MiddleName = ""
                 ' Here the PAN is a plain sequence number taken from PanNew, not one built by
@@ -948,7 +947,13 @@ Partial Public Class ConvertCSV
 
         cmd = New OleDbCommand( _
         "select * from [DATA$] order by [PATIENT LAST NAME]", connexcel)
-        Dim drr As OleDbDataReader = cmd.ExecuteReader
+        Dim drr As OleDbDataReader = Nothing
+        Try
+            drr = cmd.ExecuteReader
+        Catch ex As Exception
+            connexcel.Close()
+            Throw
+        End Try
 
         Dim dtData As New DataTable("DATA")
         ' Columns copy the types the provider inferred, so each row's values are added as they
