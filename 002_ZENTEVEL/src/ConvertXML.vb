@@ -115,15 +115,19 @@ Partial Public Class ConvertXML
                 If CType(rw.Item("UNITSCHARG"), Decimal) = 0 Then
                     ShowError("procedure :" & ProcCode & " has zero cost")
                 End If
-                TotalCharge += CType(rw.Item("UNITSCHARG"), Decimal)
                 DM.Transact.SaveRowById(rw, 0)
+                TotalCharge += CType(rw.Item("UNITSCHARG"), Decimal)
             Else
                 ' Sends a missing code into the Catch below so it gets the same skip message and
                 ' False result.
                 Throw New Exception
             End If
         Catch ex As Exception
-            ShowError("Procedure code: " & ProcCode & " was not found. Skipping patient :" & DM.Patient.GetFullName(IdPatient))
+            If ex.GetType Is GetType(Exception) Then
+                ShowError("Procedure code: " & ProcCode & " was not found. Skipping patient :" & DM.Patient.GetFullName(IdPatient))
+            Else
+                ShowError("Procedure code: " & ProcCode & " could not be saved: " & ex.Message & ". Skipping patient :" & DM.Patient.GetFullName(IdPatient))
+            End If
             Return False
         End Try
         Return True
@@ -142,6 +146,7 @@ Partial Public Class ConvertXML
                 Return DiagCode
             Case Else
                 If DiagCode.StartsWith("E") Then
+                    If DiagCode.Length = 4 Then Return DiagCode
                     Return DiagCode.Substring(0, 4) & "." & DiagCode.Substring(4, DiagCode.Length - 4)
                 Else
                     Return DiagCode.Substring(0, 3) & "." & DiagCode.Substring(3, DiagCode.Length - 3)
@@ -221,6 +226,7 @@ Partial Public Class ConvertXML
 
             Try
                 comm.ExecuteNonQuery()
+                Insur.Id = IdNew
                 Return True
             Catch ex As Exception
                 ' A failure is shown to the user and returned as False, with no retry.
