@@ -279,6 +279,13 @@ Public Class spCmbProcGroup
         ReloadData()
     End Sub
 
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso DM IsNot Nothing Then
+            RemoveHandler DM.ProcGroup.DataChanged, AddressOf Me.ProcGroupChanged
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
     ''' <summary>
     ''' Returns the ID of the group created in FrPatGroupEdit, or -1 when the dialog is not closed
     ''' with OK.
@@ -375,6 +382,13 @@ Public Class spCmbProcPush
 
     Sub ProcPushChanged(ByVal type As ProcPush.DataChangeType, ByVal rowid As Integer)
         ReloadData()
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso DM IsNot Nothing Then
+            RemoveHandler DM.ProcPush.DataChanged, AddressOf Me.ProcPushChanged
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
     ''' <summary>
@@ -762,6 +776,13 @@ Public Class spCmbReferring
     ''' </summary>
     Sub PhysChanged(ByVal type As bsDbfDataset.DataChangeType, ByVal rowid As Integer)
         ReloadData()
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso DM IsNot Nothing Then
+            RemoveHandler DM.Phys.DataChanged, AddressOf Me.PhysChanged
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
     ''' <summary>
