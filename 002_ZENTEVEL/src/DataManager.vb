@@ -162,6 +162,7 @@ Partial Friend Class DataManager
         Dim dvDataView As DataView
         GetDataFieldDec = 0
         dvDataView = GetData(cSQLcommand)
+        If dvDataView Is Nothing Then Exit Function
         '//Check data on returned row
         If dvDataView.Table.Rows.Count = 0 Then Exit Function
         '//Check data on returned cell
@@ -176,6 +177,7 @@ Partial Friend Class DataManager
         Dim dvDataView As DataView
         GetDataFieldInt = 0
         dvDataView = GetData(cSQLcommand)
+        If dvDataView Is Nothing Then Exit Function
         '//Check data on returned row
         If dvDataView.Table.Rows.Count = 0 Then Exit Function
         '//Check data on returned cell
@@ -234,6 +236,7 @@ Partial Friend Class DataManager
             dr = oleCmd.ExecuteReader
         Catch Ex
             MessageBox.Show(Ex.Message & en & "SQL command:" & en & cSQLcommand & en & Ex.StackTrace, "OLEDB Error 06", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            oleCmd.Dispose()
             GetDataRow = Nothing
             Exit Function
         End Try
@@ -253,10 +256,12 @@ Partial Friend Class DataManager
         Catch Ex1
             MessageBox.Show("SQL command failed:" & vbCr & cSQLcommand & vbCr & Ex1.ToString, "OLEDB Error 04", MessageBoxButtons.OK, MessageBoxIcon.Error)
             dr.Close()
+            oleCmd.Dispose()
             GetDataRow = Nothing
             Exit Function
         End Try
         dr.Close()
+        oleCmd.Dispose()
         rwRow = Nothing
         ' The whole result is read, but only the first row is returned. Nothing is returned for no
         ' rows and also after any error.
@@ -284,6 +289,7 @@ Partial Friend Class DataManager
             dr = oleCmd.ExecuteReader
         Catch Ex
             MessageBox.Show(Ex.Message & en & "SQL command:" & en & cSQLcommand & en & Ex.StackTrace, "OLEDB Error 03", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            oleCmd.Dispose()
             GetData = Nothing
             Exit Function
         End Try
@@ -299,11 +305,13 @@ Partial Friend Class DataManager
         Catch Ex1
             MessageBox.Show("SQL command failed:" & vbCr & cSQLcommand & vbCr & Ex1.ToString, "OLEDB Error 04", MessageBoxButtons.OK, MessageBoxIcon.Error)
             dr.Close()
+            oleCmd.Dispose()
             GetData = Nothing
             Exit Function
         End Try
         dvTable = New DataView(dtTable)
         dr.Close()
+        oleCmd.Dispose()
         GetData = dvTable
     End Function
     '//------------------------------------
@@ -320,6 +328,7 @@ Partial Friend Class DataManager
             dr = oleCmd.ExecuteReader
         Catch Ex
             MessageBox.Show(Ex.Message & en & "SQL command:" & en & cSQLcommand & en & Ex.StackTrace, "OLEDB Error 03", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            oleCmd.Dispose()
             Return Nothing
         End Try
         For indx = 0 To dr.FieldCount - 1
@@ -334,9 +343,11 @@ Partial Friend Class DataManager
         Catch Ex1
             MessageBox.Show("SQL command failed:" & vbCr & cSQLcommand & vbCr & Ex1.ToString, "OLEDB Error 04", MessageBoxButtons.OK, MessageBoxIcon.Error)
             dr.Close()
+            oleCmd.Dispose()
             Return Nothing
         End Try
         dr.Close()
+        oleCmd.Dispose()
         Return dtTable
     End Function
 
@@ -358,16 +369,18 @@ Partial Friend Class DataManager
             mse("Er342" & en & ex.Message & en & "Command: " & cSQLcommand & en & ex.StackTrace)
             Execute = False
         End Try
+        oleCmd.Dispose()
     End Function
     '//-------------------------------
 
     Friend Function Execute(ByVal cSQLcommand1 As String, ByVal cSQLcommand2 As String) As Boolean
         ' The commands run one after another with no transaction. If the second fails, the first
         ' stays applied and False is returned.
-        Dim oleCmd As OleDbCommand
+        Dim oleCmd As OleDbCommand = Nothing
         Try
             oleCmd = New OleDbCommand(cSQLcommand1, GetConnection())
             oleCmd.ExecuteNonQuery()
+            oleCmd.Dispose()
             oleCmd = New OleDbCommand(cSQLcommand2, GetConnection())
             oleCmd.ExecuteNonQuery()
             Execute = True
@@ -375,6 +388,7 @@ Partial Friend Class DataManager
             ms(ex.Message & vbCr & "Command: " & cSQLcommand1 & vbCr & "Command2: " & cSQLcommand2, "DM.Execute2")
             Execute = False
         End Try
+        If oleCmd IsNot Nothing Then oleCmd.Dispose()
     End Function
 
     ''' <summary>
@@ -382,12 +396,14 @@ Partial Friend Class DataManager
     ''' earlier ones stay applied and False is returned.
     ''' </summary>
     Friend Function Execute(ByVal cSQLcommand1 As String, ByVal cSQLcommand2 As String, ByVal cSQLcommand3 As String) As Boolean
-        Dim oleCmd As OleDbCommand
+        Dim oleCmd As OleDbCommand = Nothing
         Try
             oleCmd = New OleDbCommand(cSQLcommand1, GetConnection())
             oleCmd.ExecuteNonQuery()
+            oleCmd.Dispose()
             oleCmd = New OleDbCommand(cSQLcommand2, GetConnection())
             oleCmd.ExecuteNonQuery()
+            oleCmd.Dispose()
             oleCmd = New OleDbCommand(cSQLcommand3, GetConnection())
             oleCmd.ExecuteNonQuery()
             Execute = True
@@ -395,6 +411,7 @@ Partial Friend Class DataManager
             ms(ex.Message & vbCr & "Command1: " & cSQLcommand1 & vbCr & "Command2: " & cSQLcommand2 & vbCr & "Command3: " & cSQLcommand3, "DM.Execute3")
             Execute = False
         End Try
+        If oleCmd IsNot Nothing Then oleCmd.Dispose()
     End Function
 
     ''' <summary>
@@ -426,7 +443,7 @@ Partial Friend Class DataManager
         'Check provider version
         If conn.ServerVersion.Substring(0, 10) <> "09.00.0000" Then
             If MessageBox.Show("You have installed VFPOLEDB Provider that is incompatible with " & C_MED & vbCr _
-                & "Installed VFPOLEDB Provider version is " & DM.GetConnection.ServerVersion & vbCr _
+                & "Installed VFPOLEDB Provider version is " & conn.ServerVersion & vbCr _
                 & "Required VFPOLEDB Provider version is " & "09.00.0000.3504" & vbCr _
                 & "It is strongly recommended to upgrade VFPOLEDB Provider." & vbCr _
                 & "Would you like to continue?", _
