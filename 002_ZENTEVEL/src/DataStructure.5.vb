@@ -75,7 +75,7 @@ Partial Public Class DataStructure
 				lnRowID = I
 			End If
 		Next
-		sqlComm = sqlComm & " where ID=?"
+		sqlComm = sqlComm.TrimEnd(","c) & " where ID=?"
 
 		'Create Comamnd
 		GetUpdateCommand = New OleDbCommand(sqlComm, lConnection)
