@@ -54,8 +54,8 @@ Partial Public Class DataStructure
         For nR1 = 0 To dsCurTable.Tables(0).Rows.Count - 1
             cFldName = Trim(dsCurTable.Tables(0).Rows(nR1).Item("FIELDNAME").ToString.ToUpper)
             cFldType = Trim(dsCurTable.Tables(0).Rows(nR1).Item("FIELDTYPE").ToString.ToUpper)
-            nOldLen = dsCurTable.Tables(0).Rows(nR1).Item("FIELDLEN")
-            nOldDec = dsCurTable.Tables(0).Rows(nR1).Item("FIELDDEC")
+            nOldLen = IIf(IsDBNull(dsCurTable.Tables(0).Rows(nR1).Item("FIELDLEN")), 0, dsCurTable.Tables(0).Rows(nR1).Item("FIELDLEN"))
+            nOldDec = IIf(IsDBNull(dsCurTable.Tables(0).Rows(nR1).Item("FIELDDEC")), 0, dsCurTable.Tables(0).Rows(nR1).Item("FIELDDEC"))
             For nR2 = 0 To dsNewTable.Tables(0).Rows.Count - 1
                 cFldName2 = Trim(dsNewTable.Tables(0).Rows(nR2).Item("FIELDNAME").ToString.ToUpper)
                 cFldType2 = Trim(dsNewTable.Tables(0).Rows(nR2).Item("FIELDTYPE").ToString.ToUpper)
@@ -91,8 +91,8 @@ Partial Public Class DataStructure
             If Trim(dsCurTable.Tables(0).Rows(nR1).Item("STATUS").ToString) = SC_OLD Then
                 cFldName = Trim(dsCurTable.Tables(0).Rows(nR1).Item("FIELDNAME").ToString.ToUpper)
                 cFldType = Trim(dsCurTable.Tables(0).Rows(nR1).Item("FIELDTYPE").ToString.ToUpper)
-                nOldLen = dsCurTable.Tables(0).Rows(nR1).Item("FIELDLEN")
-                nOldDec = dsCurTable.Tables(0).Rows(nR1).Item("FIELDDEC")
+                nOldLen = IIf(IsDBNull(dsCurTable.Tables(0).Rows(nR1).Item("FIELDLEN")), 0, dsCurTable.Tables(0).Rows(nR1).Item("FIELDLEN"))
+                nOldDec = IIf(IsDBNull(dsCurTable.Tables(0).Rows(nR1).Item("FIELDDEC")), 0, dsCurTable.Tables(0).Rows(nR1).Item("FIELDDEC"))
                 ' The appended rows carry SC_OLD, so the SC_NEW scan below does not count them.
                 Row = dsNewTable.Tables(0).NewRow
                 Row.Item("FIELDNAME") = cFldName
