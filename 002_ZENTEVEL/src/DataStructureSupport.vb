@@ -18,7 +18,7 @@ Partial Public Class DataStructure
             End If
         End Try
         Try
-            dc1.ExecuteNonQuery()
+            If dc1 IsNot Nothing Then dc1.ExecuteNonQuery()
         Catch E As OleDb.OleDbException
         End Try
         dsTemp.Dispose()
@@ -421,6 +421,9 @@ Partial Public Class DataStructure
             End If
             CType(lo, FrReindex).ProgBarRefresh(i + 1, dv.Count)
         Next
+        If Box11Branches = True And IsBox11New = False Then
+            DM.Execute("update INSUR set ABCD11BLNK=IS11BLANK")
+        End If
         ' Clears the Box 11 flags so the copy runs on one pass only.
         IsBox11New = False
         Box11Branches = False
