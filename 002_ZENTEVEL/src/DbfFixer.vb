@@ -23,26 +23,30 @@ Public Class DbfFixer
         End If
 
         File = New FileStream(FullFileName, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
-        RecLen = File.Seek(0, SeekOrigin.End)  ' DIMENSIONE DEL FILE
+        Try
+            RecLen = File.Seek(0, SeekOrigin.End)  ' DIMENSIONE DEL FILE
 
-        File.Seek(4, SeekOrigin.Begin)
-
-        RecNo = Read4()
-        HeaderLen = Read2()
-
-        RecSize = Read2()
-        ' Header length is read from offset 8 and record size from offset 10. The quotient is
-        ' rounded on assignment. For example, 1314 bytes, header 289 and record size 64 give 1025
-        ' / 64 = 16.02, so 16 records, and a single trailing byte adds nothing.
-        ArrayCount = (RecLen - HeaderLen) / RecSize
-
-        ' A header count of zero is never rewritten.
-        If RecLen > 0 AndAlso RecNo > 0 AndAlso RecNo <> ArrayCount Then
             File.Seek(4, SeekOrigin.Begin)
-            Call Write4(ArrayCount)
-        End If
 
-        File.Close()
+            RecNo = Read4()
+            HeaderLen = Read2()
+
+            RecSize = Read2()
+            ' Header length is read from offset 8 and record size from offset 10. The quotient is
+            ' truncated by integer division. For example, 1314 bytes, header 289 and record size
+            ' 64 give 1025 / 64 = 16.02, so 16 records, and a partial record at the end adds
+            ' nothing.
+            ArrayCount = (RecLen - HeaderLen) \ RecSize
+
+            ' A header count of zero is never rewritten.
+            If RecLen > 0 AndAlso RecNo > 0 AndAlso RecNo <> ArrayCount Then
+                File.Seek(4, SeekOrigin.Begin)
+                Call Write4(ArrayCount)
+            End If
+
+        Finally
+            File.Close()
+        End Try
         Return True
     End Function
 
