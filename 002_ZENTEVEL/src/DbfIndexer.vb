@@ -61,15 +61,18 @@ Public Class DbfIndexer : Implements IDisposable
         ' The size check and the tag block both use the trimmed, uppercase tag name.
         sExpr = sExpr.Trim.ToLower
         sTag = sTag.Trim.ToUpper
+        If sTag.Length > 10 Then
+            MsE("Tag name too long:" + sTag) : Return
+        End If
         ' String beggining
-        Dim nIsCurrLength As Integer = 25
-        ' The check counts only tags already listed: 25 bytes, plus each name length plus 3. Tags
-        ' ID and NAME give 25 + 5 + 7 = 37.
+        Dim nIsCurrLength As Integer = sTag.Length + 3
+        ' The check counts the new tag and those already listed: each name length plus 3, within
+        ' the 488-byte key area. Tags ID and NAME give 5 + 7 = 12.
         For i As Integer = 0 To arTag.Count - 1
             nIsCurrLength += CStr(arTag(i)).Length + 3
         Next
         ' One for 10th symbol, two for 2 pointers on offset
-        If nIsCurrLength > 512 Then
+        If nIsCurrLength > 488 OrElse (arTag.Count + 1) * 6 > 255 Then
             MsE("To many tags!") : Return
         End If
         arExpr.Add(sExpr) : arTag.Add(sTag) : arFldType.Add(sFldType) : arExprFldLen.Add(nExprFldLen)
@@ -114,10 +117,10 @@ Public Class DbfIndexer : Implements IDisposable
 
             lBlk._0024_0511_IndexKeys(i * 3 + 0) = 0
             ' The blocks for tag i start at (i + 1) * 1536 bytes, which is (i + 1) * 6 units of
-            ' 256. CByte throws from i = 42, where the value reaches 258.
+            ' 256. AddIndex refuses the 43rd tag, where the value would reach 258.
             lBlk._0024_0511_IndexKeys(i * 3 + 1) = CByte((i + 1) * 6)
-            ' Tag names must be at most 10 characters. NAME gives (10 - 4) * 16 = 96; a longer
-            ' name goes negative and CByte throws.
+            ' Tag names must be at most 10 characters, as AddIndex checks. NAME gives (10 - 4) *
+            ' 16 = 96.
             lBlk._0024_0511_IndexKeys(i * 3 + 2) = CByte((10 - sTag.Length) * 16)
             ' 01110000 first bit = isLastTag, next three bits give tag length-1
         Next
@@ -137,8 +140,8 @@ Public Class DbfIndexer : Implements IDisposable
 
         ' Fill in all tag names
         For i = 0 To (sTags.Length - 1)
-            ' Names end at byte 487 of the key area; if entries and names together exceed 488
-            ' bytes, the index goes negative.
+            ' Names end at byte 487 of the key area; AddIndex keeps entries and names within
+            ' those 488 bytes.
             lBlk._0024_0511_IndexKeys(488 - sTags.Length + i) = CByte(Asc(sTags.Chars(i)))
         Next
     End Function
@@ -205,15 +208,15 @@ Public Class DbfIndexer : Implements IDisposable
 
     Private Function SaveTagsAndBloks() As Boolean
         Dim Blk1 As CDXBlk1, Blk2 As CDXBlk2, Blk3 As CDXBlk3
-        _SaveBlkTags(BlkTags)
+        If Not _SaveBlkTags(BlkTags) Then Return False
         For i As Integer = 0 To arTag.Count - 1
             Blk1 = CType(arBlk1(i), CDXBlk1)
             Blk2 = CType(arBlk2(i), CDXBlk2)
             Blk3 = CType(arBlk3(i), CDXBlk3)
 
-            _SaveBlk1(Blk1)
-            _SaveBlk2(Blk2)
-            _SaveBlk3(Blk3)
+            If Not _SaveBlk1(Blk1) Then Return False
+            If Not _SaveBlk2(Blk2) Then Return False
+            If Not _SaveBlk3(Blk3) Then Return False
         Next
         Return True
     End Function
@@ -244,8 +247,7 @@ Public Class DbfIndexer : Implements IDisposable
     End Function
 
     Private Function SaveHeader() As Boolean
-        _SaveBlkHeader(BlkHeader)
-        Return True
+        Return _SaveBlkHeader(BlkHeader)
     End Function
 
     Private Function _SaveBlkHeader(ByVal lBlkHd As CDXHeader) As Boolean
