@@ -110,6 +110,7 @@ Public Class DiagCodes
         If DiagCode.Id = 0 Then
         Else
             Main.DM.Execute("delete from DIAGNOS where ID=" & DiagCode.Id.ToString)
+            Return True
         End If
     End Function
 
@@ -259,6 +260,7 @@ Public Class DiagCodes
             ' The error is reported and False is returned. Callers check this result before
             ' touching Tables(0).
             Main.mse("Er456:" & ex.ToString)
+            FullDataset = Nothing
         End Try
         Return False
     End Function
