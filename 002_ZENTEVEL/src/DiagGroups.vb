@@ -101,6 +101,7 @@ Public Class DiagGroups
 		If DiagGroup.Id <> 0 Then
 			DM.Execute("delete from DIAGGROUP where ID=" & DiagGroup.Id.ToString)
 		End If
+		Return True
 	End Function
 	Public Function SaveDiagGroup(DiagGroup As arDiagGroups.drDiagGroup) As Boolean
 		' Id 0 means a new record. The new key from PK is written back into DiagGroup so the
