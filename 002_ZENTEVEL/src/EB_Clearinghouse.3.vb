@@ -351,19 +351,21 @@ Partial Public Class EB_Clearinghouse
             Dim oSecReg_Conteiner As Section = Nothing
 
             Dim nId As Integer
+            Dim rwIns As DataRow
 
             ' Any typeIndex other than PRIMARY, SECONDARY or TERTIARY reads the "Independent"
             ' insurance.
             Select Case typeIndex
                 Case Main.PRIMARY
-                    nId = Main.DM.GetInsRowByType(rwPatient2("ID"), "Primary").Item("IDINSUR")
+                    rwIns = Main.DM.GetInsRowByType(rwPatient2("ID"), "Primary")
                 Case Main.SECONDARY
-                    nId = Main.DM.GetInsRowByType(rwPatient2("ID"), "Secondary").Item("IDINSUR")
+                    rwIns = Main.DM.GetInsRowByType(rwPatient2("ID"), "Secondary")
                 Case Main.TERTIARY
-                    nId = Main.DM.GetInsRowByType(rwPatient2("ID"), "Tertiary").Item("IDINSUR")
+                    rwIns = Main.DM.GetInsRowByType(rwPatient2("ID"), "Tertiary")
                 Case Else
-                    nId = Main.DM.GetInsRowByType(rwPatient2("ID"), "Independent").Item("IDINSUR")
+                    rwIns = Main.DM.GetInsRowByType(rwPatient2("ID"), "Independent")
             End Select
+            If rwIns Is Nothing Then nId = 0 Else nId = rwIns("IDINSUR")
 
             Dim sIdCode, sNPI As String
 
@@ -383,7 +385,7 @@ Partial Public Class EB_Clearinghouse
 
             If sIdCode.Trim = "" Then
                 sIdCode = Main.DM.GetPhysInsIdCodeEB(IdProvider, nId, bsDbfDatasetPhys.IDType.ID24k)
-                If sIdCode = "" Then
+                If sIdCode.Trim = "" Then
                     Return Nothing
                 Else
                     oSecReg_Conteiner = New Section(Me, sNameObj)
