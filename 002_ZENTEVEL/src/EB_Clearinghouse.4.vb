@@ -87,9 +87,9 @@ Partial Public Class EB_Clearinghouse
                     '2420E NM109 Rendering Provider Identifier (Rendering Provider, DB(BILLNPI !empty) = BillNPI, else DB(PROVNPI) = ProvNPI)
                     '2420F NM109 Rendering Provider Identifier (Rendering Provider, DB(BILLNPI !empty) = BillNPI, else DB(PROVNPI) = ProvNPI)
                     Dim strNPI As String
-                    ' BILLNPI is taken only when both BILLNPI and PROVNPI are filled. Example:
-                    ' BILLNPI set and PROVNPI blank gives strNPI = "", so NM1 keeps the tax ID.
-                    If (CStr(drP2("BILLNPI")).Trim <> "") And (CStr(drP2("PROVNPI")).Trim <> "") Then
+                    ' BILLNPI is taken whenever it is filled, otherwise PROVNPI is used. Example:
+                    ' BILLNPI set and PROVNPI blank gives strNPI = BILLNPI.
+                    If CStr(drP2("BILLNPI")).Trim <> "" Then
                         strNPI = CStr(drP2("BILLNPI")).Trim
                     Else
                         strNPI = CStr(drP2("PROVNPI")).Trim
@@ -252,6 +252,7 @@ Partial Public Class EB_Clearinghouse
         Public NameObj As String = ""
         Public Sub New(ByVal lMyParent As ElectronicFileData, ByVal sNameObj As String)
             MyParent = lMyParent
+            NameObj = sNameObj
         End Sub
 
 
