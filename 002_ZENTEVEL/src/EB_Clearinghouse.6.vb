@@ -171,7 +171,7 @@ Partial Public Class EB_Clearinghouse
                 End With
             End If
 
-            If Not (TypeOf (rwClaim("LOCDATE")) Is DBNull) And
+            If Not (TypeOf (rwClaim("LOCDATE")) Is DBNull) AndAlso
                 CDate(rwClaim("LOCDATE")) <> New Date(1899, 12, 30) Then
 
                 oDateAccident_DTP = New Section_DTP(MyParent, "oDateAccident_DTP")
@@ -181,7 +181,7 @@ Partial Public Class EB_Clearinghouse
                 End With
             End If
 
-            If Not (TypeOf (rwClaim("FIRSTDATE")) Is DBNull) And
+            If Not (TypeOf (rwClaim("FIRSTDATE")) Is DBNull) AndAlso
                 CDate(rwClaim("FIRSTDATE")) <> New Date(1899, 12, 30) Then
 
                 oDateFirstDate_DTP = New Section_DTP(MyParent, "oDateFirstDate_DTP")
@@ -191,7 +191,7 @@ Partial Public Class EB_Clearinghouse
                 End With
             End If
 
-            If Not (TypeOf (rwClaim("ACUTEMAN")) Is DBNull) And
+            If Not (TypeOf (rwClaim("ACUTEMAN")) Is DBNull) AndAlso
                 CDate(rwClaim("ACUTEMAN")) <> New Date(1899, 12, 30) Then
 
                 oDateAcuteMan_DTP = New Section_DTP(MyParent, "oDateAcuteMan_DTP")
@@ -201,7 +201,7 @@ Partial Public Class EB_Clearinghouse
                 End With
             End If
 
-            If Not (TypeOf (rwClaim("LASTSEEN")) Is DBNull) And
+            If Not (TypeOf (rwClaim("LASTSEEN")) Is DBNull) AndAlso
                 CDate(rwClaim("LASTSEEN")) <> New Date(1899, 12, 30) Then
 
                 oDateLastSeen_DTP = New Section_DTP(MyParent, "oDateLastSeen_DTP")
@@ -211,7 +211,7 @@ Partial Public Class EB_Clearinghouse
                 End With
             End If
 
-            If Not (TypeOf (rwClaim("CURRILLNES")) Is DBNull) And
+            If Not (TypeOf (rwClaim("CURRILLNES")) Is DBNull) AndAlso
                 CDate(rwClaim("CURRILLNES")) <> New Date(1899, 12, 30) Then
 
                 oDateCurIllness_DTP = New Section_DTP(MyParent, "oDateCurIllness_DTP")
@@ -665,13 +665,16 @@ Partial Public Class EB_Clearinghouse
                 RendProvData.Value.Add(CStr(rwRendering("LASTNAME")).Trim & "*")
                 If Not CStr(rwRendering("FIRSTNAME")).Trim = "" Then
                     RendProvData.Value.Add(CStr(rwRendering("FIRSTNAME")).Trim & "*")
+                Else
+                    RendProvData.Value.Add("*")
                 End If
                 RendProvData.Value.Add(CStr(rwRendering("MIDDLENAME")).Trim & "***")
                 ' With IsNPI2 on, the rendering NPI is used only when the plan's PRNTTAXID is set
                 ' and the NPI is not blank. Otherwise the code falls back to the tax ID. If both
                 ' are blank, no identifier is added.
                 If Main.SI.IsNPI2 Then
-                    If CBool(rwInsPlan("PRNTTAXID")) And Not CStr(rwRendering("PROVNPI")).Trim = "" Then
+                    If rwInsPlan IsNot Nothing AndAlso Not TypeOf (rwInsPlan("PRNTTAXID")) Is System.DBNull AndAlso
+                        CBool(rwInsPlan("PRNTTAXID")) AndAlso Not CStr(rwRendering("PROVNPI")).Trim = "" Then
                         RendProvData.Value.Add("XX*" & CStr(rwRendering("PROVNPI")).Trim)
                     Else
                         If Not CStr(rwRendering("TAXID")).Trim = "" Then
@@ -699,7 +702,7 @@ Partial Public Class EB_Clearinghouse
                 'oTaxonomy_PRV
                 Dim sTaxonomy As String = CStr(rwRendering("TAXONOMY")).Trim
                 ' The taxonomy is omitted when blank or when the plan sets ISNOTTAXN.
-                If Not sTaxonomy = "" And Not CBool(rwInsPlan("ISNOTTAXN")) Then
+                If Not sTaxonomy = "" AndAlso Not (rwInsPlan IsNot Nothing AndAlso CBool(rwInsPlan("ISNOTTAXN"))) Then
 
                     oTaxonomy_PRV = New Section_PRV(MyParent, "oTaxonomy_PRV", sTaxonomy)
 
@@ -717,7 +720,7 @@ Partial Public Class EB_Clearinghouse
                 End If
             End If
 
-            If Main.SI.IsNPI2 Then
+            If Main.SI.IsNPI2 AndAlso rwRendering IsNot Nothing Then
                 'Rendering Supervisor provider
                 If Not CStr(rwRendering("BILLNPI")).Trim = "" And
                     Not CStr(rwRendering("BILLNPI")).Trim = "" AndAlso
