@@ -393,23 +393,23 @@ Public Class ServiceData
                 ServiceData_SV1.cProcCode = CStr(rwProc.Item("CODE")).Trim
             End If
         End If
-        ' Modifier slots are filled only for IDs above zero. Each positive ID is expected to
-        ' resolve to a modifier row.
+        ' Modifier slots are filled only for IDs above zero. An ID with no matching modifier row
+        ' leaves its slot unset.
         If CInt(rwService("IDMODIF1")) > 0 Then
             rwPayment = DM.Modifier.GetRowById2(CInt(rwService("IDMODIF1")))
-            ServiceData_SV1.cModifier1 = CStr(rwPayment.Item("CODE")).Trim
+            If rwPayment IsNot Nothing Then ServiceData_SV1.cModifier1 = CStr(rwPayment.Item("CODE")).Trim
         End If
         If CInt(rwService("IDMODIF2")) > 0 Then
             rwPayment = DM.Modifier.GetRowById2(CInt(rwService("IDMODIF2")))
-            ServiceData_SV1.cModifier2 = CStr(rwPayment.Item("CODE")).Trim
+            If rwPayment IsNot Nothing Then ServiceData_SV1.cModifier2 = CStr(rwPayment.Item("CODE")).Trim
         End If
         If CInt(rwService("IDMODIF3")) > 0 Then
             rwPayment = DM.Modifier.GetRowById2(CInt(rwService("IDMODIF3")))
-            ServiceData_SV1.cModifier3 = CStr(rwPayment.Item("CODE")).Trim
+            If rwPayment IsNot Nothing Then ServiceData_SV1.cModifier3 = CStr(rwPayment.Item("CODE")).Trim
         End If
         If CInt(rwService("IDMODIF4")) > 0 Then
             rwPayment = DM.Modifier.GetRowById2(CInt(rwService("IDMODIF4")))
-            ServiceData_SV1.cModifier4 = CStr(rwPayment.Item("CODE")).Trim
+            If rwPayment IsNot Nothing Then ServiceData_SV1.cModifier4 = CStr(rwPayment.Item("CODE")).Trim
         End If
 
         ' Minutes apply only to the first line (nLineNumber = 0), where they are added to the
