@@ -379,6 +379,7 @@ lNoanes:
 
             Dim IDDiagnos As Integer
             Dim nCount As Integer
+            Dim arrSentDiagnos As New ArrayList
 
             nCount = 0
 
@@ -397,6 +398,7 @@ lNoanes:
                 ' Dots are removed from each code, so 250.00 is sent as 25000.
                 cIDDiagnosCode = cIDDiagnosCode.Replace(".", "").Trim()
                 If (cIDDiagnosCode.Length > 0) Then
+                    arrSentDiagnos.Add(IDDiagnos)
                     ' The first code is written with a leading colon and each later one with *BF:,
                     ' giving for example :25000*BF:4019.
                     If (oDiagnoses_HI.cDiagnosisCodes.Length > 0) Then
@@ -406,6 +408,8 @@ lNoanes:
                     End If
                 End If
             Next
+            ' Service line pointers refer only to the codes actually sent in HI.
+            arrSortedDiagnos = arrSentDiagnos
 
             If (oSecondaryInsuranceData Is Nothing) = False Then
                 ' This block runs for secondary claims, or for any claim whose secondary insurance
@@ -771,7 +775,7 @@ lNoanes:
 
             Dim rwSupervisingProvider As DataRow
 
-            rwSupervisingProvider = Main.DM.Phys.GetRowById2(CInt(rwClaim("IDRENDPROV")))
+            rwSupervisingProvider = Main.DM.Phys.GetRowById2(CInt(rwClaim("IDSVPROV")))
             If rwSupervisingProvider Is Nothing = False Then
                 oSupervisingProviderData_NM1DQ = New Section_NM1DQ()
                 oSupervisingProviderData_NM1DQ.nType = EntityIdentifierCode.SupervisingProvider
