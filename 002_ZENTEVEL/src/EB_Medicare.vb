@@ -436,7 +436,7 @@ Partial Public Class EB_Medicare
                     isAborted = Export(IDs, stream, tip)
                     stream.Close()
                     Main.WaitDelete()
-                    If Main.IsUser Then MsgBox("Claims were successfully exported to" & Chr(13) & FileName, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, C_MED)
+                    If Main.IsUser AndAlso isAborted Then MsgBox("Claims were successfully exported to" & Chr(13) & FileName, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, C_MED)
                     If ShowDebug = True Then
                         Try : Process.Start("notepad.exe", FileName) : Catch : End Try
                         Exit While
