@@ -52,6 +52,7 @@ Public Class EP_Clearinghouse
       oSR = New StreamReader(fullFileName)
       If Not oSR Is Nothing Then
         MyString = oSR.ReadToEnd
+        oSR.Dispose()
         ' Line breaks are removed so segments wrapped across lines still split on "~" (segment
         ' end) and "*" (element separator).
         MyString = MyString.Replace(Chr(13), "")
@@ -170,6 +171,7 @@ Public Class EP_Clearinghouse
     ' Sections and the transactions for the file's service dates must be loaded before the loop,
     ' which matches each service line against dvTranact.
     dtFileSections = LoadFileEP(fullFileName)
+    If Not IsDataLoaded Then Return Nothing
 
     FileParams = Me.GetGeneralData(fullFileName)
     LoadTransactionData(lo, fullFileName)
@@ -227,9 +229,11 @@ Public Class EP_Clearinghouse
 
         If ar2(1).Equals("TT") Then
           oPAY.ItemLast.NextPayerName = ar2(3)
-          ' This conversion is outside any Try, so a non-numeric payer ID propagates to the
-          ' caller.
-          oPAY.ItemLast.NextPayerId = CInt(ar2(9))
+          ' A non-numeric payer ID leaves NextPayerId unset.
+          Try
+            oPAY.ItemLast.NextPayerId = CInt(ar2(9))
+          Catch ex As InvalidCastException
+          End Try
 
         End If
       ElseIf cSec.Equals("SVC") Then
@@ -238,7 +242,8 @@ Public Class EP_Clearinghouse
           Dim ProcCodeParts() As String = ar2(1).Split(Chr(58))
           ''___ service line 1
           ''SVC_8_2110_MGAP*HC:A0429:::::32*190**0__
-          Dim qty As Decimal = CDec(ar2(2)) / CDec(ar2(5))
+          Dim qty As Decimal = 0
+          If ar2.Length > 5 AndAlso ar2(5) <> "" AndAlso CDec(ar2(5)) <> 0 Then qty = CDec(ar2(2)) / CDec(ar2(5))
           oPAY.ItemLast.AddSVC()
           ' SVC01 is a composite like HC:A0429, and the part after the first ":" is the procedure
           ' code.
@@ -263,9 +268,8 @@ Public Class EP_Clearinghouse
             '___ compare DOS
             If oPAY.ItemLast.DOS = #12/30/1899# Or oPAY.ItemLast.SVC.ItemLast.DOS < oPAY.ItemLast.DOS Then oPAY.ItemLast.DOS = oPAY.ItemLast.SVC.ItemLast.DOS
 
-            ' The lookup filters on the patient, this line's procedure code and the claim DOS. The
-            ' claim DOS is the earliest service date seen so far in this claim, not necessarily
-            ' this line's date.
+            ' The lookup filters on the patient, this line's procedure code and this line's date
+            ' of service.
             rwT = GetRowTransact(oPAY)
 
             If rwT Is Nothing Then
@@ -291,10 +295,14 @@ Public Class EP_Clearinghouse
       ElseIf cSec.Equals("CAS") Then
         '' CAS_10_2110_MGAP*CO*45*0**96*0__ _ CAS_10_2110_MGAP*CO*45*0**96*0__
         Try
-          oPAY.ItemLast.SVC.ItemLast.AddAdjLine()
-          oPAY.ItemLast.SVC.ItemLast.AdjLine.ItemLast.Group = ar2(1)
-          oPAY.ItemLast.SVC.ItemLast.AdjLine.ItemLast.Reason = ar2(2)
-          oPAY.ItemLast.SVC.ItemLast.AdjLine.ItemLast.AMT = CDec(ar2(3))
+          ' Each reason/amount/quantity triplet becomes its own adjustment line.
+          For k As Integer = 2 To Math.Max(2, ar2.Length - 2) Step 3
+            If k > 2 AndAlso ar2(k) = "" Then Exit For
+            oPAY.ItemLast.SVC.ItemLast.AddAdjLine()
+            oPAY.ItemLast.SVC.ItemLast.AdjLine.ItemLast.Group = ar2(1)
+            oPAY.ItemLast.SVC.ItemLast.AdjLine.ItemLast.Reason = ar2(k)
+            oPAY.ItemLast.SVC.ItemLast.AdjLine.ItemLast.AMT = CDec(ar2(k + 1))
+          Next
         Catch ex As Exception
           MsgBox("error in adjustment line. PAN: " & oPAY.ItemLast.PatPAN, MsgBoxStyle.Exclamation, "Electronic Payment")
           Return Nothing
@@ -337,6 +345,7 @@ Public Class EP_Clearinghouse
         End If
 
         For nLine = 0 To oClaims(iClm).SVC.Count - 1
+          Dim adjSum As Decimal = 0
           '_____ Set Payments __________
           SetDetailsValue(rowPAY, oClaims(iClm).SVC(nLine), nLine, oClaims(iClm).SVC(nLine).AmtPaid)
 
@@ -345,20 +354,21 @@ Public Class EP_Clearinghouse
             ' PR amounts are not written off. Only other groups go to the adjustment row, which is
             ' created on the first such amount.
             If oClaims(iClm).SVC(nLine).AdjLine(nAdj).Group.Equals("PR") Then Continue For
+            adjSum += oClaims(iClm).SVC(nLine).AdjLine(nAdj).AMT
             If rowADJ Is Nothing Then
               '''''_____ Create Adj Transaction ______
               rowADJ = DM.PaynAdj.GetNewRow()
               SetGeneralValues(rowADJ, oClaims(iClm), ParamsTable, CN_ADJUSTMENTS_3)
               '___________ Set Details _________
-              SetDetailsValue(rowADJ, oClaims(iClm).SVC(nLine), nLine, oClaims(iClm).SVC(nLine).AdjLine(nAdj).AMT)
+              SetDetailsValue(rowADJ, oClaims(iClm).SVC(nLine), nLine, adjSum)
 
               rowADJ("PNBTYPE") = CN_ADJUSTMENTS_3
-              ' AMOUNT holds the claim-level derived adjustment, while each detail slot holds a
-              ' single CAS amount.
+              ' AMOUNT holds the claim-level derived adjustment, while each detail slot holds the
+              ' sum of that line's non-PR CAS amounts.
               rowADJ("AMOUNT") = oClaims(iClm).AmtAdjustment
             Else
               '___________ Set Details _________
-              SetDetailsValue(rowADJ, oClaims(iClm).SVC(nLine), nLine, oClaims(iClm).SVC(nLine).AdjLine(nAdj).AMT)
+              SetDetailsValue(rowADJ, oClaims(iClm).SVC(nLine), nLine, adjSum)
             End If
           Next
         Next
@@ -367,6 +377,7 @@ Public Class EP_Clearinghouse
         'If false, check the primary table if this check is already exists, create new check
         'if exists, get check
 
+        iCheck = -1
         arChecks = DM.Checks.GetChecksWithBalance()
         For i As Integer = 0 To arChecks.Count - 1
           ' Checks are matched by name against the check number. CHECK_NUM was stored with CInt,
@@ -414,8 +425,9 @@ Public Class EP_Clearinghouse
       MsgBox("All Payments and Adjustments have been successfully done", MsgBoxStyle.Information, "Electronic Payment")
       '_______ END OF CLAIMS LEVEL_______
     Catch ex As Exception
-      ' Any exception ends posting with False and no message. Claims processed before it stay
-      ' saved.
+      ' Any exception ends posting with False after showing its message. Claims processed before
+      ' it stay saved.
+      MsgBox("error in posting payments: " & ex.Message, MsgBoxStyle.Exclamation, "Electronic Payment")
       Return False
     End Try
 
@@ -440,6 +452,7 @@ Public Class EP_Clearinghouse
       oSR = New StreamReader(FileName)
       If Not oSR Is Nothing Then
         MyString = oSR.ReadToEnd
+        oSR.Dispose()
         MyString = MyString.Replace(Chr(13), "")
         MyString = MyString.Replace(Chr(10), "")
 
@@ -705,7 +718,7 @@ Public Class EP_Clearinghouse
       Case "TRN" : Return "Check Number"
 
       Case "N1"
-        Payer_Patient = GetCode(sCol4, "*", 3, 2)
+        Payer_Patient = GetCode(sCol4, "*", 1, 2)
         If Payer_Patient = "PR" Then
           Return "Payer"
         Else
@@ -714,7 +727,7 @@ Public Class EP_Clearinghouse
       Case "CLP" : Return "Patient"
 
       Case "NM1"
-        Insurance_Provider = GetCode(sCol4, "*", 3, 2)
+        Insurance_Provider = GetCode(sCol4, "*", 1, 2)
         Select Case Insurance_Provider
           Case "QC" : Return "Insurance"
           Case "82" : Return "Provider"
@@ -724,7 +737,7 @@ Public Class EP_Clearinghouse
       Case "SVC" : Return "Service Line"
 
       Case "DTM"
-        DTM_Qualifier = GetCode(sCol4, "*", 3, 2)
+        DTM_Qualifier = GetCode(sCol4, "*", 1, 3)
         If DTM_Qualifier = "472" Then
           Return "Date Of Service"
         Else
@@ -825,7 +838,7 @@ Public Class EP_Clearinghouse
     Try
         ' With several matches the first row in view order is taken. An exception is shown and
         ' Nothing returned, which the caller reports as not found.
-        dv.RowFilter = "IDPATIENT=" & oClaim.ItemLast.IdPat.ToString & " AND _PROCCODE='" & oClaim.ItemLast.SVC.ItemLast.ProcCode & "' AND SERVFROM='" & oClaim.ItemLast.DOS.ToShortDateString & "'"
+        dv.RowFilter = "IDPATIENT=" & oClaim.ItemLast.IdPat.ToString & " AND _PROCCODE='" & oClaim.ItemLast.SVC.ItemLast.ProcCode & "' AND SERVFROM='" & oClaim.ItemLast.SVC.ItemLast.DOS.ToShortDateString & "'"
         If dv.Count > 0 Then
             rw = dv(0)
             dv = Nothing
