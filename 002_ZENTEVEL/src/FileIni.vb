@@ -85,6 +85,7 @@ Public Class FileIni
             FileReader.Close()
             FileReader = Nothing
         Catch e
+            If Not FileReader Is Nothing Then FileReader.Close()
             FileReader = Nothing
             Return False
         End Try
