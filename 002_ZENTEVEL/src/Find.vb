@@ -116,13 +116,14 @@ Public Class Find
             CurRow = 0
         Else
             CurRow = Grid.CurrentRowIndex
+            If CurRow < 0 Then CurRow = 0
         End If
 
         For zRow = CurRow To Me.dvData.Count - 1
             Row = Me.dvData(zRow)
             For z = 0 To FindColumns1.Count - 1
                 FldName = CStr(FindColumns1.Item(z)).Trim.ToUpper
-                cValue = CType(Row(FldName), String).Trim.ToUpper
+                cValue = Convert.ToString(Row(FldName)).Trim.ToUpper
                 ' se la riga del dataview contiene la stringa di testo allora selezionala
                 ' e vattene.
                 If cValue.IndexOf(s) > -1 Or cValue.IndexOf(ss) > -1 Then
@@ -151,13 +152,14 @@ Public Class Find
             CurRow = 0
         Else
             CurRow = Me.Grid.CurrentRowIndex
+            If CurRow < 0 Then CurRow = 0
         End If
 
         For zRow = CurRow To Me.dvData.Count - 1
             Row = Me.dvData(zRow)
             For z = 0 To FindColumns2.Count - 1
                 FldName = CStr(FindColumns2.Item(z)).Trim.ToUpper
-                cValue = CType(Row(FldName), String).Trim.ToUpper
+                cValue = Convert.ToString(Row(FldName)).Trim.ToUpper
                 ' se la riga del dataview contiene la stringa di testo allora selezionala
                 ' e vattene.
                 If cValue.IndexOf(s) > -1 Or cValue.IndexOf(ss) > -1 Then
