@@ -47,9 +47,9 @@ Partial Public Class FrAdmTypesEdit
         rwAdmType("Code") = TxCode.Text
         rwAdmType("NAME") = TxName.Text
         Select Case Mode
-            Case C_NEW
-                ' Only new records are checked for a duplicate code.
-                If DM.AdmTypes.ValueIsNotUnique("CODE", Trim(TxCode.Text), 0) Then
+            Case C_NEW, C_EDIT
+                ' New and edited records are checked; an edited record excludes its own ID.
+                If DM.AdmTypes.ValueIsNotUnique("CODE", Trim(TxCode.Text), CurID) Then
                     MsgBox("Code " & Trim(TxCode.Text) & "  already exist, please enter another", CStl(MsgBoxStyle.Exclamation), "Save New Code")
                     TxCode.Focus()
                     Exit Sub
