@@ -213,7 +213,7 @@ Public Class FrBillTypes
     End Sub
 
     Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
-        If e.KeyChar = ChrW(Keys.Enter) Then EditItem()
+        If e.KeyChar = ChrW(Keys.Enter) AndAlso Grid1.CurrentRowIndex <> -1 Then EditItem()
     End Sub
 
     Private Sub Grid1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Grid1.DoubleClick
