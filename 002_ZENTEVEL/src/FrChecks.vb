@@ -39,6 +39,7 @@ Public Class FrChecks
 
         RePos()
         Main.WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
