@@ -187,9 +187,9 @@ Partial Public Class FrClaimEdit
             BtSaveAdd.Enabled = False
         End If
 
-        ' This comes after the line-count logic, so the ENPAYNADJ right alone decides the final
-        ' state of BtPaynAdj.
-        BtPaynAdj.Enabled = SC.GetRight("ENPAYNADJ").CanEdit
+        ' This comes after the line-count logic, so without the ENPAYNADJ right BtPaynAdj stays
+        ' off.
+        If SC.GetRight("ENPAYNADJ").CanEdit = False Then BtPaynAdj.Enabled = False
         ' Printing reads rwPatient2, so the button stays off until patient data is loaded.
         If Me.rwPatient2 Is Nothing Then
             Me.BtPrint.Enabled = False
@@ -333,7 +333,6 @@ Partial Public Class FrClaimEdit
 
             dp6.PatRespInd = False
             dp6.nFeeRate = nFeeRate
-            dp6.IdServTp = nTypeOfService
 
             Call CheckDiagnosis4EB()
             dp6.IsCheckDiagNo = IsCheckDiagnosesNo
