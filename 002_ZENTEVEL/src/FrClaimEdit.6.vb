@@ -481,6 +481,8 @@ Partial Public Class FrClaimEdit
             If Not rwPriIns Is Nothing Then
                 rwIns = DM.Insur.GetRowById2(CType(rwPriIns.Item("IDINSUR"), Integer), False)
                 CmInsurance.Value = CType(rwPriIns.Item("IDINSUR"), Integer)
+            Else
+                rwIns = Nothing
             End If
 
             If rwIns Is Nothing Then
@@ -766,8 +768,8 @@ Partial Public Class FrClaimEdit
                             End If
                         Else
                             ' This is not matching claim anymore.
-                            ' We can leave this routine
-                            Return True
+                            ' We can move on to the next claim
+                            Exit For
                         End If
                     Next
 
