@@ -50,38 +50,39 @@ Public Class FrClaimPrt
             Dim IsIndependent As Integer
             Dim rdr As DataRow
             rdr = Main.DM.GetDataRow("Select INSTYPE from INSURDETAILS where IDPATIENT = " & IdPatient.ToString & " and IDINSUR = " & Me.IdInsurance.ToString)
-            ' If the patient has no INSURDETAILS row for this insurance, the handler ends here.
-            ' Neither report is printed and WaitDelete is not called.
-            If rdr Is Nothing Then Exit Sub
-            ' The match is trimmed and case-insensitive. Independent pairs with Tertiary, and
-            ' every other type pairs with Primary and Secondary.
-            If Trim(CStr(rdr("INSTYPE")).ToUpper) = "INDEPENDENT" Then
-                IsIndependent = Main.INDEPENDENT
-                s = "select PATIENT1.PAN, str(val(PATIENT1.PAN),10,0) as PANNUM, CLAIMS.ID, CLAIMS.ISUB04, CLAIMS.IDPATIENT, PATIENT1.LASTNAME, PATIENT1.FIRSTNAME, " & _
-                    "PATIENT2.DOB, CLAIMS.IDRENDPROV AS IDPHYSPROV, PINS.IDINSUR AS PIIDINSUR, SINS.IDINSUR AS SIIDINSUR, PATIENT2.NOINSUR, CLAIMS.DATEPROC, MIN(TRANSACT.SERVFROM) as SERVFROM from CLAIMS join PATIENT1 on CLAIMS.IDPATIENT=PATIENT1.ID " & _
-                      "join PATIENT2 on CLAIMS.IDPATIENT=PATIENT2.ID " & _
-                      "left join INSURDETAILS PINS on CLAIMS.IDPATIENT=PINS.IDPATIENT and PINS.INSTYPE='Independent' and PINS.IDINSUR=CLAIMS.IDINSUR " & _
-                      "left join INSURDETAILS SINS on CLAIMS.IDPATIENT=SINS.IDPATIENT and SINS.INSTYPE='Tertiary' and SINS.ISACTIVE " & _
-                      "left join TRANSACT on CLAIMS.ID = TRANSACT.IDCLAIMS " & _
-                      "GROUP BY 1,2,3,4,5,6,7,8,9,10,11,12,13  where CLAIMS.ID = " & IdClaim.ToString
-            Else
-                IsIndependent = Main.PRIMARY
-                s = "select PATIENT1.PAN, str(val(PATIENT1.PAN),10,0) as PANNUM, CLAIMS.ID, CLAIMS.ISUB04, CLAIMS.IDPATIENT, PATIENT1.LASTNAME, PATIENT1.FIRSTNAME, " & _
-                    "PATIENT2.DOB, CLAIMS.IDRENDPROV AS IDPHYSPROV, PINS.IDINSUR AS PIIDINSUR, SINS.IDINSUR AS SIIDINSUR, PATIENT2.NOINSUR, CLAIMS.DATEPROC, MIN(TRANSACT.SERVFROM) as SERVFROM from CLAIMS join PATIENT1 on CLAIMS.IDPATIENT=PATIENT1.ID " & _
-                      "join PATIENT2 on CLAIMS.IDPATIENT=PATIENT2.ID " & _
-                      "left join INSURDETAILS PINS on CLAIMS.IDPATIENT=PINS.IDPATIENT and PINS.INSTYPE='Primary' and PINS.IDINSUR=CLAIMS.IDINSUR " & _
-                      "left join INSURDETAILS SINS on CLAIMS.IDPATIENT=SINS.IDPATIENT and SINS.INSTYPE='Secondary' and SINS.ISACTIVE " & _
-                      "left join TRANSACT on CLAIMS.ID = TRANSACT.IDCLAIMS " & _
-                      "GROUP BY 1,2,3,4,5,6,7,8,9,10,11,12,13  where CLAIMS.ID = " & IdClaim.ToString
-            End If
+            ' If the patient has no INSURDETAILS row for this insurance, the HCFA form is skipped.
+            ' The statement, if checked, is still printed and WaitDelete is still called.
+            If rdr IsNot Nothing Then
+                ' The match is trimmed and case-insensitive. Independent pairs with Tertiary, and
+                ' every other type pairs with Primary and Secondary.
+                If Trim(CStr(rdr("INSTYPE")).ToUpper) = "INDEPENDENT" Then
+                    IsIndependent = Main.INDEPENDENT
+                    s = "select PATIENT1.PAN, str(val(PATIENT1.PAN),10,0) as PANNUM, CLAIMS.ID, CLAIMS.ISUB04, CLAIMS.IDPATIENT, PATIENT1.LASTNAME, PATIENT1.FIRSTNAME, " & _
+                        "PATIENT2.DOB, CLAIMS.IDRENDPROV AS IDPHYSPROV, PINS.IDINSUR AS PIIDINSUR, SINS.IDINSUR AS SIIDINSUR, PATIENT2.NOINSUR, CLAIMS.DATEPROC, MIN(TRANSACT.SERVFROM) as SERVFROM from CLAIMS join PATIENT1 on CLAIMS.IDPATIENT=PATIENT1.ID " & _
+                          "join PATIENT2 on CLAIMS.IDPATIENT=PATIENT2.ID " & _
+                          "left join INSURDETAILS PINS on CLAIMS.IDPATIENT=PINS.IDPATIENT and PINS.INSTYPE='Independent' and PINS.IDINSUR=CLAIMS.IDINSUR " & _
+                          "left join INSURDETAILS SINS on CLAIMS.IDPATIENT=SINS.IDPATIENT and SINS.INSTYPE='Tertiary' and SINS.ISACTIVE " & _
+                          "left join TRANSACT on CLAIMS.ID = TRANSACT.IDCLAIMS " & _
+                          "GROUP BY 1,2,3,4,5,6,7,8,9,10,11,12,13  where CLAIMS.ID = " & IdClaim.ToString
+                Else
+                    IsIndependent = Main.PRIMARY
+                    s = "select PATIENT1.PAN, str(val(PATIENT1.PAN),10,0) as PANNUM, CLAIMS.ID, CLAIMS.ISUB04, CLAIMS.IDPATIENT, PATIENT1.LASTNAME, PATIENT1.FIRSTNAME, " & _
+                        "PATIENT2.DOB, CLAIMS.IDRENDPROV AS IDPHYSPROV, PINS.IDINSUR AS PIIDINSUR, SINS.IDINSUR AS SIIDINSUR, PATIENT2.NOINSUR, CLAIMS.DATEPROC, MIN(TRANSACT.SERVFROM) as SERVFROM from CLAIMS join PATIENT1 on CLAIMS.IDPATIENT=PATIENT1.ID " & _
+                          "join PATIENT2 on CLAIMS.IDPATIENT=PATIENT2.ID " & _
+                          "left join INSURDETAILS PINS on CLAIMS.IDPATIENT=PINS.IDPATIENT and PINS.INSTYPE='Primary' and PINS.IDINSUR=CLAIMS.IDINSUR " & _
+                          "left join INSURDETAILS SINS on CLAIMS.IDPATIENT=SINS.IDPATIENT and SINS.INSTYPE='Secondary' and SINS.ISACTIVE " & _
+                          "left join TRANSACT on CLAIMS.ID = TRANSACT.IDCLAIMS " & _
+                          "GROUP BY 1,2,3,4,5,6,7,8,9,10,11,12,13  where CLAIMS.ID = " & IdClaim.ToString
+                End If
 
-            Dim dv As DataView = Main.DM.GetData(s)
-            dv.Table.Columns.Add("_SELECT", GetType(Boolean))
-            ' This assumes the query returns at least one row. Only the first row is marked with
-            ' _SELECT.
-            dv.Table.Rows(0)("_SELECT") = True
-            Dim FrmRep As New Rep1500Form
-            FrmRep.CreateReport1500Form(dv, IsIndependent, True, True)
+                Dim dv As DataView = Main.DM.GetData(s)
+                dv.Table.Columns.Add("_SELECT", GetType(Boolean))
+                ' This assumes the query returns at least one row. Only the first row is marked
+                ' with _SELECT.
+                dv.Table.Rows(0)("_SELECT") = True
+                Dim FrmRep As New Rep1500Form
+                FrmRep.CreateReport1500Form(dv, IsIndependent, True, True)
+            End If
         End If
         If ChIsStatements.Checked = True Then
             Dim ar As New ArrayList
