@@ -71,10 +71,12 @@ Partial Public Class FrClaimUB04Edit
                 GServTo = GServTo.AddMinutes(TxAnesTo.Value.Minute)
                 For J = 0 To ANtbl.Count - 1
                     drAN = ANtbl.Item(J)
+                    If IsDBNull(drAN("ANESFROM")) OrElse IsDBNull(drAN("ANESTO")) Then Continue For
                     anesFrom = CStr(drAN("ANESFROM"))
                     anesTo = CStr(drAN("ANESTO"))
+                    If anesFrom.Length < 5 OrElse anesTo.Length < 5 Then Continue For
                     ' Stored times are read by position: hours from characters 0-1 and minutes
-                    ' from 3-4, as in "08:30". A value shorter than 5 characters throws here.
+                    ' from 3-4, as in "08:30". A value shorter than 5 characters is skipped.
                     Dim anestmpFrom As Date = CDate(drAN("SERVFROM")).AddHours(Val(anesFrom.Substring(0, 2))).AddMinutes(Val(anesFrom.Substring(3, 2)))
                     Dim anestmpTo As Date = CDate(drAN("SERVTO")).AddHours(Val(anesTo.Substring(0, 2))).AddMinutes(Val(anesTo.Substring(3, 2)))
                     ' The comparison is inclusive, so windows that only touch at an end still
@@ -154,9 +156,8 @@ Partial Public Class FrClaimUB04Edit
         IdPatient = TxPAN.ID
         rwPatient1 = DM.Patient.GetRowById1(IdPatient)
         rwPatient2 = DM.Patient.GetRowById2(IdPatient)
-        ' The physician id is read before the null checks below, so a patient with no second row
-        ' fails here.
-        IdPhysProv = rwPatient2("IDPHYSPROV")
+        ' The physician id is read only when the patient has a second row.
+        If rwPatient2 IsNot Nothing Then IdPhysProv = rwPatient2("IDPHYSPROV")
 
         If rwPatient1 Is Nothing Then
             TxPANValue.Text = ""
@@ -202,7 +203,7 @@ Partial Public Class FrClaimUB04Edit
             IsRoundMinutes2Up = False
         End If
         LbFloatCoPay.Text = "Floating Co-Pay = $" & DM.GetPatientCopay(IdPatient).ToString
-        TxTotalBalanceDue.Text = CDec(rwPatient2("BALANCE")).ToString
+        If rwPatient2 Is Nothing Then TxTotalBalanceDue.Text = "" Else TxTotalBalanceDue.Text = CDec(rwPatient2("BALANCE")).ToString
     End Sub
 
     Private Sub LoadFacilityData()
@@ -289,7 +290,7 @@ Partial Public Class FrClaimUB04Edit
         TransCount = GetServiceLinesCount()
         If TransCount = 0 Then AddErrorField(val, "Transaction")
         ' less or equal to current
-        If IsOverlaping() Then Return True
+        IsOverlaping()
 
         If Not CheckDateForFuture(TxFirstDate.Value, True) Then
             TxFirstDate.Focus()
