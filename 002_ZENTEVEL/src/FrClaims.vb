@@ -112,6 +112,7 @@ Public Class FrClaims
 	End Sub
 
 	Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
+		If Grid1.CurrentRowIndex = -1 Then Return
 		If e.KeyChar = vbCr Then EditItem()
 	End Sub
 
@@ -241,7 +242,7 @@ Public Class FrClaims
 
 		Grid1.DataSource = Nothing
 
-		LoadData()
+		If Not LoadData() Then Return
 
 		' The user's sort is kept across the reload, because LoadData resets it to last name.
 		dvClaims.Sort = s
@@ -270,7 +271,7 @@ Public Class FrClaims
 		Else
 			dvClaims = DM.GetData("select CLAIMS.ID, CLAIMS.ISUB04,CLAIMS.BALANCE , CLAIMS.IDPATIENT, PATIENT1.LASTNAME as _LASTNAME, PATIENT1.FIRSTNAME as _FIRSTNAME, PATIENT1.PAN as _PAN, str(val(PATIENT1.PAN),10,0) as PANNUM, PI.CODE as PICODE, PHYS.LASTNAME as PHYSLNAME, PHYS.FIRSTNAME as PHYSFNAME, PATIENT2.NOINSUR, min(TRANSACT.SERVFROM) as SERVFROM, max(TRANSACT.SERVFROM) as SERVFROM2 from CLAIMS join PATIENT1 on CLAIMS.IDPATIENT=PATIENT1.ID join PATIENT2 on CLAIMS.IDPATIENT=PATIENT2.ID left join TRANSACT on CLAIMS.ID = TRANSACT.IDCLAIMS left join INSUR PI on CLAIMS.IDINSUR = PI.ID left join PHYS on INT(PHYS.ID) = INT(CLAIMS.IDRENDPROV) order by _LASTNAME,_FIRSTNAME where CLAIMS.BALANCE <> 0 and PHYS.ID " + SC.GetUserFilterIn() +
 			"and not CLAIMS.PAID and CLAIMS.IDPATIENT=" + IdPatient.ToString +
-			"group by 1,2,3,4,5,6,7,8,9,10,11,12")
+			" group by 1,2,3,4,5,6,7,8,9,10,11,12")
 		End If
 		If dvClaims Is Nothing Then Return False
 
