@@ -760,7 +760,7 @@ Partial Class FrClaimsEdit6Tran
         Me.CmModif5A.Location = New System.Drawing.Point(491, 225)
         Me.CmModif5A.Name = "CmModif5A"
         Me.CmModif5A.Size = New System.Drawing.Size(55, 21)
-        Me.CmModif5A.TabIndex = 60
+        Me.CmModif5A.TabIndex = 61
         '
         'CmModif6A
         '
