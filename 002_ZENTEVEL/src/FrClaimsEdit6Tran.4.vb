@@ -24,6 +24,14 @@ Partial Public Class FrClaimsEdit6Tran
                                         "WHERE IDPROCGRP=" & CmProcCode1.Value.ToString & " ORDER BY PROCGRPITEMS.ID")
         ' An empty or missing result leaves the group id in the box unchanged.
         If Not DV Is Nothing AndAlso DV.Count <> 0 Then
+          If DV.Count > 6 Then
+            MessageBox.Show("This push group contains " + DV.Count.ToString + " procedures." + vbNewLine + _
+                            "There is only 6 empty procedure fields to load", C_MED, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            CmProcCode1.Value = 0
+            CmProcCode1.Focus()
+            Exit Sub
+          End If
+
           For i As Integer = 0 To DV.Count - 1
             IsPushProc = True
             Select Case i
@@ -455,7 +463,7 @@ Partial Public Class FrClaimsEdit6Tran
   Private Sub TxDateFrom2_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxDateFrom2.Validated
     TxDateTo2.Value = TxDateFrom2.Value
 
-    If Not CheckDateFromTo(TxDateTo2.Value, TxDateFrom2.Value) Then Exit Sub
+    If Not CheckDateFromTo(TxDateTo2.Value, TxDateFrom2.Value, TxDateFrom2, TxDateTo2) Then Exit Sub
   End Sub
 
 
@@ -473,7 +481,7 @@ Partial Public Class FrClaimsEdit6Tran
   Private Sub TxDateFrom3_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxDateFrom3.Validated
     TxDateTo3.Value = TxDateFrom3.Value
 
-    If Not CheckDateFromTo(TxDateTo3.Value, TxDateFrom3.Value) Then Exit Sub
+    If Not CheckDateFromTo(TxDateTo3.Value, TxDateFrom3.Value, TxDateFrom3, TxDateTo3) Then Exit Sub
   End Sub
 
   Private Sub TxDateFrom3_ValueChanged() Handles TxDateFrom3.ValueChanged
@@ -495,7 +503,7 @@ Partial Public Class FrClaimsEdit6Tran
   Private Sub TxDateFrom4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxDateFrom4.Validated
     TxDateTo4.Value = TxDateFrom4.Value
 
-    If Not CheckDateFromTo(TxDateTo4.Value, TxDateFrom4.Value) Then Exit Sub
+    If Not CheckDateFromTo(TxDateTo4.Value, TxDateFrom4.Value, TxDateFrom4, TxDateTo4) Then Exit Sub
   End Sub
 
   Private Sub TxDateFrom4_ValueChanged() Handles TxDateFrom4.ValueChanged
@@ -517,7 +525,7 @@ Partial Public Class FrClaimsEdit6Tran
   Private Sub TxDateFrom5_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxDateFrom5.Validated
     TxDateTo5.Value = TxDateFrom5.Value
 
-    If Not CheckDateFromTo(TxDateTo5.Value, TxDateFrom5.Value) Then Exit Sub
+    If Not CheckDateFromTo(TxDateTo5.Value, TxDateFrom5.Value, TxDateFrom5, TxDateTo5) Then Exit Sub
   End Sub
 
   Private Sub TxDateFrom5_ValueChanged() Handles TxDateFrom5.ValueChanged
@@ -539,7 +547,7 @@ Partial Public Class FrClaimsEdit6Tran
   Private Sub TxDateFrom6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxDateFrom6.Validated
     TxDateTo6.Value = TxDateFrom6.Value
 
-    If Not CheckDateFromTo(TxDateTo6.Value, TxDateFrom6.Value) Then Exit Sub
+    If Not CheckDateFromTo(TxDateTo6.Value, TxDateFrom6.Value, TxDateFrom6, TxDateTo6) Then Exit Sub
   End Sub
 
   Private Sub TxDateFrom6_ValueChanged() Handles TxDateFrom6.ValueChanged
@@ -610,22 +618,27 @@ Partial Public Class FrClaimsEdit6Tran
   End Sub
 
   Private Function CheckDateFromTo(ByVal DateFrom As Date, ByVal DateTo As Date) As Boolean
+    Return CheckDateFromTo(DateFrom, DateTo, TxDateFrom1, TxDateTo1)
+  End Function
+
+  Private Function CheckDateFromTo(ByVal DateFrom As Date, ByVal DateTo As Date, _
+                                   ByVal FromBox As Control, ByVal ToBox As Control) As Boolean
     If CheckDateForFuture(DateFrom) = False Then
-      TxDateFrom1.Focus()
+      FromBox.Focus()
       Return False
     End If
     If CheckDateForFuture(DateTo) = False Then
-      TxDateTo1.Focus()
+      ToBox.Focus()
       Return False
     End If
 
     If Mode = C_NEW Then
       If CheckDateForBackDays(DateFrom) = False Then
-        TxDateFrom1.Focus()
+        FromBox.Focus()
         Return False
       End If
       If CheckDateForBackDays(DateTo) = False Then
-        TxDateTo1.Focus()
+        ToBox.Focus()
         Return False
       End If
     End If
