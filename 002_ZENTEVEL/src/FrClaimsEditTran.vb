@@ -88,6 +88,9 @@ Public Class FrClaimsEditTran
         TxPatRespDol.Value = rwTransact("PATRESPDOL")
         TxPatRespPer.Value = rwTransact("PATRESPPER")
 
+        ' Sets ProcDollars and ProcIsDollars for the loaded procedure; the stored units below
+        ' replace the units it computes.
+        CalculateUnitsOrDays()
         TxUnitsOrDays.Value = rwTransact("UNITSDAYS")
         TxUnitsDlr.Value = rwTransact("UNITSCHARG")
 
@@ -252,6 +255,8 @@ Public Class FrClaimsEditTran
             rw = DM.Modifier.GetRowById2(CmModif4.Value)
             nUnits += CInt(rw("UNITADJ"))
         End If
+
+        TxUnitsOrDays.Value = nUnits
     End Sub
 
     Private Sub CalculateChargeFields()
