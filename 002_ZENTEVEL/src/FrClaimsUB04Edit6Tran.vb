@@ -123,9 +123,24 @@ Public Class FrClaimsUB04Edit6Tran
         CmModif6B.ReloadData()
         CmModif6C.ReloadData()
 
-        CmModif1A.Value = 0
-        CmModif1B.Value = 0
-        CmModif1C.Value = 0
+        CmModif1A.Value = Dp.Mod1A
+        CmModif1B.Value = Dp.Mod1B
+        CmModif1C.Value = Dp.Mod1C
+        CmModif2A.Value = Dp.Mod2A
+        CmModif2B.Value = Dp.Mod2B
+        CmModif2C.Value = Dp.Mod2C
+        CmModif3A.Value = Dp.Mod3A
+        CmModif3B.Value = Dp.Mod3B
+        CmModif3C.Value = Dp.Mod3C
+        CmModif4A.Value = Dp.Mod4A
+        CmModif4B.Value = Dp.Mod4B
+        CmModif4C.Value = Dp.Mod4C
+        CmModif5A.Value = Dp.Mod5A
+        CmModif5B.Value = Dp.Mod5B
+        CmModif5C.Value = Dp.Mod5C
+        CmModif6A.Value = Dp.Mod6A
+        CmModif6B.Value = Dp.Mod6B
+        CmModif6C.Value = Dp.Mod6C
 
         CmDiagnos1.Value = Dp.IdDiagnos1
         CmDiagnos2.Value = Dp.IdDiagnos2
@@ -133,6 +148,13 @@ Public Class FrClaimsUB04Edit6Tran
         CmDiagnos4.Value = Dp.IdDiagnos4
         CmDiagnos5.Value = Dp.IdDiagnos5
         CmDiagnos6.Value = Dp.IdDiagnos6
+
+        CmHPPS1.Value = Dp.IdUBCode1
+        CmHPPS2.Value = Dp.IdUBCode2
+        CmHPPS3.Value = Dp.IdUBCode3
+        CmHPPS4.Value = Dp.IdUBCode4
+        CmHPPS5.Value = Dp.IdUBCode5
+        CmHPPS6.Value = Dp.IdUBCode6
 
         CmUBRev1.Value = Dp.IdUBRev1
         CmUBRev2.Value = Dp.IdUBRev2
@@ -145,6 +167,16 @@ Public Class FrClaimsUB04Edit6Tran
 
         TxUnits1.Value = Dp.Units1
         TxDollars1.Value = Dp.Dollars1
+        TxUnits2.Value = Dp.Units2
+        TxDollars2.Value = Dp.Dollars2
+        TxUnits3.Value = Dp.Units3
+        TxDollars3.Value = Dp.Dollars3
+        TxUnits4.Value = Dp.Units4
+        TxDollars4.Value = Dp.Dollars4
+        TxUnits5.Value = Dp.Units5
+        TxDollars5.Value = Dp.Dollars5
+        TxUnits6.Value = Dp.Units6
+        TxDollars6.Value = Dp.Dollars6
 
         ' Loading does not count as a change, so closing straight after opening asks nothing.
         IsLoaded = True
@@ -154,6 +186,8 @@ Public Class FrClaimsUB04Edit6Tran
         SetControls()
 
         RePos()
+
+        Me.ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
@@ -417,6 +451,17 @@ Public Class FrClaimsUB04Edit6Tran
 
     Private Sub TxDollars6_ValueChanged() Handles TxDollars6.ValueChanged
         CalcBalance()
+    End Sub
+
+    Private Sub LineData_ValueChanged() Handles TxUnits1.ValueChanged, TxUnits2.ValueChanged, _
+        TxUnits3.ValueChanged, TxUnits4.ValueChanged, TxUnits5.ValueChanged, TxUnits6.ValueChanged, _
+        TxDollars1.ValueChanged, TxDollars2.ValueChanged, TxDollars3.ValueChanged, _
+        TxDollars4.ValueChanged, TxDollars5.ValueChanged, TxDollars6.ValueChanged, _
+        CmUBRev1.ValueChanged, CmUBRev2.ValueChanged, CmUBRev3.ValueChanged, _
+        CmUBRev4.ValueChanged, CmUBRev5.ValueChanged, CmUBRev6.ValueChanged, _
+        CmHPPS1.ValueChanged, CmHPPS2.ValueChanged, CmHPPS3.ValueChanged, _
+        CmHPPS4.ValueChanged, CmHPPS5.ValueChanged, CmHPPS6.ValueChanged
+        IsDataChanged = True
     End Sub
 
     Private Sub SelecChLine(ByVal nLine As Integer)
