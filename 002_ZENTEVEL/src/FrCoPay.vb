@@ -62,14 +62,14 @@ Public Class FrCoPay
         BtEdit.Enabled = SC.GetRight("ENPATIENT").CanEdit
         ' With no rows, Delete, Receipt and Edit are off whatever the rights are. View and Refund
         ' depend only on rows existing, not on rights.
-        If dvData.Count = 0 Then
+        If dvData Is Nothing OrElse dvData.Count = 0 Then
             BtDelete.Enabled = False
             BtReceipt.Enabled = False
             BtEdit.Enabled = False
         Else
             BtReceipt.Enabled = True
         End If
-        If dvData.Count > 0 Then
+        If dvData IsNot Nothing AndAlso dvData.Count > 0 Then
             BtView.Enabled = True
             BtRefund.Enabled = True
         Else
@@ -208,16 +208,17 @@ Public Class FrCoPay
     End Sub
     Private Function LoadData() As Boolean
         'Load payments from the database
-        dvData = DM.GetData("select ID, IDPATIENT, dtoc(DATE) as DATE, AMOUNT, BALANCE, DATEREFUND, REFUND from COPAY where IDPATIENT=" _
+        Dim dvNew As DataView = DM.GetData("select ID, IDPATIENT, dtoc(DATE) as DATE, AMOUNT, BALANCE, DATEREFUND, REFUND, DATE as SORTDATE from COPAY where IDPATIENT=" _
                   & IdPatient.ToString & " order by DATE")
         ' On a failed query this returns False, and callers keep the grid bound to the old view.
-        If dvData Is Nothing Then
+        If dvNew Is Nothing Then
             Return False
         End If
+        dvData = dvNew
         ' The table name must match the MappingName set in GridInit, or the grid table style is
         ' not applied.
         dvData.Table.TableName = "COPAY"
-        dvData.Sort = "[DATE]"
+        dvData.Sort = "[SORTDATE]"
         Return True
     End Function
     Private Sub AddCreditCopay()
