@@ -145,11 +145,15 @@ Public Class FrCopayEdit
 
         rwCoPay("DATE") = TxDate.Value
         ' Only the five-argument constructor sets IdPatient; the other constructors leave it 0.
-        rwCoPay("IDPATIENT") = IdPatient
+        If IdPatient <> 0 Then rwCoPay("IDPATIENT") = IdPatient
 
+        ' A new credit starts with BALANCE at the full AMOUNT; an edit shifts BALANCE by the change in AMOUNT.
+        If Mode = C_NEW Then
+            rwCoPay("BALANCE") = TxAmount.Value
+        Else
+            rwCoPay("BALANCE") = rwCoPay("BALANCE") + (TxAmount.Value - rwCoPay("AMOUNT"))
+        End If
         rwCoPay("AMOUNT") = TxAmount.Value
-        ' Every save, new or edit, resets BALANCE to the full AMOUNT.
-        rwCoPay("BALANCE") = TxAmount.Value
 
         rwCoPay("IDPMTYPE") = CmPMType.Value
 
