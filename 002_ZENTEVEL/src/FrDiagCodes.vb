@@ -30,6 +30,7 @@ Public Class FrDiagCodes
         Me.IsLoaded = True
         SetControls()
         RePos()
+        Me.ResumeLayout(False)
         Main.WaitDelete()
     End Sub
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
