@@ -64,9 +64,11 @@ Public Class FrDiagGroup
         NewGrid.DataSource = dvGroupItems
         NewGrid.SelectRow(0)
         Me.Controls.Add(NewGrid)
-        ' The new grid goes to the front of the z-order so it covers the earlier one in the same
-        ' place, and Grid1 then points at it for later reads.
+        ' The new grid goes to the front of the z-order and takes the earlier one's place; the
+        ' earlier one is removed and disposed, and Grid1 then points at the new one for later reads.
         Me.Controls.SetChildIndex(NewGrid, 0)
+        Me.Controls.Remove(Grid1)
+        Grid1.Dispose()
         Grid1 = NewGrid
     End Sub
 #Region "Grid"
