@@ -39,7 +39,7 @@ Public Class FrDocsClaims
     End Sub
 
     Private Sub SetControls()
-        If dvData.Count = 0 Then
+        If dvData Is Nothing OrElse dvData.Count = 0 Then
             BtNext.Enabled = False
             BtClose.Text = "&Skip"
         End If
@@ -82,8 +82,7 @@ Public Class FrDocsClaims
         End If
         Grid1.DataSource = Nothing
 
-        LoadData()
-        dvData.Sort = sSort
+        If LoadData() Then dvData.Sort = sSort
 
         Grid1.DataSource = dvData
         Grid1.SelectRow(nRow)
