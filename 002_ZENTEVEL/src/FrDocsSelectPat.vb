@@ -36,6 +36,7 @@ Public Class FrDocsSelectPat
             GridInit()
         End If
         RePos()
+        ResumeLayout(False)
         Main.WaitDelete()
     End Sub
 
