@@ -139,6 +139,7 @@ Public Class FrEPImport
                 Else
                     Me.Cursor = Cursors.Default
                 End If
+                WaitDelete()
             Case Else
                 'save data to database
                 If Not Claims Is Nothing AndAlso EP.SavePayAndAdj(Claims, GeneralFileParams) Then
