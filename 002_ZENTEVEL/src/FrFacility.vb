@@ -41,6 +41,7 @@ Public Class FrFacility
         SetControls()
         RePos()
         WaitDelete()
+        ResumeLayout(False)
     End Sub
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Cursor = Cursors.Default
