@@ -103,6 +103,7 @@ Public Class FrFee
     '===
     Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
         If e.KeyChar = Chr(13) Then
+            If Grid1.CurrentRowIndex = -1 Then Return
             EditItem()
         End If
     End Sub
