@@ -41,9 +41,12 @@ Public Class FrFeeEdit
 
         rwFee = DM.Fee.GetRowAddById(CurID)
 
-        ' With no row, the form keeps its designer captions and values, no SysInfo handler is
-        ' attached and SetControls never runs.
-        If rwFee Is Nothing Then Exit Sub
+        ' With no row, the form keeps its designer captions and values, saving is disabled, no
+        ' SysInfo handler is attached and SetControls never runs.
+        If rwFee Is Nothing Then
+            BtSave.Enabled = False
+            Exit Sub
+        End If
 
         LoadRateLabels()
         FillTxText(TxName, rwFee("NAME"))
