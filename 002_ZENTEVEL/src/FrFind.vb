@@ -81,9 +81,9 @@ Public Class FrFind
         If SSN = "" Then Exit Sub
 
         If Not FI.Find1(SSN) Then
-            TxText1.BackColor = ColorNotFound
             Me.SelectNextControl(TxText1, False, True, False, False)
             TxText1.Focus()
+            TxText1.BackColor = ColorNotFound
         Else
             ' After a hit the option is cleared, so the next search does not restart from the top.
             ChFindFromTop.Checked = False
@@ -98,9 +98,9 @@ Public Class FrFind
         If InsID = "" Then Exit Sub
 
         If Not FI.Find2(InsID) Then
-            TxText2.BackColor = ColorNotFound
             Me.SelectNextControl(TxText2, False, True, False, False)
             TxText2.Focus()
+            TxText2.BackColor = ColorNotFound
         Else
             ChFindFromTop.Checked = False
         End If
