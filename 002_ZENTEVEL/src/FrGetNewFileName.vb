@@ -66,7 +66,12 @@ Public Class FrGetNewFileName
 
         ' Empty when the text ends in a separator, e.g. "C:\Docs\" gives "", so a folder alone is
         ' not accepted.
-        Dim FileName As String = IO.Path.GetFileName(TxFile.Text.Trim.ToUpper)
+        Dim FileName As String
+        Try
+            FileName = IO.Path.GetFileName(TxFile.Text.Trim.ToUpper)
+        Catch
+            FileName = ""
+        End Try
         If FileName = "" Then
             Cursor = Cursors.Default
             Exit Sub
