@@ -3,6 +3,7 @@ Public Class FrHolidays
 
   Dim aMonthData As ArrayList
   Dim MonthCur As Integer = 0
+  Dim YearShown As Integer = 0
   Dim DateCur As Date
   Dim IsEditing As Boolean = False
   Dim MouDonw As Boolean
@@ -60,9 +61,10 @@ Public Class FrHolidays
 
     IsEditing = False
     DateCur = oCalendar.SelectionStart
-    If MonthCur <> DateCur.Month Then
+    If MonthCur <> DateCur.Month Or YearShown <> DateCur.Year Then
       SaveCurMonth()
       MonthCur = DateCur.Month
+      YearShown = DateCur.Year
       LoadData()
       oCalendar.UpdateBoldedDates()
     End If
