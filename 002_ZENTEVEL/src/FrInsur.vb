@@ -85,6 +85,7 @@ Public Class FrInsur
 
     Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
         If e.KeyChar = ControlChars.Cr Then
+            If Grid1.CurrentRowIndex = -1 Then Exit Sub
             EditItem()
         End If
     End Sub
