@@ -335,13 +335,11 @@ Public Class FrInsurEdit
         rwInsur("IDMEDICARE") = CmMedicare.Value
         rwInsur("CLMOFFICE") = TxClmOffice.Text.Trim
 
-        ' Only new records get the uniqueness check; in edit mode the code is saved as typed.
-        If CurMode = C_NEW Then
-            If DM.Insur.ValueIsNotUnique("CODE", Trim(TxCode.Text), 0) Then
-                MsgBox("Code " & Trim(TxCode.Text) & " already exist, please enter another", CStl(MsgBoxStyle.Exclamation), "Save New Insur")
-                TxCode.Focus()
-                Return False
-            End If
+        ' The code must be unique among all other records; the current record is excluded by its id.
+        If DM.Insur.ValueIsNotUnique("CODE", Trim(TxCode.Text), CurID) Then
+            MsgBox("Code " & Trim(TxCode.Text) & " already exist, please enter another", CStl(MsgBoxStyle.Exclamation), "Save New Insur")
+            TxCode.Focus()
+            Return False
         End If
 
         ' SaveRowById returns the record's id, so CurID holds it after the first save of a new
