@@ -48,7 +48,10 @@ Public Class FrInsurance
 
         If CheckData() = False Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
-        If SaveData() = False Then Exit Sub
+        If SaveData() = False Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         Dim Rpt As RptInsurance = New RptInsurance(Params)
         Rpt.RunReport()
