@@ -29,8 +29,8 @@ Public Class FrLookUp
         KeyPreview = True
         Width = nWidth
         Height = nHeight
-        MinimumSize = New Size(nMinWidth, nMinHeight)
         FormNew()
+        MinimumSize = New Size(nMinWidth, nMinHeight)
     End Sub
     Public Sub New(ByVal caption As String, ByRef dt As DataView, ByRef st As bsDataGrid.bsBrowseInfo, ByRef rowindex As Integer, _
   ByRef nWidth As Integer, ByRef nHeight As Integer, ByVal nMinWidth As Integer, ByVal nMinHeight As Integer, ByVal lIsInsurFilter As Boolean, ByVal nIdInsurFilter As Integer)
@@ -44,8 +44,8 @@ Public Class FrLookUp
         KeyPreview = True
         Width = nWidth
         Height = nHeight
-        MinimumSize = New Size(nMinWidth, nMinHeight)
         FormNew()
+        MinimumSize = New Size(nMinWidth, nMinHeight)
     End Sub
 #End Region
 
@@ -81,6 +81,7 @@ Public Class FrLookUp
         If dvData Is Nothing OrElse dvData.Count < 1 Then BtOk.Enabled = False
         WaitDelete()
         RePos()
+        ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
