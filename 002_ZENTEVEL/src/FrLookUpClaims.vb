@@ -294,7 +294,7 @@ Public Class FrLookUpClaims
         .IsUseShiftSelectMode = True
         .IsUseSelectMode = True
         .DataSource = dvData1
-        .SelectRow(0)
+        .SelectRow(Math.Max(startrowindex, 0))
       End With
 
       .Controls.Add(dg)
