@@ -79,6 +79,7 @@ Public Class FrLookUpReProcess
         ' Tunes
         RePos()
 
+        Me.ResumeLayout(False)
         Main.WaitDelete()
     End Sub
 
