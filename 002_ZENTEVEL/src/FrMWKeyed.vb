@@ -117,11 +117,12 @@ Public Class FrMWKeyed
 
     Private Sub BtEditCredentials_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtEditCredentials.Click
 
-        Dim EditCredentialsForm As FrMWEditCredentials = New FrMWEditCredentials
+        Using EditCredentialsForm As FrMWEditCredentials = New FrMWEditCredentials
 
-        If EditCredentialsForm.ShowDialog = DialogResult.OK Then
-            ReLoadData()
-        End If
+            If EditCredentialsForm.ShowDialog = DialogResult.OK Then
+                ReLoadData()
+            End If
+        End Using
     End Sub
 
 
