@@ -80,7 +80,7 @@ Public Class FrMedicare
         Me.Cursor = Cursors.Default
     End Sub
     Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
-        If e.KeyChar = Chr(13) Then EditItem()
+        If e.KeyChar = Chr(13) AndAlso Grid1.CurrentRowIndex <> -1 Then EditItem()
     End Sub
     Public Overrides Sub ReLoadData()
         ' Cleared first so a Resize during the reload does not resize columns of a grid with no
