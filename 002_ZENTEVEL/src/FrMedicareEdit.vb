@@ -74,6 +74,10 @@ Public Class FrMedicareEdit
         ChIsLoop1000A.Checked = CBool(rwMedicare("ISLP1000A"))
         FillTxText(Me.TxLoop1000A, Me.rwMedicare("LOOP1000A"))
         Me.ChISA01.Checked = CBool(rwMedicare("ISA01"))
+        ' IsLoaded is set only after every value is filled, so the change handlers fired while
+        ' loading skip SetControls. The single call below then applies the final state.
+        IsLoaded = True
+        Call SetControls()
         ' Without the ENSETUP right, Save and the inputs are disabled.
         If Not SC.GetRight("ENSETUP").CanAccess Then
             BtSave.Enabled = False
@@ -98,10 +102,6 @@ Public Class FrMedicareEdit
             Me.TxLoop1000A.Enabled = False
             Me.ChIsZENTEVELClearinghouse.Enabled = False
         End If
-        ' IsLoaded is set only after every value is filled, so the change handlers fired while
-        ' loading skip SetControls. The single call below then applies the final state.
-        IsLoaded = True
-        Call SetControls()
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
