@@ -209,13 +209,13 @@ Public Class FrMixData
             dtNew = dtNew.AddDays(RL.GetRndInteger(10, 5000))
             str9 = FieldDateToString(dtNew)
 
-            DM.Execute("update PATIENT1 set LASTNAME='" & s1Tmp & "', FIRSTNAME='" & s2Tmp & "', MIDDLENAME='" & s1 _
+            DM.Execute("update PATIENT1 set LASTNAME='" & SqlText(s1Tmp) & "', FIRSTNAME='" & SqlText(s2Tmp) & "', MIDDLENAME='" & s1 _
                                     & "',_DOB='" & str9 _
                                     & "' where ID=" & id.ToString)
 
-            DM.Execute("update PATIENT2 set ADDRESS1='" & str1 _
-                        & "', ADDRESS2='" & str2 _
-                        & "', CITY='" & str3 _
+            DM.Execute("update PATIENT2 set ADDRESS1='" & SqlText(str1) _
+                        & "', ADDRESS2='" & SqlText(str2) _
+                        & "', CITY='" & SqlText(str3) _
                         & "', ZIPCODE='" & str10 _
                         & "', CONPHONE='" & str4 _
                         & "', CONTACT='" & str8 _
@@ -251,8 +251,8 @@ Public Class FrMixData
             s3 = "911 000-" & RL.GetRndNumericString(4)
             s4 = "911 000-" & RL.GetRndNumericString(4)
 
-            DM.Execute("update FACILITY set ADDRESS='" & s1 _
-                & "', CITY='" & s2 _
+            DM.Execute("update FACILITY set ADDRESS='" & SqlText(s1) _
+                & "', CITY='" & SqlText(s2) _
                 & "', ZIP='" & s5 _
                 & "', FAX='" & s3 _
                 & "', PHONE='" & s4 _
@@ -323,11 +323,11 @@ Public Class FrMixData
             s7 = "900 000-" & RL.GetRndNumericString(4)
             s6 = RL.GetRndABCName(12)
 
-            DM.Execute("update PHYS set LASTNAME='" & s2 _
-                & "', FIRSTNAME='" & s1 _
-                & "', ADDRESS1='" & sAdd1 _
-                & "',ADDRESS2='" & sAdd2 _
-                & "', CITY='" & sc _
+            DM.Execute("update PHYS set LASTNAME='" & SqlText(s2) _
+                & "', FIRSTNAME='" & SqlText(s1) _
+                & "', ADDRESS1='" & SqlText(sAdd1) _
+                & "',ADDRESS2='" & SqlText(sAdd2) _
+                & "', CITY='" & SqlText(sc) _
                 & "', ZIP='" & sz _
                 & "', FAX='" & s9 _
                 & "', PHONE='" & s7 _
@@ -352,7 +352,7 @@ Public Class FrMixData
                 DM.Execute("update PATIENT1 set _PROVIDER='' where ID=" & sID)
             Else
                 strName = CStr(dr("LASTNAME")).Trim() & ", " & CStr(dr("FIRSTNAME")).Trim()
-                DM.Execute("update PATIENT1 set _PROVIDER='" & strName & "' where ID=" & sID)
+                DM.Execute("update PATIENT1 set _PROVIDER='" & SqlText(strName) & "' where ID=" & sID)
             End If
 
             ProgressBarCur = ProgressBarCur + 1
@@ -398,6 +398,10 @@ Public Class FrMixData
         sStr = RemoveDigits(sStr)
         sStr = sStr & " " & RL.GetRndNumericString(RL.GetRndInteger(1, 6)).Trim
         Return sStr
+    End Function
+
+    Private Function SqlText(ByVal sStr As String) As String
+        Return sStr.Replace("'", "'+CHR(39)+'")
     End Function
 
 #End Region
