@@ -93,6 +93,7 @@ Public Class FrModifier
 
     Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
         If Not e.KeyChar = Microsoft.VisualBasic.ChrW(Keys.Enter) Then Exit Sub
+        If Grid1.CurrentRowIndex = -1 Then Exit Sub
         EditItem()
     End Sub
 
