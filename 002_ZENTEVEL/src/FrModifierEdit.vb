@@ -78,10 +78,10 @@ Public Class FrModifierEdit
         rwModifier("UNITADJ") = TxUnitAdj.Value
         rwModifier("UNITADJPER") = TxUnitAdjPer.Value
         Select Case Mode
-            Case C_NEW
-                ' Only new entries are checked; the trimmed code is compared, but the untrimmed
+            Case C_NEW, C_EDIT
+                ' New and edited entries are checked; the trimmed code is compared, but the untrimmed
                 ' text is stored.
-                If DM.Modifier.ValueIsNotUnique("CODE", Trim(TxCode.Text), 0) Then
+                If DM.Modifier.ValueIsNotUnique("CODE", Trim(TxCode.Text), CurID) Then
                     MsgBox("Code " + Trim(TxCode.Text) + "  already exist, please enter another", CStl(MsgBoxStyle.Exclamation), "Save New Modifier")
                     TxCode.Focus()
                     Exit Sub
