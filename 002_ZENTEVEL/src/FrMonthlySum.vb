@@ -197,7 +197,9 @@ Public Class FrMonthlySum
     ''' </summary>
     Private Sub LoadData()
 
-        Params = RP.LoadRptMonthlySumParams()
+        If Params Is Nothing Then
+            Params = RP.LoadRptMonthlySumParams()
+        End If
 
         ' Months 1 to 12 map to indexes 0 to 11, e.g. 7 gives 6. A stored 0 gives -1, which clears
         ' the selection and saves back as 0. A value above 12 throws.
@@ -286,7 +288,7 @@ Public Class FrMonthlySum
 
                 Dr = Nothing
 
-                Dv.Dispose()
+                If Dv IsNot Nothing Then Dv.Dispose()
                 Dv = Nothing
             Else
 
@@ -337,7 +339,7 @@ Public Class FrMonthlySum
 
                 Dr = Nothing
 
-                Dv.Dispose()
+                If Dv IsNot Nothing Then Dv.Dispose()
                 Dv = Nothing
             Else
 
