@@ -115,9 +115,9 @@ Public Class FrNoteEdit : Inherits bsFormRf
         If Main.RF.RunModal(oFrAC) = DialogResult.OK Then
             Dim drAComplete As arAutoCompletes.drAutoComplete = oFrAC.RetAutoCompl
             TxPreview.InsertAutoComplete(drAComplete)
-            oFrAC.Dispose()
-            oFrAC = Nothing
         End If
+        oFrAC.Dispose()
+        oFrAC = Nothing
     End Sub
 
     Private Function LoadData() As Boolean
