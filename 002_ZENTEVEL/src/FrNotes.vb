@@ -46,6 +46,7 @@ Public Class FrNotes
         SetControls()
         Me.RePos()
         WaitDelete()
+        Me.ResumeLayout()
 
     End Sub
 
