@@ -84,11 +84,6 @@ Public Class FrOptions
             If MsgBox(retMes, Main.CStl(MsgBoxStyle.YesNo + MsgBoxStyle.Question), C_MED + " Warning!") <> MsgBoxResult.Yes Then Exit Sub
         End If
 
-        Main.SI.Rate1 = TxRate1.Text
-        Main.SI.Rate2 = TxRate2.Text
-        Main.SI.Rate3 = TxRate3.Text
-        Main.SI.Rate4 = TxRate4.Text
-        Main.SI.Rate5 = TxRate5.Text
         ' Back days must be at least 1 when the check is on. Leaving here skips SaveData and the
         ' PAN_KEY write.
         If ChIsBackBays.Checked = True AndAlso TxBackDays.Value < 1 Then
@@ -96,6 +91,11 @@ Public Class FrOptions
             TxBackDays.Focus()
             Exit Sub
         End If
+        Main.SI.Rate1 = TxRate1.Text
+        Main.SI.Rate2 = TxRate2.Text
+        Main.SI.Rate3 = TxRate3.Text
+        Main.SI.Rate4 = TxRate4.Text
+        Main.SI.Rate5 = TxRate5.Text
 
         Main.SI.IsFuture = ChIsFuture.Checked
         Main.SI.IsBackDays = ChIsBackBays.Checked
