@@ -22,7 +22,7 @@ Public Class FrPartners
         Me.Text = "Partners Options"
         ' A blank or whitespace-only saved export path is replaced with a default before it is
         ' shown.
-        If Main.SI.PartFile.Trim() = "" Then Main.SI.PartFile = Main.TempPath & "C:\EXPPARTNER.TXT"
+        If Main.SI.PartFile.Trim() = "" Then Main.SI.PartFile = Main.TempPath & "EXPPARTNER.TXT"
         Main.FillTxText(TxPartFile, Main.SI.PartFile, 150)
         Main.FillTxText(TxPartProg, Main.SI.PartProg, 150)
         Main.FillTxText(TxPartArg, Main.SI.PartArg, 150)
@@ -68,6 +68,7 @@ Public Class FrPartners
         ' Starts the dialog from the path already in the box.
         OpenDialog.FileName = TxPartFile.Text.Trim()
         OpenDialog.Title = "Select Export File"
+        OpenDialog.CheckFileExists = False
         OpenDialog.Filter = "TXT Data (*.TXT)|*.TXT|All files(*.*)|*.*"
 
         If OpenDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
