@@ -99,7 +99,7 @@ Partial Public Class FrPatGroup
     End Sub
 
     Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
-        If e.KeyChar = Chr(13) Then EditItem()
+        If e.KeyChar = Chr(13) AndAlso Grid1.CurrentRowIndex >= 0 Then EditItem()
     End Sub
 
     Public Sub EditItem()
