@@ -657,6 +657,7 @@ Partial Public Class FrPatPaynAdj
                     Cursor = Cursors.Default
                     Exit Sub
                 End If
+                SaveAuditTrailData(OldFormMode)
                 SetControls()
                 Grid1.Focus()
                 Cursor = Cursors.Default
@@ -670,6 +671,8 @@ Partial Public Class FrPatPaynAdj
                     Cursor = Cursors.Default
                     Exit Sub
                 End If
+
+                SaveAuditTrailData(OldFormMode)
 
                 IsLoaded = True
 
