@@ -444,7 +444,7 @@ Partial Public Class FrPatPaynAdj
         If ChDetails.Checked Then
             ' A line's balance is its remaining balance minus its detail amount. For example,
             ' 1500.00 - 40.00 shows as "1,460.00".
-            If nIdTran1 > 0 Then LbBalance1.Text = (Charge1 - TxDet1.Value).ToString("###,##0.00") Else LbBalance1.Text = "0.00"
+            If nIdTran1 > 0 Then LbBalance1.Text = (Charge1 - TxDet1.Value).ToString("###,##0.00") Else LbBalance1.Text = ""
             If nIdTran2 > 0 Then LbBalance2.Text = (Charge2 - TxDet2.Value).ToString("###,##0.00") Else LbBalance2.Text = ""
             If nIdTran3 > 0 Then LbBalance3.Text = (Charge3 - TxDet3.Value).ToString("###,##0.00") Else LbBalance3.Text = ""
             If nIdTran4 > 0 Then LbBalance4.Text = (Charge4 - TxDet4.Value).ToString("###,##0.00") Else LbBalance4.Text = ""
