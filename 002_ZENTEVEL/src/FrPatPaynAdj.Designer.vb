@@ -1414,7 +1414,7 @@ Partial Class FrPatPaynAdj
         '
         'DataGridTableStyle1
         '
-        Me.DataGridTableStyle1.DataGrid = Me.Grid2
+        Me.DataGridTableStyle1.DataGrid = Me.Grid1
         Me.DataGridTableStyle1.HeaderForeColor = System.Drawing.SystemColors.ControlText
         Me.DataGridTableStyle1.RowHeadersVisible = False
         '
@@ -1429,7 +1429,7 @@ Partial Class FrPatPaynAdj
         Me.Grid2.ReadOnly = True
         Me.Grid2.Size = New System.Drawing.Size(460, 145)
         Me.Grid2.TabIndex = 51
-        Me.Grid2.TableStyles.AddRange(New System.Windows.Forms.DataGridTableStyle() {Me.DataGridTableStyle64, Me.DataGridTableStyle62, Me.DataGridTableStyle60, Me.DataGridTableStyle58, Me.DataGridTableStyle56, Me.DataGridTableStyle54, Me.DataGridTableStyle52, Me.DataGridTableStyle50, Me.DataGridTableStyle48, Me.DataGridTableStyle46, Me.DataGridTableStyle44, Me.DataGridTableStyle42, Me.DataGridTableStyle40, Me.DataGridTableStyle38, Me.DataGridTableStyle36, Me.DataGridTableStyle34, Me.DataGridTableStyle32, Me.DataGridTableStyle30, Me.DataGridTableStyle28, Me.DataGridTableStyle26, Me.DataGridTableStyle24, Me.DataGridTableStyle22, Me.DataGridTableStyle20, Me.DataGridTableStyle18, Me.DataGridTableStyle16, Me.DataGridTableStyle14, Me.DataGridTableStyle12, Me.DataGridTableStyle10, Me.DataGridTableStyle8, Me.DataGridTableStyle6, Me.DataGridTableStyle4, Me.DataGridTableStyle1})
+        Me.Grid2.TableStyles.AddRange(New System.Windows.Forms.DataGridTableStyle() {Me.DataGridTableStyle64, Me.DataGridTableStyle62, Me.DataGridTableStyle60, Me.DataGridTableStyle58, Me.DataGridTableStyle56, Me.DataGridTableStyle54, Me.DataGridTableStyle52, Me.DataGridTableStyle50, Me.DataGridTableStyle48, Me.DataGridTableStyle46, Me.DataGridTableStyle44, Me.DataGridTableStyle42, Me.DataGridTableStyle40, Me.DataGridTableStyle38, Me.DataGridTableStyle36, Me.DataGridTableStyle34, Me.DataGridTableStyle32, Me.DataGridTableStyle30, Me.DataGridTableStyle28, Me.DataGridTableStyle26, Me.DataGridTableStyle24, Me.DataGridTableStyle22, Me.DataGridTableStyle20, Me.DataGridTableStyle18, Me.DataGridTableStyle16, Me.DataGridTableStyle14, Me.DataGridTableStyle12, Me.DataGridTableStyle10, Me.DataGridTableStyle8, Me.DataGridTableStyle6, Me.DataGridTableStyle4, Me.DataGridTableStyle2})
         Me.Grid2.TopRowIndex = -1
         '
         'DataGridTableStyle64
@@ -1620,7 +1620,7 @@ Partial Class FrPatPaynAdj
         '
         'DataGridTableStyle2
         '
-        Me.DataGridTableStyle2.DataGrid = Me.Grid1
+        Me.DataGridTableStyle2.DataGrid = Me.Grid2
         Me.DataGridTableStyle2.HeaderForeColor = System.Drawing.SystemColors.ControlText
         Me.DataGridTableStyle2.RowHeadersVisible = False
         '
