@@ -194,12 +194,14 @@ Public Class FrPatient
         Dim Msg As String
         Dim IdActive As Integer
         Dim PAN As Integer = 0
+        Dim Ofs As Integer = 0
+        If ChIncludeRetire.Checked Then Ofs = 1
         If SI.IsPAN2 = False Then
             ' PAN is read from the grid before the record is deleted and the list refreshed. It
             ' stays 0 when IsPAN2 is set, and the PAN_KEY step below is then skipped.
-            PAN = CInt(Grid1.Item(Grid1.CurrentRowIndex, 1))
+            PAN = CInt(Grid1.Item(Grid1.CurrentRowIndex, 1 + Ofs))
         End If
-        Msg = ItemsToOneString(Grid1.Item(Grid1.CurrentRowIndex, 1), Grid1.Item(Grid1.CurrentRowIndex, 3), Grid1.Item(Grid1.CurrentRowIndex, 2))
+        Msg = ItemsToOneString(Grid1.Item(Grid1.CurrentRowIndex, 1 + Ofs), Grid1.Item(Grid1.CurrentRowIndex, 3 + Ofs), Grid1.Item(Grid1.CurrentRowIndex, 2 + Ofs))
         '   get the ID of the selected patient
         IdActive = CInt(Grid1.Item(Grid1.CurrentRowIndex, 0))
         ' Only IDs above 0 are deleted. The billing checks run before the lock, so a patient in
@@ -324,23 +326,24 @@ Public Class FrPatient
             ' The user's sort is kept across the reload and restored after LoadData, which resets
             ' it to [LASTNAME].
             CurrentSort = dvPatient1.Sort
-            Dim I As Integer
-            For I = 0 To dvPatient1.Count - 1
-                ' This reselects the row of IdAddedPatient. If that row is not in the new list,
-                ' CurrentRow stays 0 and the first row is selected.
-                If CInt(dvPatient1.Item(I)("ID")) = IdAddedPatient Then
-                    CurrentRow = I
-                    Exit For
-                End If
-            Next
         End If
         Grid1.DataSource = Nothing
         '   load the data for the Patients table
-        LoadData()
+        Dim IsLoaded As Boolean = LoadData()
         '   deallocate memory from Grid
         Grid1.Clear()
+        If Not IsLoaded Then Exit Sub
         '   set sorting
         dvPatient1.Sort = CurrentSort
+        Dim I As Integer
+        For I = 0 To dvPatient1.Count - 1
+            ' This reselects the row of IdAddedPatient. If that row is not in the new list,
+            ' CurrentRow stays 0 and the first row is selected.
+            If CInt(dvPatient1.Item(I)("ID")) = IdAddedPatient Then
+                CurrentRow = I
+                Exit For
+            End If
+        Next
         '   rebind the Grid to DataView Patient
         GridInit()
         Grid1.SelectRow(CurrentRow)
