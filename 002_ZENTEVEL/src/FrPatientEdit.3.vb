@@ -248,7 +248,7 @@ Partial Public Class FrPatientEdit
             End If
 
             If FormMode <> C_NEW Then
-                BtDelete.Enabled = SC.GetRight("ENPATIENT").CanDelete
+                BtDelete.Enabled = Not RbInsuranceNo.Checked AndAlso SC.GetRight("ENPATIENT").CanDelete
             End If
 
             BtAddClaim.Enabled = SC.GetRight("ENCLAIM").CanEdit
@@ -393,6 +393,7 @@ Partial Public Class FrPatientEdit
                 SavePatientDefauls()
                 If Not SelectClaimType() Then
                     Cursor = Cursors.Default
+                    WaitDelete()
                     Return
                 End If
 
@@ -429,6 +430,7 @@ Partial Public Class FrPatientEdit
                 SavePatientDefauls()
                 If Not SelectClaimType() Then
                     Cursor = Cursors.Default
+                    WaitDelete()
                     Return
                 End If
                 If LsIsClaimUB04 Then
