@@ -536,9 +536,9 @@ Partial Public Class FrPatientEdit
 
         Dim dv As DataView
         If IdPatient = 0 Then
-            dv = DM.GetData("select ID,PAN from PATIENT1 where alltrim(PAN)='" & TxPan.Text.Trim & "'")
+            dv = DM.GetData("select ID,PAN from PATIENT1 where alltrim(PAN)='" & TxPan.Text.Trim.Replace("'", "'+CHR(39)+'") & "'")
         Else
-            dv = DM.GetData("select ID,PAN from PATIENT1 where ID<>" & IdPatient.ToString & " and alltrim(PAN)='" & TxPan.Text.Trim & "'")
+            dv = DM.GetData("select ID,PAN from PATIENT1 where ID<>" & IdPatient.ToString & " and alltrim(PAN)='" & TxPan.Text.Trim.Replace("'", "'+CHR(39)+'") & "'")
         End If
         If dv.Count > 0 Then
             MsgBox("Patient Account # " & TxPan.Text.Trim & " exist." & vbCr & " Please fill new Patient Account number.", CStl(48), C_MED)
