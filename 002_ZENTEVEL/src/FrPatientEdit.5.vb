@@ -80,12 +80,14 @@ Partial Public Class FrPatientEdit
 
 		FrInsEd = New FrPatientInsuranceEdit(Main.C_EDIT, SSN, ROW, hs)
 		drIns = FrInsEd.ShowDialog(Me)
+		FrInsEd.Dispose()
 
 		hs = Nothing
 
 		If drIns = DialogResult.OK Or drIns = System.Windows.Forms.DialogResult.Retry Then
 			IsInsTableChanged = True
 
+			Dim WasDataChanged As Boolean = IsDataChanged
 			IsDataChanged = True : IsDataChanged2 = True : IsChngActive = True
 
 			InsType = ROW("_LABEL").ToString.Trim
@@ -97,7 +99,7 @@ Partial Public Class FrPatientEdit
 					MsgBox("You can't change " & CStr(ROW("_INSURANCE")).Trim & " Insurance?" & vbCrLf & vbCrLf & _
 						"The Insurance is in use", CStl(MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation), "Edit Patient Insurance")
 					ROW("IDINSUR") = IdRecOld
-					IsDataChanged = False
+					IsDataChanged = WasDataChanged
 					Exit Sub
 				End If
 			End If
@@ -218,6 +220,7 @@ Partial Public Class FrPatientEdit
 
 
 		dr = FrInsEd.ShowDialog(Me)
+		FrInsEd.Dispose()
 		hs = Nothing
 
 		' ActiveAfterInActive is true when this is called as a forced replacement from
@@ -285,7 +288,6 @@ Partial Public Class FrPatientEdit
 		Else
 
 		End If
-		FrInsEd.Dispose()
 
 		If AcActive Then If IsLoadedTabSummary Then CalcSummary()
 
@@ -476,6 +478,7 @@ Partial Public Class FrPatientEdit
 
 			tbCC.Rows.Add(ROW) : ROWS = Nothing : ROW = Nothing
 		End While
+		If tbCC.Rows.Count > 0 Then tbCC.Rows.Item(tbCC.Rows.Count - 1)("_ISLASTROW") = True
 
 		ROWS = Nothing : ROW = Nothing : DV = Nothing
 	End Function
@@ -594,9 +597,9 @@ Partial Public Class FrPatientEdit
 
 		DV = DM.GetData("select ID as IDCLAIMS, TOTALCHARG from CLAIMS where IDPATIENT=" & Me.IdPatient.ToString & " and CLAIMS.BALANCE<>0 and !PAID ")
 		Dim DVopClaim As DataView
-		' This count leaves out the PAID filter, so a paid claim with a nonzero balance is still
-		' counted as open.
-		DVopClaim = DM.GetData("select ID as IDCLAIMS from CLAIMS where IDPATIENT=" & Me.IdPatient.ToString & " and CLAIMS.BALANCE<>0 ")
+		' This count uses the same PAID filter as the totals, so a paid claim is not counted as
+		' open.
+		DVopClaim = DM.GetData("select ID as IDCLAIMS from CLAIMS where IDPATIENT=" & Me.IdPatient.ToString & " and CLAIMS.BALANCE<>0 and !PAID ")
 		Dim opclaim As Integer = DVopClaim.Table.Rows.Count
 
 		Dim DVpaynadj As DataView
