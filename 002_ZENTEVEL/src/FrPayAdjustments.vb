@@ -97,6 +97,7 @@ Public Class FrPayAdjustments
 
     Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
         If (e.KeyChar = vbCr) Then
+            If (Grid1.CurrentRowIndex = -1) Then Return
             OpenItem()
         End If
     End Sub
@@ -104,7 +105,7 @@ Public Class FrPayAdjustments
     Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
         ' Returning True marks Enter as handled, so the base dialog key processing does not also
         ' act on it.
-        If Me.ActiveControl Is Grid1 AndAlso keyData = Keys.Enter AndAlso Grid1.CurrentRowIndex > 0 Then
+        If Me.ActiveControl Is Grid1 AndAlso keyData = Keys.Enter AndAlso Grid1.CurrentRowIndex >= 0 Then
             OpenItem()
             Return True
         End If
