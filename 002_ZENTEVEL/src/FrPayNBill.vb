@@ -268,7 +268,9 @@ Public Class FrPayNBill
         ' to the new view, or _ORDER if there was no view yet.
         Grid1.DataSource = Nothing
 
-        LoadData()
+        If Not LoadData() Then
+            Return
+        End If
 
         dvPNB.Sort = st
 
@@ -306,9 +308,11 @@ Public Class FrPayNBill
         dv = DM.GetData("select TOTALCHARG, DOS from CLAIMS where ID=" + IdClaim.ToString)
         If dv.Count = 1 Then
             TotalCharge = CType(dv(0)("TOTALCHARG"), Decimal)
-            LbDOS.Text = FieldDateToString(CType(dv(0)("DOS"), Date))
+            ServiceDate = CType(dv(0)("DOS"), Date)
+            LbDOS.Text = FieldDateToString(ServiceDate)
         Else
             TotalCharge = CType(Nothing, Decimal)
+            ServiceDate = #12/30/1899#
             LbDOS.Text = FieldDateToString(#12/30/1899#)
         End If
 
