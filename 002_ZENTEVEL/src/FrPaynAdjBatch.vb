@@ -157,14 +157,14 @@ Public Class FrPaynAdjBatch
 
 		Cursor = Cursors.WaitCursor
 
-		' Once this is set, SetControls hides BtSaveAdj for the rest of the dialog. BtSave clears
-		' it only just before closing.
-		IsPressedSaveAdj = True
-
 		If Not CheckData() Then
 			Cursor = Cursors.Default
 			Exit Sub
 		End If
+
+		' Once this is set, SetControls hides BtSaveAdj for the rest of the dialog. BtSave clears
+		' it only just before closing.
+		IsPressedSaveAdj = True
 
 		DateFr = CmFrom.SelectedItem
 		DateTo = CmTo.SelectedItem
@@ -338,6 +338,7 @@ Public Class FrPaynAdjBatch
 		Dim ToDate As DateTime
 		Dim Q As Integer
 		Dim CntE As Integer
+		Dim CntW As Integer
 		Dim CopayAmo As Decimal
 		Dim CopaySet As Boolean
 		Dim IdCoPay As Integer
@@ -377,10 +378,10 @@ Public Class FrPaynAdjBatch
 			End If
 		Next
 
-		' The amount is split equally with no rounding. For example, 100.00 over 3 claims gives
-		' 33.3333333333333333333333333 on each row.
+		' The amount is split equally in whole cents, and the last row takes the remaining cents.
+		' For example, 100.00 over 3 claims gives 33.33, 33.33 and 33.34.
 		If CntE > 0 Then
-			CrEach = Amount / CntE
+			CrEach = Math.Floor(Amount * 100 / CntE) / 100
 		End If
 
 		Dim rowP As DataRowView
@@ -425,7 +426,12 @@ Public Class FrPaynAdjBatch
 				End If
 
 				' Refunds are stored as negative amounts and also flagged in REFUND.
-				CrAmo = CrEach
+				CntW += 1
+				If CntW = CntE Then
+					CrAmo = Amount - CrEach * (CntE - 1)
+				Else
+					CrAmo = CrEach
+				End If
 				If CmTransaction.Value = CN_REFUND_4 Then
 					row("AMOUNT") = -CrAmo
 				Else
