@@ -98,7 +98,7 @@ Public Class FrPaynAdjustment
 
     Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
         ' Returning True keeps Enter from going on to the form's default dialog-key handling.
-        If ActiveControl Is Grid1 AndAlso keyData = Keys.Enter AndAlso Grid1.CurrentRowIndex > 0 Then
+        If ActiveControl Is Grid1 AndAlso keyData = Keys.Enter AndAlso Grid1.CurrentRowIndex >= 0 Then
             OpenItem()
             Return True
         End If
@@ -299,9 +299,11 @@ Public Class FrPaynAdjustment
     Private Sub FormHandleDestroyed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.HandleDestroyed
         ' Frees the claims table and removes this form from Main.RF when its window handle goes
         ' away.
-        dvClaims.Table.Clear()
-        dvClaims.Dispose()
-        dvClaims = Nothing
+        If Not dvClaims Is Nothing Then
+            dvClaims.Table.Clear()
+            dvClaims.Dispose()
+            dvClaims = Nothing
+        End If
 
         Main.RF.Close(Me)
     End Sub
