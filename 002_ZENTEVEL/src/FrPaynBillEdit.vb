@@ -265,6 +265,7 @@ Public Class FrPaynBillEdit
         'Set User Rights
         If Not SC.GetRight("ENPAYNADJ").CanEdit Then
             BtSave.Enabled = False
+            BtSaveAdj.Enabled = False
             CmTransaction.Enabled = False
             CmPayer.Enabled = False
             TxDate.Enabled = False
