@@ -164,7 +164,7 @@ Public Class FrPreview
             PreviewControl.MrkRptWidth = XM - PreviewControl.MrkRptX
             PreviewControl.MrkGrWidth = X - PreviewControl.MrkGrX
         End If
-        TbPreview.SetInfo("Rec Y:" & (PreviewControl.MrkRptY - 10).ToString & ", X:" &
+        TbPreview.SetInfo("Rec Y:" & PreviewControl.MrkRptY.ToString & ", X:" &
                     PreviewControl.MrkRptX.ToString & ", W:" &
                     PreviewControl.MrkRptWidth.ToString & ", H:" & PreviewControl.MrkRptHeight.ToString & " MsX:" & MousePosition.X.ToString)
         PreviewControl.Invalidate()
