@@ -44,6 +44,7 @@ Public Class FrPreviewRepSys
 		
 		RePos()
 		
+		Me.ResumeLayout(False)
 	End Sub
 	
 	Public Sub SetNoBorder()
