@@ -72,10 +72,6 @@ Public Class FrPrintToDo
     End Sub
 
     Private Sub BtOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtOk.Click
-        ' For example, index 3 gives item 0 + 21 days. DateTo is 6 days later, making a 7-day
-        ' inclusive range.
-        Params.DateFr = Params.DateFr.AddDays(CmWeek.SelectedIndex * 7)
-        Params.DateTo = Params.DateFr.AddDays(6)
         Params.IsDay = RbDay.Checked
         Params.IsWeek = RbWeek.Checked
         Params.DayDate = TxDate.Value
@@ -83,6 +79,10 @@ Public Class FrPrintToDo
             TxDate.Focus()
             Exit Sub
         End If
+        ' For example, index 3 gives item 0 + 21 days. DateTo is 6 days later, making a 7-day
+        ' inclusive range.
+        Params.DateFr = Params.DateFr.AddDays(CmWeek.SelectedIndex * 7)
+        Params.DateTo = Params.DateFr.AddDays(6)
         ' If neither mode is checked, ReportFrom and ReportTo keep their loaded values.
         If Params.IsDay Then
             Params.ReportFrom = TxDate.Value
