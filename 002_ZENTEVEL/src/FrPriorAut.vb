@@ -111,7 +111,7 @@ Public Class FrPriorAut
     End Sub
 
     Private Sub Grid1KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
-        If e.KeyChar = ControlChars.Cr Then
+        If e.KeyChar = ControlChars.Cr AndAlso Grid1.CurrentRowIndex <> -1 Then
             EditItem()
         End If
     End Sub
@@ -127,12 +127,12 @@ Public Class FrPriorAut
             dvPriorAut = Main.DM.GetData("select PRIORAUT.*, nvl(PATIENT1.FIRSTNAME,'') as FIRSTNAME, nvl(PATIENT1.LASTNAME,'') as LASTNAME from PRIORAUT LEFT outer JOIN PATIENT1 on PRIORAUT.IDPATIENT=PATIENT1.ID order by CODE")
         End If
 
-        ' The table name must match the MappingName given to table style 0 in GridInit, or the
-        ' column layout is not applied to this table.
-        dvPriorAut.Table.TableName = "PRIORAUT"
         If dvPriorAut Is Nothing Then
             Return False
         End If
+        ' The table name must match the MappingName given to table style 0 in GridInit, or the
+        ' column layout is not applied to this table.
+        dvPriorAut.Table.TableName = "PRIORAUT"
         ' These display columns are computed here, not loaded from the database. The underscore
         ' prefix keeps them apart from the PRIORAUT fields.
         dvPriorAut.Table.Columns.Add("_VISITED")
