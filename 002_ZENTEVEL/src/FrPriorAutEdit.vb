@@ -93,7 +93,7 @@ Public Class FrPriorAutEdit
         rwPriorAut("MAXVISITS") = CmMaxVisits.SelectedIndex
         rwPriorAut("MAXDATE") = TxMaxDate.Value
         rwPriorAut("ISDISABLED") = ChDisable.Checked
-        ' IdPatient stays 0 unless the three-argument constructor supplied it.
+        ' IdPatient is the patient passed by the caller, or else the one stored on the row.
         rwPriorAut("IDPATIENT") = IdPatient
 
         DM.PriorAut.SaveRowById(rwPriorAut, IdPriorAut)
@@ -117,6 +117,7 @@ Public Class FrPriorAutEdit
             Call FillTxText(TxPatient, PatientFullName)
         Else
             idPat = rwPriorAut("IDPATIENT")
+            IdPatient = idPat
             If idPat > 0 Then
                 Call FillTxText(TxPatient, DM.Patient.GetFullName(idPat))
             Else
