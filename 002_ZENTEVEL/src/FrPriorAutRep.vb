@@ -88,7 +88,8 @@ Public Class FrPriorAutRep
             & "  LEFT JOIN insur ON insurdetails.idinsur= insur.id WHERE patient1.id =" + idpatient.ToString
 
             dv = Main.DM.GetData(sSQLQuery)
-            If dv Is Nothing Then Exit Sub
+            dr("_SELECT") = False
+            If Not dv Is Nothing Then
 
             ' The insurance joins return one row per insurance entry, so this loop runs once per
             ' entry. Names and provider are rewritten each pass, while each pass fills only the
@@ -109,6 +110,7 @@ Public Class FrPriorAutRep
                 If dr.IsNull("_PRIINSUR") Then dr("_PRIINSUR") = ""
                 If dr.IsNull("_SECINSUR") Then dr("_SECINSUR") = ""
             Next
+            End If
 
             ' This is outside the inner loop, so status is set once per authorization.
             If CBool(dr("ISDISABLED")) Then dr("_STATUS") = "DISABLED" Else dr("_STATUS") = ""
