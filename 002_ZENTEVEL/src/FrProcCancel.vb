@@ -145,6 +145,7 @@ Public Class FrProcCancel
     End Sub
     ' Grid1 key press event
     Private Sub Grid1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
+        If Grid1.CurrentRowIndex = -1 Then Exit Sub
         If e.KeyChar = Chr(13) Then EditItem()
     End Sub
     ' Bt close click
