@@ -95,9 +95,9 @@ Public Class FrProcCancelEdit
 
         FillTxText(TxCode, rwProcCode("CODE"))
         FillTxText(TxSCut, rwProcCode("SCUT"))
-        ' NAME and NAME2 are joined with a space for display. Saving trims the text, so the
-        ' trailing space left when NAME2 is empty is not stored.
-        FillTxText(TxName, CStr(rwProcCode("NAME")).Trim + " " + CStr(rwProcCode("NAME2")).Trim)
+        ' NAME and NAME2 are joined as stored for display. Saving trims the text, so any
+        ' trailing padding is not stored.
+        FillTxText(TxName, CStr(rwProcCode("NAME")) + CStr(rwProcCode("NAME2")))
         FillTxText(TxType, rwProcCode("TYPE"))
         LbInformal1.Visible = False
         LbInformal2.Visible = False
@@ -156,7 +156,7 @@ Public Class FrProcCancelEdit
             TxCode.Enabled = False
         End If
         TxSCut.Enabled = False
-        TxCode.ReadOnly = True
+        TxCode.ReadOnly = False
         TxName.ReadOnly = True
         ' Sales tax is only allowed for patient-only billing. Clearing patient-only also clears
         ' the tax flag and rate.
