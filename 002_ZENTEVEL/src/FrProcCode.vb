@@ -207,6 +207,8 @@ Public Class FrProcCode
 
                     ReLoadData()
                 End If
+
+                frEdit.Dispose()
             End If
         End If
 
@@ -253,7 +255,7 @@ Public Class FrProcCode
             BtCopy.Enabled = False
             BtInUse.Enabled = False
         Else
-            BtEdit.Enabled = SC.GetRight("ENSETUP").CanAccess
+            BtEdit.Enabled = IsEditButton
             BtCopy.Enabled = SC.GetRight("ENSETUP").CanAccess
             BtInUse.Enabled = SC.GetRight("ENSETUP").CanAccess
 
@@ -402,6 +404,8 @@ Public Class FrProcCode
 
         ' GridInit maps table style 0 by table name, so keep this name and that MappingName in
         ' step.
+        If dvProcCode Is Nothing Then Return False
+
         dvProcCode.Table.TableName = "PROCCODE"
 
 
@@ -413,8 +417,6 @@ Public Class FrProcCode
             r.Item("_SELECT") = False
         Next
 
-
-        If dvProcCode Is Nothing Then Return False
 
         ' CODE here is the trimmed SCUT and CODE joined together, so the view sorts on the
         ' combined text.
