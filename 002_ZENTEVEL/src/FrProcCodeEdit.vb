@@ -68,8 +68,12 @@ Public Class FrProcCodeEdit
 
         FillTxText(TxCode, rwProcCode.Item("CODE"))
         FillTxText(TxSCut, rwProcCode.Item("SCUT"))
-        FillTxText(TxName, CStr(rwProcCode.Item("NAME")).Trim + " " + _
-            CStr(rwProcCode.Item("NAME2")).Trim)
+        Dim lcName2 As String = CStr(rwProcCode.Item("NAME2")).TrimEnd
+        If lcName2 = "" Then
+            FillTxText(TxName, CStr(rwProcCode.Item("NAME")).Trim)
+        Else
+            FillTxText(TxName, CStr(rwProcCode.Item("NAME")).TrimStart + lcName2)
+        End If
         FillTxText(TxType, rwProcCode.Item("TYPE"))
 
         LbInformal1.Visible = False
@@ -203,7 +207,7 @@ Public Class FrProcCodeEdit
 
         ' Descriptions of 250 characters or more are split across two columns: 320 trimmed
         ' characters put the first 250 in NAME and the last 70 in NAME2. On load the two are
-        ' joined with a space.
+        ' joined directly, with nothing added between them.
         If Trim(TxName.Text).Length < 250 Then
             rwProcCode.Item("NAME") = Trim(TxName.Text)
             rwProcCode.Item("NAME2") = ""
