@@ -93,6 +93,8 @@ Partial Public Class FrProcGroup
         Me.Controls.SetChildIndex(bsGrid, 0)
         ' Later code reads Grid1 for the current group, for example the row check before deleting
         ' a group and the bounds for the next rebuild.
+        Me.Controls.Remove(Grid1)
+        Grid1.Dispose()
         Grid1 = bsGrid
     End Sub
 
