@@ -75,7 +75,8 @@ Public Class FrProcPush
         Me.Controls.Add(NewGrid)
         Me.Controls.SetChildIndex(NewGrid, 0)
         ' Grid1 is repointed so later code, such as the delete check, reads the grid for the
-        ' current group. The new grid is moved to the front so it covers the earlier one.
+        ' current group. The earlier grid is disposed once the new one is in front.
+        Grid1.Dispose()
         Grid1 = NewGrid
     End Sub
 #End Region
