@@ -165,6 +165,7 @@ Public Class FrProviders
     End Sub
 
     Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
+        If Grid1.CurrentRowIndex = -1 Then Exit Sub
         If e.KeyChar = Chr(Keys.Enter) Then EditItem()
     End Sub
 
