@@ -35,6 +35,7 @@ Public Class FrProvidersRep
         End If
 
         RePos()
+        Me.ResumeLayout(False)
 
         Main.WaitDelete()
     End Sub
@@ -80,11 +81,15 @@ Public Class FrProvidersRep
                     firstName = CType(dvPhys(ind)("FIRSTNAME"), String)
                     lastName = CType(dvPhys(ind)("LASTNAME"), String)
                     rpt.Params.Providers.AddProvider(phys_id, code, lastName, firstName)
-                    ' A failed save returns at once, so the report is not run and the dialog stays
-                    ' open.
-                    If Not rpt.SaveData Then Return
                 End If
             Next
+
+            ' A failed save returns at once, so the report is not run and the dialog stays
+            ' open.
+            If Not rpt.SaveData Then
+                Main.WaitDelete()
+                Return
+            End If
 
             rpt.RunReport()
             Me.DialogResult = DialogResult.OK
@@ -107,8 +112,8 @@ Public Class FrProvidersRep
 
     Private Function LoadData() As Boolean
         dvPhys = Main.DM.Phys.GetDataView(True)
-        dvPhys.Table.Columns.Add("_SELECT", GetType(Boolean))
         If dvPhys Is Nothing Then Return False
+        dvPhys.Table.Columns.Add("_SELECT", GetType(Boolean))
 
         Dim row As DataRow
         ' Every row starts unticked so the Boolean casts in BtOk_Click never meet a DBNull value.
