@@ -134,6 +134,9 @@ Public Class FrRecall
         ' MappingName must match the new table's name, or the grid's table style is not applied to
         ' it.
         Grid1.TableStyles(0).MappingName = dvPat.Table.TableName
+        dvPat.Sort = "[LASTNAME]"
+        dvPat.AllowNew = False
+        dvPat.AllowDelete = False
         Grid1.DataSource = dvPat
         Grid1.SelectRow(0)
         Grid1.Refresh()
@@ -325,6 +328,7 @@ Public Class FrRecall
                 LVmonth = LV.Year * 12 + LV.Month
                 If LVmonth <> AmonthFrom Then Row1.Delete()
             Next
+            dvPat.Table.AcceptChanges()
         Else
             dvPat = DM.GetData("SELECT PATIENT1.ID as IDPATIENT, PATIENT1.LASTNAME, PATIENT1.FIRSTNAME, PATIENT1.PAN, PATIENT1._DOB, PATIENT1._PROVIDER," & _
                     "iif(alltrim(PATIENT2.HOMEPHONE)='(   )    -',space(24),PATIENT2.HOMEPHONE) as HOMEPHONE, " & _
@@ -411,6 +415,7 @@ Public Class FrRecall
         TxDearText.Text = TrimLastEnters(TxDearText.Text)
         lenLines = GetLinesCount(TxDearText.Text)
         Params.ParText.TextLines = ""
+        Params.ParText.TextLinesWord = ""
 
         ' Each typed line is wrapped twice: Arial 10 at width 740 into TextLines, and Times New
         ' Roman 12 at width 640 into TextLinesWord.
