@@ -115,8 +115,8 @@ Public Class FrReferringPhysician
     Private Function LoadData() As Boolean
 
         dvPhys = DM.Phys.GetDataView(True)
-        dvPhys.Table.Columns.Add("_SELECT", GetType(Boolean))
         If dvPhys Is Nothing Then Return False
+        dvPhys.Table.Columns.Add("_SELECT", GetType(Boolean))
         Dim rw As DataRow
         For Each rw In dvPhys.Table.Rows
             rw.Item("_SELECT") = False
