@@ -88,8 +88,11 @@ Public Class FrRefundEdit
 
     Private Sub FormNew()
         rwCoPay = DM.CoPay.GetRowById(CurID)
-        ' With no row, nothing is loaded and the controls keep their designer defaults.
-        If rwCoPay Is Nothing Then Exit Sub
+        ' With no row, nothing is loaded, saving is disabled and the other controls keep their designer defaults.
+        If rwCoPay Is Nothing Then
+            BtSave.Enabled = False
+            Exit Sub
+        End If
 
         CmPMType.ReloadData()
 
