@@ -235,6 +235,7 @@ Public Class FrRestore
                 'Wait for process to shutdown
             Loop Until ps2.HasExited
 
+            ps2.Dispose()
             ReadInfoFile(File, TempPath & "ARC\INFO.TXT")
             Call DeleteFile(TempPath & "ARC\INFO.TXT")
         Catch ex As Exception
@@ -479,8 +480,16 @@ Public Class FrRestore
                 'Wait for process to shutdown
             Loop Until ps2.HasExited
 
+            ps2.Dispose()
+
             aFiles = Directory.GetFiles(DbfDataPath, "*.DBF")
             aCurFiles = Directory.GetFiles(TempPath & "ARC\", "*.DBF")
+
+            ' The archive must yield at least 5 .DBF files, or the restore is abandoned.
+            If aCurFiles.Length < 5 Then
+                MsgBox("Cannot found archive files:" & TempPath & "ARC\*.DBF", MsgBoxStyle.Critical, "System error")
+                Return False
+            End If
 
             ' Every .DBF in DbfDataPath is removed before anything is copied. If any delete fails,
             ' the restore stops, and files deleted before it stay deleted.
@@ -493,12 +502,6 @@ Public Class FrRestore
                     Return False
                 End If
             Next
-
-            ' The archive must yield at least 5 .DBF files, or the restore is abandoned.
-            If aCurFiles.Length < 5 Then
-                MsgBox("Cannot found archive files:" & TempPath & "ARC\*.DBF", MsgBoxStyle.Critical, "System error")
-                Return False
-            End If
 
             For n = 0 To aCurFiles.Length - 1
                 ' Get file handlers
