@@ -257,7 +257,6 @@ Public Class FrRpt1500
     Private Sub BtPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtPrint.Click
         IsPreview = False
         IsPrint = True
-        IsPrinted = True
         SetOptionsPrint()
         'Init for images and colors for Preview or Print
         InitPagesImages()
@@ -536,7 +535,6 @@ Public Class FrRpt1500
     Private Sub PreviewPrintClicked()
         IsPreview = False
         IsPrint = True
-        IsPrinted = True
         SetOptionsPrint()
 
 
@@ -546,6 +544,9 @@ Public Class FrRpt1500
         ' Printing from the preview window switches to print options, so preview options are
         ' restored for further preview rendering.
         SetOptionsPreview()
+        IsPreview = True
+        IsPrint = False
+        PrintInit()
     End Sub
 
     Private Sub UpdateFieldProcess()
