@@ -40,6 +40,7 @@ Public Class FrRptAging
 
         RePos()
 
+        ResumeLayout(False)
         WaitDelete()
 
     End Sub
