@@ -80,8 +80,9 @@ Public Class FrRptAuditTrail
         Me.Close()
     End Sub
     Private Sub BtClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtClear.Click
-        Dim ClearAudit As New FrClearAuditTrail
-        ClearAudit.ShowDialog()
+        Using ClearAudit As New FrClearAuditTrail
+            ClearAudit.ShowDialog()
+        End Using
 
     End Sub
 
