@@ -66,6 +66,8 @@ Public Class FrRptCharges
 
         IsLoaded = True
 
+        SetControls()
+
     End Sub
 
     Private Sub Form_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
@@ -100,11 +102,12 @@ Public Class FrRptCharges
         End If
 
         ' The unchecked date radio is dropped from the tab order.
-        If RbFileDate.Checked Then RbDOS.TabStop = False
-        If RbDOS.Checked Then RbFileDate.TabStop = False
+        RbDOS.TabStop = Not RbFileDate.Checked
+        RbFileDate.TabStop = Not RbDOS.Checked
 
         If RbProvider.Checked Then
 
+            RbProvider.TabStop = True
             CmProvider.Enabled = True
 
             RbPatGroup.TabStop = False
@@ -123,6 +126,7 @@ Public Class FrRptCharges
             RbFacility.TabStop = False
             CmFacility.Enabled = False
 
+            RbPatGroup.TabStop = True
             CmPatGroup.Enabled = True
 
         End If
@@ -132,9 +136,10 @@ Public Class FrRptCharges
             RbProvider.TabStop = False
             CmProvider.Enabled = False
 
-            CmPatGroup.TabStop = False
+            RbPatGroup.TabStop = False
             CmPatGroup.Enabled = False
 
+            RbFacility.TabStop = True
             CmFacility.Enabled = True
 
         End If
@@ -258,7 +263,7 @@ Public Class FrRptCharges
                 End If
 
                 drv = Nothing
-                dv.Dispose()
+                If dv IsNot Nothing Then dv.Dispose()
                 dv = Nothing
 
             Else
@@ -322,7 +327,7 @@ Public Class FrRptCharges
                 End If
 
                 drv = Nothing
-                dv.Dispose()
+                If dv IsNot Nothing Then dv.Dispose()
                 dv = Nothing
 
             Else
@@ -382,7 +387,7 @@ Public Class FrRptCharges
                 End If
 
                 drv = Nothing
-                dv.Dispose()
+                If dv IsNot Nothing Then dv.Dispose()
                 dv = Nothing
 
             Else
@@ -444,7 +449,10 @@ Public Class FrRptCharges
         If CheckData() = False Then Return
 
         Cursor = Cursors.WaitCursor
-        If SaveData() = False Then Return
+        If SaveData() = False Then
+            Cursor = Cursors.Default
+            Return
+        End If
 
 
         Dim Rpt As New RptCharges(Params)
