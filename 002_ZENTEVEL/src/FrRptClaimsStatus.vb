@@ -39,6 +39,8 @@ Public Class FrRptClaimsStatus
         SetControls()
 
         RePos()
+
+        Me.ResumeLayout()
     End Sub
 
     Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
