@@ -49,10 +49,10 @@ Public Class FrRptCreditBalance
 #Region " Load Data "
     Private Function LoadData() As Boolean
         dvPhys = DM.Phys.GetDataView(True)
-        dvPhys.Table.Columns.Add("_SELECT", GetType(Boolean))
         If dvPhys Is Nothing Then
             Return False
         End If
+        dvPhys.Table.Columns.Add("_SELECT", GetType(Boolean))
         Dim rw As DataRow
         For Each rw In dvPhys.Table.Rows
             ' The new column starts as DBNull, and CBool on DBNull in BtOk_Click would throw, so
