@@ -36,6 +36,7 @@ Public Class FrRptLabels
         End If
         ChPrintBorder.Checked = params.PrintBorder
         ChPrintCenterLine.Checked = params.PrintCenterLine
+        ChPrintGrn.Checked = params.IsPrintGrn
         ' Border and center line options stay hidden unless IsDev, but their values are still
         ' loaded and saved.
         If IsDev Then
