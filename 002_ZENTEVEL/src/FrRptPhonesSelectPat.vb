@@ -40,6 +40,8 @@ Public Class FrRptPhonesSelectPat
 
         Call RePos()
 
+        ResumeLayout(False)
+
         Call WaitDelete()
     End Sub
 
