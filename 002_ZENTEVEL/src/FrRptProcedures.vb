@@ -126,11 +126,11 @@ Public Class FrRptProcedures
             dv = Main.DM.Procs.GetProcsDataView()
         End If
 
-        dv.Table.Columns.Add("_SELECT", GetType(System.Boolean))
-
         If dv Is Nothing Then
             Return False
         End If
+
+        dv.Table.Columns.Add("_SELECT", GetType(System.Boolean))
 
         Dim row As DataRow
 
@@ -197,6 +197,9 @@ Public Class FrRptProcedures
 
         Me.Controls.Add(t)
         Me.Controls.SetChildIndex(t, 0)
+
+        Me.Controls.Remove(Grid1)
+        Grid1.Dispose()
 
         ' Grid1 now points at the new grid, so Check All acts on the rows being shown.
         Grid1 = t
