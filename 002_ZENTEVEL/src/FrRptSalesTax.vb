@@ -70,8 +70,8 @@ Public Class FrRptSalesTax
     Private Sub SetControls()
         If Not IsLoaded Then Exit Sub
 
-        If RbFileDate.Checked Then RbDOS.TabStop = False
-        If RbDOS.Checked Then RbFileDate.TabStop = False
+        RbDOS.TabStop = Not RbFileDate.Checked
+        RbFileDate.TabStop = Not RbDOS.Checked
     End Sub
 #End Region
 
