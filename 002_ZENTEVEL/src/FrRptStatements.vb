@@ -632,6 +632,7 @@ Public Class FrRptStatements
 
             If Not US.LsStatIsBlank Or US.LsStatIsDoSOnly Then
                 bl = True
+                IsMergeClaim = True
                 LastDate = #1/1/1900#
 
                 For i = 0 To nPr.arLines.Count - 1
@@ -997,7 +998,7 @@ Public Class FrRptStatements
                                 ' This is the same keep-together rule as in the merged layout: a
                                 ' procedure whose wrapped lines do not fit moves whole to a new
                                 ' page.
-                                If GetPageFreeHeight(ly2) < arrString.Count * 20 Then
+                                If GetPageFreeHeight(ly2) < arrString.Count * 40 Then
 
                                     ly2 = Me.RepSys.PageHeight
                                     ly2 = _CheckNewPage(ly2)
