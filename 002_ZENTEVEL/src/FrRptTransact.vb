@@ -79,6 +79,8 @@ Public Class FrRptTransact
 
         Me.RePos()
 
+        Me.ResumeLayout()
+
         Main.WaitDelete()
 
     End Sub
@@ -157,7 +159,7 @@ Public Class FrRptTransact
 
         If RbFacility.Checked = True Then
             RbProvider.TabStop = False : CmProvider.Enabled = False
-            CmPatGroup.TabStop = False : CmPatGroup.Enabled = False
+            RbPatGroup.TabStop = False : CmPatGroup.Enabled = False
             CmFacility.Enabled = True
         End If
 
