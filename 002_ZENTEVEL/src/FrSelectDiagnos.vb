@@ -30,6 +30,8 @@ Public Class FrSelectDiagnos
 
     If LoadData() Then Me.GridInit()
 
+    Me.ResumeLayout(False)
+
     Main.WaitDelete()
   End Sub
   '------------------------------------------------------------------------------------
