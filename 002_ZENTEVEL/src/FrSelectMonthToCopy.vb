@@ -38,8 +38,8 @@ Public Class FrSelectMonthToCopy
     Private Sub BtOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtOK.Click
         If CmMonth.SelectedIndex = 0 Then
             MessageBox.Show("Please select Month to copy.", Main.C_MED, MessageBoxButtons.OK, MessageBoxIcon.Information)
-            ' Setting DialogResult closes the modal dialog, so a refusal ends it as Cancel.
-            Me.DialogResult = DialogResult.Cancel
+            ' DialogResult None keeps the modal dialog open, so the user can pick a month again.
+            Me.DialogResult = DialogResult.None
             Exit Sub
         End If
         ' Stores 1 to 12, the Main.Months index.
