@@ -26,6 +26,7 @@ Public Class FrSelectProcedure
 
         SetControls()
         RePos()
+        ResumeLayout(False)
 
         WaitDelete()
     End Sub
