@@ -131,7 +131,7 @@ Public Class FrSelectTemplate
                 If (Main.FileExist(sFilePath & sFileName)) Then
                     DrResult = MsgBox("File already exist! Overwrite?", Main.CStl(324), "Save new template")
                     ' Answering No copies nothing, but the list is still refreshed below.
-                    If (DrResult = MsgBoxResult.Yes) Then
+                    If (DrResult = MsgBoxResult.Yes AndAlso String.Compare(sFileName, sFileNameOrig, True) <> 0) Then
                         Main.FileDelete(sFilePath, sFileName)
                         Main.FileCopy(sFilePathOrig & sFileNameOrig, sFilePath & sFileName)
                     End If
@@ -153,12 +153,12 @@ Public Class FrSelectTemplate
             Next
         End If
     End Sub
-    Private Sub Grid1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Grid1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Grid1.DoubleClick
         Me.Cursor = Cursors.WaitCursor
         EditItem()
         Me.Cursor = Cursors.Default
     End Sub
-    Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
         If (e.KeyChar = Chr(13)) Then
             e.Handled = True
             Me.Cursor = Cursors.WaitCursor
