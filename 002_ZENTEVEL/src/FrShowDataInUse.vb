@@ -107,6 +107,7 @@ Public Class FrShowDataInUse
             Case Else
                 ms("Err007")
         End Select
+        Me.ResumeLayout(False)
         WaitDelete()
     End Sub
 
