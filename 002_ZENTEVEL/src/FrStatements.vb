@@ -78,7 +78,7 @@ Public Class FrStatements
     Private Sub SetControls()
         ' Counts rows in the table, not the filtered view, so Print stays enabled while the table
         ' has any rows.
-        If dvData.Table.Rows.Count = 0 Then
+        If dvData Is Nothing OrElse dvData.Table.Rows.Count = 0 Then
             BtPrint.Enabled = False
         Else
             BtPrint.Enabled = True
