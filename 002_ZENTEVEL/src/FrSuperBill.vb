@@ -88,6 +88,7 @@ Public Class FrSuperBill : Inherits bsFormRf
 
     SetControls()
     RePos()
+    ResumeLayout(False)
     Main.WaitDelete()
   End Sub
 
@@ -329,6 +330,8 @@ Public Class FrSuperBill : Inherits bsFormRf
       Params.IsNewPatient = False
       Params.IsOnePatientOnly = True
       ChIsNewPatient.Enabled = False
+    Else
+      Params.IsOnePatientOnly = False
     End If
     If Params.IsCompanyInfo Then
       RbCompanyInfo.Checked = True
@@ -582,6 +585,7 @@ Public Class FrSuperBill : Inherits bsFormRf
       For i = 0 To frPat.IdPatients.Count - 1
         Params.Patients.AddPatient(frPat.IdPatients(i))
       Next
+      frPat.Dispose()
     End If
 
     Params.IsProviderInfo = RbProviderInfo.Checked
