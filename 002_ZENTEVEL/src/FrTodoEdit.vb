@@ -199,7 +199,7 @@ Public Class FrTodoEdit
 
         CalendarExpanded = False
         ' LoadData must run before SetControls, which derives enabled states and occurrence text
-        ' from the loaded checkboxes and the row.
+        ' from the loaded checkboxes.
         LoadData()
         Inited = True
 
@@ -264,6 +264,7 @@ Public Class FrTodoEdit
     End Sub
 
     Private Sub SmallCalendar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles oSmallCalendar.Click
+        oCalendar.SetDate(CalDate)
         CalendarExpanded = True
         SetControls()
         RePos()
@@ -293,13 +294,13 @@ Public Class FrTodoEdit
     End Sub
 
     Private Sub oCalendar_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles oCalendar.MouseUp
-        Dim p As Point = PointToClient(Control.MousePosition)
+        Dim p As Point = oCalendar.PointToClient(Control.MousePosition)
         Dim x, y As Integer
 
         x = p.X
         y = p.Y
 
-        ' Only a mouse-up whose form-client position falls inside this rectangle commits the date.
+        ' Only a mouse-up whose calendar-client position falls inside this rectangle commits the date.
         ' Clicks elsewhere on the calendar leave it open.
         If (y > 56) And (y < 148) And (x > 10) And (x < 186) Then
             CalendarExpanded = False
@@ -547,10 +548,9 @@ Public Class FrTodoEdit
             End If
 
 
-            ' Each call refills the checked occurrences box from rwTodoList.Occur. The box of an
+            ' Each call keeps the count already in the checked occurrences box. The box of an
             ' unchecked pattern is reset to "1", so only one box carries a count at a time.
             If ChEndAfterM.Checked Then
-                TxOccurancesM.Text = rwTodoList.Occur.ToString
                 TxOccurancesM.Enabled = True
                 TxOccurances = TxOccurancesM.Text
             Else
@@ -559,7 +559,6 @@ Public Class FrTodoEdit
             End If
 
             If ChEndAfterD.Checked Then
-                TxOccurancesD.Text = rwTodoList.Occur.ToString
                 TxOccurancesD.Enabled = True
                 TxOccurances = TxOccurancesD.Text
             Else
@@ -568,7 +567,6 @@ Public Class FrTodoEdit
             End If
 
             If ChEndAfterW.Checked Then
-                TxOccurancesW.Text = rwTodoList.Occur.ToString
                 TxOccurancesW.Enabled = True
                 TxOccurances = TxOccurancesW.Text
             Else
@@ -622,6 +620,8 @@ Public Class FrTodoEdit
         TxPAN.ID = rwTodoList.IdPatient
         ChHighPriority.Checked = rwTodoList.TaskHigh
         CalDate = rwTodoList.TaskDate
+        oCalendar.SetDate(CalDate)
+        SetSmallCalendarText()
         FillTxText(TxTask, rwTodoList.TaskText, 240)
         ' While IsLoaded is False the pattern and End after Click handlers do nothing, so loading
         ' the row cannot trigger their resets of the day boxes.
