@@ -573,6 +573,7 @@ Public Class FrTransactionsClaim
 
     Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
         If e.KeyChar = Chr(Keys.Enter) Then 'ENTER
+            If Grid1.CurrentRowIndex = -1 Then Exit Sub
             EditItem()
         End If
     End Sub
