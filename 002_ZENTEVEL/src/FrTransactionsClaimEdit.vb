@@ -74,12 +74,12 @@ Public Class FrTransactionsClaimEdit
         CmPayer.Value = CInt(rwPayNBill("PNBTYPE2"))
         TxDate.Value = CDate(rwPayNBill("PNBDATE"))
         CmTransaction.Value = CInt(rwPayNBill("PNBTYPE"))
+        If CmTransaction.Value = CN_COPAY_5 Then CmCoPay.Value = CInt(rwPayNBill("IDCOPAY"))
         If CmTransaction.Value = 4 Then
             TxAmount.Value = -CDec(rwPayNBill("AMOUNT"))
         Else
             TxAmount.Value = CDec(rwPayNBill("AMOUNT"))
         End If
-        If CmTransaction.Value = CN_COPAY_5 Then CmCoPay.Value = CInt(rwPayNBill("IDCOPAY"))
         CmType.Value = CInt(rwPayNBill("IDPAYTYPE"))
         TxCheck.Text = CStr(rwPayNBill("CHECKNO"))
 
@@ -95,10 +95,10 @@ Public Class FrTransactionsClaimEdit
         ' LoadDetails must run before SetControls, because SetControls reads nIdTran1-6 to decide
         ' which detail boxes are editable.
         LoadDetails()
-        ' The user's saved preference replaces the ISDETAILS value that LoadDetails just set. When
-        ' it is checked, CalcTotals sets TxAmount to the detail sum, which is 0.00 if the row had
-        ' no details.
-        ChDetails.Checked = US.LsPaynAdjDetails
+        ' For new entries, the user's saved preference replaces the ISDETAILS value that LoadDetails
+        ' just set. When it is checked, CalcTotals sets TxAmount to the detail sum, which is 0.00 if
+        ' the row had no details.
+        If Mode = C_NEW Then ChDetails.Checked = US.LsPaynAdjDetails
         SetControls()
 
         ' This runs after SetControls so the locks are not overwritten during load.
@@ -197,9 +197,11 @@ Public Class FrTransactionsClaimEdit
 
         End If
 
-        ' Nothing in this form enables Save again once a document type is selected.
+        ' Save is disabled while a document type is selected.
         If CmTransaction.Value = CN_DOCUMENT_7 Then
             BtSave.Enabled = False
+        Else
+            BtSave.Enabled = SC.GetRight("ENPAYNADJ").CanEdit
         End If
     End Sub
     Private Function CheckData() As Boolean
@@ -255,7 +257,7 @@ Public Class FrTransactionsClaimEdit
             nIDCoPay = CmCoPay.Value
             ' The first character of the co-pay's third column is skipped before Val parses it.
             ' Val stops at the first non-numeric character and returns 0 if there is no number.
-            nCoPayAmo = CDec(Val(CStr(CmCoPay.ItemsCol3(CmCoPay.SelectedIndex)).Substring(1)))
+            nCoPayAmo = CDec(Val(Mid(CStr(CmCoPay.ItemsCol3(CmCoPay.SelectedIndex)), 2)))
         End If
 
         ' For other transaction types, IDCOPAY and COPAYAMO keep whatever the row already held.
