@@ -131,6 +131,7 @@ Public Class FrTypes
         Dim Id As Integer
 
         Typ = CmType.TextId
+        If Grid1.CurrentRowIndex = -1 Then Exit Sub
         Id = Grid1.Item(Grid1.CurrentRowIndex, 0)
         ' Only rows with a positive Id are edited, because Id 0 is what BtAdd_Click passes to
         ' FrTypesEdit to mean a new item.
