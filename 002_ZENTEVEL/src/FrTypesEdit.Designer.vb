@@ -86,7 +86,7 @@ Partial Class FrTypesEdit
         Me.LbCode.Name = "LbCode"
         Me.LbCode.Size = New System.Drawing.Size(45, 20)
         Me.LbCode.TabIndex = 0
-        Me.LbCode.Text = "Name:"
+        Me.LbCode.Text = "Code:"
         Me.LbCode.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'TxCode
