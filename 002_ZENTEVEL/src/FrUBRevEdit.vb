@@ -23,6 +23,7 @@ Public Class FrUBRevEdit
     End Sub
 
     Private Sub FormNew()
+        If UbRev Is Nothing Then Exit Sub
         Me.SuspendLayout()
         ' An Id of 0 marks a row not yet saved.
         If UbRev.Id = 0 Then Me.Text = "Edit New Revenue Code" Else Me.Text = "Edit Revenue Code"
