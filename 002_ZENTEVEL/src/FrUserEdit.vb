@@ -46,6 +46,7 @@ Partial Public Class FrUserEdit
         If LoadData() Then GridInit()
         Me.RePos()
         SetControls()
+        Me.ResumeLayout(False)
     End Sub
 
     Private Sub Form_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
@@ -340,7 +341,7 @@ Partial Public Class FrUserEdit
 #Region " Checking and Saving Data "
 
     Private Function CheckData() As Boolean
-        If Mode = Main.C_NEW AndAlso Main.DM.Users.ValueIsNotUnique("LOGINID", Trim(TxLoginId.Text), 0) Then
+        If Main.DM.Users.ValueIsNotUnique("LOGINID", Trim(TxLoginId.Text), IdUser) Then
             MsgBox("User ID " & Trim(TxLoginId.Text) & "  already exist, please enter another", Main.CStl(MsgBoxStyle.Exclamation), "Save New User")
             TxLoginId.Focus()
             Return False
