@@ -99,6 +99,7 @@ Public Class FrUsers
     Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
         ' Chr(13) is the Enter key, which opens the current user like a double-click.
         If e.KeyChar = Chr(13) Then
+            If Grid1.CurrentRowIndex = -1 Then Exit Sub
             EditItem()
         End If
     End Sub
