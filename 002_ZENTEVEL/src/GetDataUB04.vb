@@ -701,7 +701,7 @@ Public Class GetDataUB04
                 at.Add(CStr(rwService("DIAGCODE6")).Trim.ToUpper, "")
 
                 Service = New RptUB04Data.Service
-                Personal.oServices(i) = Service
+                Personal.oServices(i - (Personal.Page1500.ServLineFrom - 1)) = Service
 
                 Service.dServFrom = rwService.Item("SERVFROM")
 
@@ -908,12 +908,12 @@ Public Class GetDataUB04
             Personal.dOtherProcDate5 = rwMain.Item("PROC5DATE")
         End If
 
-        ' The lowest-ID SYSINFO row supplies the company. Substring(0, 20) needs NAME and CONTACT
-        ' to be at least 20 characters long.
+        ' The lowest-ID SYSINFO row supplies the company. NAME and CONTACT are cut to at most
+        ' 20 characters.
         Dim rwMyUnit As DataRow = DM.GetFirstRow("SYSINFO ORDER BY ID")
         If rwMyUnit IsNot Nothing Then
-            Personal.cCompanyName = CStr(rwMyUnit("NAME")).Substring(0, 20)
-            Personal.cContact = CStr(rwMyUnit("CONTACT")).Substring(0, 20)
+            Personal.cCompanyName = Strings.Left(CStr(rwMyUnit("NAME")), 20)
+            Personal.cContact = Strings.Left(CStr(rwMyUnit("CONTACT")), 20)
 
         End If
         Return Personal
