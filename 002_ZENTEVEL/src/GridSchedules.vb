@@ -569,9 +569,9 @@ Public Class GridSchedules
                                 ' row's top edge X must exceed GridColWidth-16, and the margin
                                 ' shrinks by one pixel for each pixel lower. With 17-pixel rows it
                                 ' closes at the bottom edge.
-                                If RelativeMouseLocation.Y >= MyParentTbProv.GridSelectedIndex * GridRowHeight And _
-                                   RelativeMouseLocation.Y <= (MyParentTbProv.GridSelectedIndex + 1) * GridRowHeight AndAlso _
-                                   RelativeMouseLocation.X > GridColWidth - 16 + (RelativeMouseLocation.Y - MyParentTbProv.GridSelectedIndex * GridRowHeight) Then
+                                If RelativeMouseLocation.Y >= cRow * GridRowHeight And _
+                                   RelativeMouseLocation.Y <= (cRow + 1) * GridRowHeight AndAlso _
+                                   RelativeMouseLocation.X > GridColWidth - 16 + (RelativeMouseLocation.Y - cRow * GridRowHeight) Then
                                     'аналог контрола labelHint, который выводит полный текст а всплывающем окне
                                     Dim labelFlToolTipLocation As Point
 
@@ -609,9 +609,9 @@ Public Class GridSchedules
                                         ' This is the same triangle test as the day view, but 40
                                         ' pixels wide, shifted down by the 25-pixel header and
                                         ' measured from the right edge of the hovered column.
-                                        If RelativeMouseLocation.Y >= MyParentTbProv.GridSelectedIndex * GridRowHeight + 25 And _
-                                           RelativeMouseLocation.Y <= (MyParentTbProv.GridSelectedIndex + 1) * GridRowHeight + 25 AndAlso _
-                                           RelativeMouseLocation.X > (MyParentTbProv.GridSelectedColumn + 1) * GridColWidth - 40 + (RelativeMouseLocation.Y - MyParentTbProv.GridSelectedIndex * GridRowHeight) Then
+                                        If RelativeMouseLocation.Y >= cRow * GridRowHeight + 25 And _
+                                           RelativeMouseLocation.Y <= (cRow + 1) * GridRowHeight + 25 AndAlso _
+                                           RelativeMouseLocation.X > (MyParentTbProv.GridSelectedColumn + 1) * GridColWidth - 40 + (RelativeMouseLocation.Y - cRow * GridRowHeight) Then
 
                                             'аналог контрола labelHint, который выводит полный текст а всплывающем окне
                                             Dim labelFlToolTipLocation As Point
@@ -950,7 +950,7 @@ Public Class GridSchedules
                 ' Both values are clamped at row 0, so paging near the start cannot go negative.
                 If MyParentTbProv.GridSelectedIndex < 0 Then MyParentTbProv.GridSelectedIndex = 0
                 If MyParentTbProv.GridSelectedIndex = 0 Then MyParentTbProv.GridTopIndex = 0
-                ScrollV.Value = MyParentTbProv.GridTopIndex
+                If ScrollV.Maximum > -1 Then ScrollV.Value = MyParentTbProv.GridTopIndex
             Case Keys.PageDown
                 ' PageDown mirrors PageUp: from the bottom visible row it moves a page, otherwise
                 ' it jumps to the bottom visible row.
@@ -965,7 +965,7 @@ Public Class GridSchedules
                 ' it to 0 when there are fewer rows than fit.
                 If MyParentTbProv.GridSelectedIndex = DataRowsMaxCount - 1 Then MyParentTbProv.GridTopIndex = DataRowsMaxCount - GridHeightRows
                 If MyParentTbProv.GridTopIndex < 0 Then MyParentTbProv.GridTopIndex = 0
-                ScrollV.Value = MyParentTbProv.GridTopIndex
+                If ScrollV.Maximum > -1 Then ScrollV.Value = MyParentTbProv.GridTopIndex
             Case Keys.Down
                 If MyParentTbProv.GridSelectedIndex < DataRowsMaxCount - 1 Then
                     MyParentTbProv.GridSelectedIndex = MyParentTbProv.GridSelectedIndex + 1
