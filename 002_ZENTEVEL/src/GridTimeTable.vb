@@ -380,7 +380,7 @@ Public Class GridTimeTable
         Dim iCol As Integer = Int((pt.X - Col1Width - 3) / (DataColWidth + 2))
         ' This is a visible row number, not a data index; y = 60 gives (60-43)/17 = 1.
         Dim iIndex As Integer = Int((pt.Y - HeaderHeight - 3) / DataRowHeight)
-        If iIndex > -1 And iIndex < arData.Count Then
+        If iIndex > -1 And iIndex + GridTopIndex < arData.Count Then
 
             If iCol < 0 Then 'Col1Width
                 GridSelectedIndex = iIndex + GridTopIndex
@@ -548,6 +548,7 @@ Public Class GridTimeTable
                 Return MyBase.ProcessCmdKey(msg, keyData)
         End Select
 
+        ScrollH.Value = CurCol + 1
         Me.Invalidate()
         Return True
 
