@@ -299,6 +299,8 @@ Public Class Icons
        Public BtSignature_A As Image = RM.GetImage("BTSIGNATURE_A_16x16_256.ICO")
        Public Ebc_A As Image = RM.GetImage("EBC_A_16x16_256.ICO")
 
+	Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
 	''' <summary>
 	''' This converts any loaded image into a window icon. oImage must not be Nothing, because
 	''' the Bitmap constructor throws before a handle is made. Each call creates a new icon
@@ -310,9 +312,14 @@ Public Class Icons
 		' icon.
 		Dim b As Bitmap = New Bitmap(oImage)
 		Dim h As IntPtr = b.GetHicon
-		' The returned Icon wraps the handle made on the line above, and every call returns a
-		' separate Icon object.
-		Dim ret As Icon = Icon.FromHandle(h)
+		b.Dispose()
+		' The returned Icon owns a copy of the handle made above, which is then destroyed, and
+		' every call returns a separate Icon object.
+		Dim tmp As Icon = Icon.FromHandle(h)
+		Dim ret As Icon = CType(tmp.Clone(), Icon)
+		tmp.Dispose()
+		' DestroyIcon is in user32, which only Windows has.
+		If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(h)
 		Return ret
 	End Function
 
