@@ -38,8 +38,10 @@ Public Class Notes
             arN.ItemLast.Note = CStr(dv.Item(k)("NOTE")).Trim
             ' FILEFNAME holds folder and file name together and is split back into the two fields
             ' here.
-            arN.ItemLast.FilePath = ZENTEVEL.Main.CheckFolderPath(IO.Path.GetDirectoryName(CStr(dv.Item(k)("FILEFNAME"))).Trim)
-            arN.ItemLast.FileName = IO.Path.GetFileName(CStr(dv.Item(k)("FILEFNAME"))).Trim
+            If CStr(dv.Item(k)("FILEFNAME")).Trim <> "" Then
+                arN.ItemLast.FilePath = ZENTEVEL.Main.CheckFolderPath(IO.Path.GetDirectoryName(CStr(dv.Item(k)("FILEFNAME"))).Trim)
+                arN.ItemLast.FileName = IO.Path.GetFileName(CStr(dv.Item(k)("FILEFNAME"))).Trim
+            End If
             arN.ItemLast.IsNew = False
         Next
 
@@ -86,6 +88,7 @@ Public Class Notes
         If Note.Id <> 0 Then
             DM.Execute("delete from NOTES where ID=" & Note.Id.ToString)
         End If
+        Return True
     End Function
 
     Public Function SaveRow(ByVal Note As arNotes.drNote) As Boolean
@@ -112,6 +115,8 @@ Public Class Notes
                 cmd.ExecuteNonQuery()
             Catch e As Exception
                 MsgBox(CS_SAVINGERROR & vbCr & e.ToString & vbCr & "Command: " & cSQL)
+                cmd.Dispose()
+                Note.Id = 0
                 Return False
             End Try
             cmd.Dispose()
@@ -131,6 +136,7 @@ Public Class Notes
                 cmd.ExecuteNonQuery()
             Catch e As Exception
                 MsgBox(CS_SAVINGERROR & vbCr & e.ToString & vbCr & "Command: " & cSQL)
+                cmd.Dispose()
                 Return False
             End Try
             cmd.Dispose()
