@@ -38,10 +38,10 @@ Public Class NumericUpDownCell
         Dim ctl As NumericUpDownEditingControl = CType(DataGridView.EditingControl, NumericUpDownEditingControl)
         Try
             ' A DBNull or non-numeric cell value, or a number outside 0 to 3, throws here. The
-            ' exception is swallowed, so the spinner keeps the value it already holds.
+            ' spinner then starts from the cell's default new-row value.
             ctl.Value = CInt(Me.Value)
         Catch ex As Exception
-
+            ctl.Value = CInt(Me.DefaultNewRowValue)
         End Try
 
     End Sub
