@@ -19,11 +19,11 @@ Public Class PartNotes
         rw1 = Main.DM.Patient.GetRowById1(IdPatient)
         rw2 = Main.DM.Patient.GetRowById2(IdPatient)
         ' rwReferring may be Nothing; Save then writes blank lines for the physician fields.
-        rwReferring = Main.DM.Phys.GetRowById(CInt(rw2("IDPHYSREF")))
+        If rw2 IsNot Nothing Then rwReferring = Main.DM.Phys.GetRowById(CInt(rw2("IDPHYSREF")))
     End Sub
 
     Public Function Save() As Boolean
-        Dim nWriter As StreamWriter
+        Dim nWriter As StreamWriter = Nothing
         Dim s As String
         ' Returns before the delete, so an existing file is kept when either patient row is
         ' missing.
@@ -85,6 +85,7 @@ Public Class PartNotes
             End If
             nWriter.Close()
         Catch ex As Exception
+            If nWriter IsNot Nothing Then nWriter.Close()
             nWriter = Nothing
             MsgBox("Cannot save file: " & SI.PartFile & Chr(13) & ex.ToString, MsgBoxStyle.Critical, C_MED)
             Return False
