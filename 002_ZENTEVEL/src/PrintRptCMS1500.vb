@@ -742,7 +742,7 @@ Public Class PrintRptCMS1500
                         End If
                         ' Right(cProcCode, 5) keeps the last five characters, so "0099213" prints
                         ' as "99213". Codes of five characters or fewer print whole.
-                        Me.MyParent.DrawField(252, OLdPos, 495, OLdPos + RowHeight - 30, ContentAlignment.MiddleLeft, Right(nService.cProcCode, 5) & "-" & str1, FN.FnCourier9)
+                        Me.MyParent.DrawField(252, OLdPos - SuppLineOffset, 495, OLdPos + RowHeight - SuppLineOffset, ContentAlignment.MiddleLeft, Right(nService.cProcCode, 5) & "-" & str1, FN.FnCourier9)
                         Me.MyParent.DrawField(252, OLdPos, 495, OLdPos + RowHeight, ContentAlignment.MiddleLeft, str2, FN.FnCourier9)
                     Else
                         'Starts Column 4 Procedures 
@@ -878,7 +878,7 @@ Public Class PrintRptCMS1500
                     Me.MyParent.DrawField(773, 932, 798, ContentAlignment.MiddleLeft, GetCents(data.nBalance), OFontNormal)
                 Else
                     ' On a continued page the balance uses the SubPage amount in the same columns.
-                    Me.MyParent.DrawField(707, 932, 766, ContentAlignment.MiddleRight, Int(data.nBalanceSubPage).ToString("###,##0"), OFontNormal)
+                    Me.MyParent.DrawField(707, 932, 772, ContentAlignment.MiddleRight, Int(data.nBalanceSubPage).ToString("###,##0"), OFontNormal)
                     Me.MyParent.DrawField(773, 932, 798, ContentAlignment.MiddleLeft, GetCents(data.nBalanceSubPage), OFontNormal)
                 End If
             ElseIf data.Page1500.ServLinesCount < 7 Then
