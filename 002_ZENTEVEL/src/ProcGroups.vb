@@ -102,6 +102,7 @@ Public Class ProcGroups
     Public Function DeleteProcGroup(ByVal ProcGroup As arProcGroups.drProcGroup) As Boolean
         If ProcGroup.Id <> 0 Then
             DM.Execute("delete from ProcGroup where ID=" & ProcGroup.Id.ToString)
+            Return True
         End If
     End Function
 
