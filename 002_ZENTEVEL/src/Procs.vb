@@ -113,6 +113,7 @@ Public Class Procs
     Public Function DeleteProc(ByVal Proc As arProcs.drProc) As Boolean
         If Proc.Id <> 0 Then
             DM.Execute("delete from PROCCODE where ID=" & Proc.Id.ToString)
+            Return True
         End If
     End Function
 
