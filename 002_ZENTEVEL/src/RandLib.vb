@@ -10,7 +10,7 @@ Public Class RandLib
     Dim nLenSpaces As Integer = lMaxLen - RndLen
     Dim RetStr As String = GetRndString(RndLen)
     Dim K As Integer
-    For K = 0 To nLenSpaces
+    For K = 0 To nLenSpaces - 1
       RetStr &= " "
     Next
     Return RetStr
@@ -23,7 +23,7 @@ Public Class RandLib
     Dim RetStr As String = GetRndABCString(RndLen)
 
     Dim K As Integer
-    For K = 0 To nLenSpaces
+    For K = 0 To nLenSpaces - 1
       RetStr &= " "
     Next
     Return RetStr
@@ -32,7 +32,7 @@ Public Class RandLib
   Public Function GetRndABCString(ByVal nLen As Integer) As String
     Dim RetString As String = ""
     Dim i As Integer
-    For i = 0 To nLen
+    For i = 0 To nLen - 1
       RetString &= GetRndABCChar()
     Next
     Return RetString
@@ -40,7 +40,7 @@ Public Class RandLib
   Public Function GetRndString(ByVal nLen As Integer) As String
     Dim RetString As String = ""
     Dim i As Integer
-    For i = 0 To nLen
+    For i = 0 To nLen - 1
       RetString &= GetRndChar()
     Next
     Return RetString
@@ -70,12 +70,12 @@ Public Class RandLib
   End Function
 
   Public Function GetRndABCChar() As String
-    Dim lRetRnd As String = Chr(GetRndInteger(65, 90))
+    Dim lRetRnd As String = Chr(GetRndInteger(65, 91))
     Return lRetRnd
   End Function
 
   Private Function GetRndNumericChar() As String
-    Dim lRetRnd As String = Chr(GetRndInteger(48, 57))
+    Dim lRetRnd As String = Chr(GetRndInteger(48, 58))
     Return lRetRnd
   End Function
 
