@@ -105,7 +105,7 @@ Public Class ReIndex
 
         'set code page 3
         If Not DBFSetCodePage(TempTableFullName, 3) Then Return False
-        CType(lo, FrReindex).ProgBarRefresh(66, 100)
+        CType(lo, FrReindex).ProgBarRefresh(45, 100)
 
         'populate data to temp table
         If Not _CopyDataToTempTable(TableName, TempTableName) Then Return False
@@ -369,7 +369,7 @@ Public Class ReIndex
 
             Try
                 Err = False
-                fs = New FileStream(FullFileName, FileMode.OpenOrCreate, _
+                fs = New FileStream(FullFileName, FileMode.Open, _
                                     FileAccess.ReadWrite, FileShare.ReadWrite)
 
             Catch OpenEx As Exception
