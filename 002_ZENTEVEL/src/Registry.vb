@@ -38,6 +38,7 @@ Public Class Registry : Implements System.IDisposable
     Dim rKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sKey)
     If Not rKey Is Nothing Then
       sValue = CStr(rKey.GetValue(sNameValue))
+      rKey.Close()
     Else
       If IsShowMsg Then ms("Cannot find key: " & sKey, "Read Registry Info")
     End If
@@ -51,6 +52,7 @@ Public Class Registry : Implements System.IDisposable
     Dim rKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(sKey)
     If Not rKey Is Nothing Then
       sValue = CStr(rKey.GetValue(sNameValue))
+      rKey.Close()
     Else
       If IsShowMsg Then ms("Cannot find HKLM key: " & sKey, "Read Registry Info")
     End If
@@ -84,6 +86,8 @@ Public Class Registry : Implements System.IDisposable
       End If
     Catch ex As Exception
       Return False
+    Finally
+      If Not rKey Is Nothing Then rKey.Close()
     End Try
 
   End Function
@@ -102,6 +106,7 @@ Public Class Registry : Implements System.IDisposable
     Else
       RegOrg = CStr(rKey.GetValue(ValueRegOrg))
     End If
+    rKey.Close()
     Return RegOrg
   End Function
 
@@ -115,6 +120,7 @@ Public Class Registry : Implements System.IDisposable
     Else
       RegOwner = CStr(rKey.GetValue(ValueRegOwner))
     End If
+    rKey.Close()
     Return RegOwner
   End Function
 
