@@ -898,6 +898,7 @@ SkipToDownPrint:
                         bPrinted = False
                         ' The jump skips the checkbox read below, so bRecordTransaction keeps
                         ' its previous value on this path.
+                        frLook.Dispose()
                         GoTo SkipToDownPrint ''out
                     Case DialogResult.No    'Tertiary
                         bNextStep = True
@@ -1024,10 +1025,10 @@ SkipToDownPrint:
                 cnt.IdPatient = Claims(i).Id
                 cnt.IdsClaims = Claims(i).Claims
                 cnt.ServLinesCount = Total
-                ' ServPagesCount is 1 plus the whole part of Total / 6. For example, 13 lines
-                ' give 1 + 2 = 3, and 7 lines give 1 + 1 = 2. The value is computed here and
+                ' ServPagesCount is Total / 6 rounded up. For example, 13 lines give 3, 12
+                ' lines give 2, and 7 lines give 2. The value is computed here and
                 ' not counted from the loop, so it is the same on every page of the group.
-                cnt.ServPagesCount = 1 + CInt(Int(Total / 6))
+                cnt.ServPagesCount = CInt(Int((Total + 5) / 6))
                 cnt.ServLineFrom = k
                 ' ServSubPage numbers the pages within one patient group as 1, 2, 3 and so on.
                 ' It restarts at 1 for each group.
@@ -1142,7 +1143,11 @@ SkipToDownPrint:
                     IdSins = CInt(rowClaim("TIIDINSUR"))
                 End If
             Else
-                idphysprov = CInt(rowClaim("PIIDINSUR"))    'insurance company primary for priority insurance
+                If TypeOf (rowClaim("PIIDINSUR")) Is System.DBNull Then
+                    idphysprov = 0
+                Else
+                    idphysprov = CInt(rowClaim("PIIDINSUR"))    'insurance company primary for priority insurance
+                End If
                 If TypeOf (rowClaim("SIIDINSUR")) Is System.DBNull Then
                     IdSins = 0
                 Else
