@@ -818,18 +818,21 @@ Public Class Reports
                         prm.aPatientIDs = frPat.aPatientIDs
                         IsSet = True
                     End If
+                    frPat.Dispose()
                 Else
                     Dim fr2 As New FrLabels4Insurance
                     If fr2.ShowDialog = DialogResult.OK Then
                         prm.aInsuranceData = fr2.aInsuranceData
                         IsSet = True
                     End If
+                    fr2.Dispose()
                 End If
                 If IsSet Then
                     rpData = New RptLabelsData
                     If rpData.LoadData(prm) Then
                         Dim rpt As New Global.ZENTEVEL.RptLabels(rpData, prm)
                         rpt.Show()
+                        RunReport = True
                     End If
                 End If
             End If
