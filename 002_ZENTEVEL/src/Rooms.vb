@@ -62,6 +62,16 @@ Public Class Rooms
 
 
             cmd.Execute()
+        Else
+            cmd = New SQL("update PHYS set CODE=?,LASTNAME=?,PROVIDER=?,ROOM=? where ID=?")
+
+            cmd.AddString("@CODE", Room.Code)
+            cmd.AddString("@LASTNAME", Room.Name)
+            cmd.AddBoolean("@PROVIDER", Room.IsProvider)
+            cmd.AddBoolean("@ROOM", Room.IsRoom)
+            cmd.AddInteger("@ID", Room.Id)
+
+            cmd.Execute()
         End If
         Return True
     End Function
