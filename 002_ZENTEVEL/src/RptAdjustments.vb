@@ -49,8 +49,9 @@ Public Class FrRptAdjustments
         Me.Cursor = Cursors.WaitCursor
         If Me.SaveData() = False Then Main.WaitDelete() : Exit Sub
 
-        Dim Report As New RptAdjustments(Me.Params)
-        Call Report.RunReport()
+        Using Report As New RptAdjustments(Me.Params)
+            Call Report.RunReport()
+        End Using
         Me.Cursor = Cursors.Default
         Me.Close()
     End Sub
@@ -201,6 +202,11 @@ Public Class RptAdjustments
                             End If
                             Me.IsFirstPageHeader = False
                             Me.CurY += 10
+                            If Me.CurY + 20 > 950 Then
+                                Me.CurPage += 1
+                                Me.RepSys.AddPage()
+                                Me.Print_PageHeader(Me.CurPage, Me.oData.Tables(0).Rows(0))
+                            End If
                             ' Each insurer gets its own SUBTITLE3 line above its table.
                             ' Print_PageHeader leaves SUBTITLE3 out in this mode.
                             Me.RepSys.AddText(Me.LnX1, 700, Me.CurY, Me.oData.Tables(0).Rows(0)("SUBTITLE3"), "L", "4")
