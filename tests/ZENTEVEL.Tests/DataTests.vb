@@ -211,6 +211,22 @@ Public Class DataTests
         Assert.False(New DbfFixer().FixTable("NOSUCHTABLE", DbfDataPath))
     End Sub
 
+    ' Issue 29: a partial record at the end (an append cut short) is not counted as a record.
+    <Fact>
+    Public Sub DbfFixerLeavesOutAPartialRecordAtTheEnd()
+        AddPatient("FIXCUT")
+        Dim sFile As String = DbfDataPath & "PATIENT1.DBF"
+        Dim b As Byte() = ReadDbf("PATIENT1")
+        Using fs As New FileStream(sFile, FileMode.Append, FileAccess.Write)
+            fs.Write(New Byte(RecordLen(b) - 3) {}, 0, RecordLen(b) - 2)
+        End Using
+        Dim oFixer As New DbfFixer
+        Assert.True(oFixer.FixTable("PATIENT1", DbfDataPath))
+        oFixer.Dispose()
+        Assert.Equal(BitConverter.ToInt32(b, 4), BitConverter.ToInt32(File.ReadAllBytes(sFile), 4))
+        File.WriteAllBytes(sFile, b)
+    End Sub
+
     ' Issue 21: a fee with cents, saved after one of whole dollars, reads back with its cents
     ' once the table is loaded again (the next start; CloseConnection releases the tables).
     <Fact>

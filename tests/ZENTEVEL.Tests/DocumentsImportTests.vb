@@ -206,6 +206,17 @@ Public Class DocumentsImportTests
         Assert.Equal(nBefore, DM.GetData("select ID from PATIENT1").Count)
     End Sub
 
+    ' Issue 29: Partners keeps a file path with an apostrophe as typed.
+    <Fact>
+    Public Sub PartnersKeepsAPathWithAnApostrophe()
+        SI.PartFile = Folder & "EXPPARTNER.TXT"
+        Dim frP As New FrPartners
+        frP.Show()
+        frP.TxPartFile.Text = Folder & "O'NEILL.TXT"
+        frP.BtSave.PerformClick()
+        Assert.Equal(Folder & "O'NEILL.TXT", New SysInfo().PartFile)
+    End Sub
+
     ' Job 7: Partners keeps its options; Network opens on the data folder; a provider's data in use
     ' lists its patient.
     <Fact>
