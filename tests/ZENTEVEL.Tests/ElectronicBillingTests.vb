@@ -77,9 +77,9 @@ Friend Module EBFixture
 
     ''' <summary>
     ''' A CMS-1500 claim to the electronic insurance with one line of 99213 (the first charge) and
-    ''' 85025 lines for the others, all on dDos.
+    ''' 85025 lines for the others, all on dDos, or each nDayStep days after the one before.
     ''' </summary>
-    Private Function AddClaim(ByVal IdPatient As Integer, ByVal dDos As Date, ByVal aCharges() As Decimal) As Integer
+    Friend Function AddClaim(ByVal IdPatient As Integer, ByVal dDos As Date, ByVal aCharges() As Decimal, Optional ByVal nDayStep As Integer = 0) As Integer
         Dim dTotal As Decimal = 0
         For Each d As Decimal In aCharges
             dTotal += d
@@ -88,7 +88,7 @@ Friend Module EBFixture
                                         "TOTALCHARG", dTotal, "ANESFROM", "  :  ", "ANESTO", "  :  ")
         For i As Integer = 0 To aCharges.Length - 1
             AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", If(i = 0, IdProc1, IdProc2), "IDDIAGNOS", IdDiag1, _
-                   "IDSERVPL", IdServPl, "SERVFROM", dDos, "SERVTO", dDos, "UNITSCHARG", aCharges(i), "UNITSDAYS", 1D)
+                   "IDSERVPL", IdServPl, "SERVFROM", dDos.AddDays(i * nDayStep), "SERVTO", dDos.AddDays(i * nDayStep), "UNITSCHARG", aCharges(i), "UNITSDAYS", 1D)
         Next
         DM.UpdateClaimBalances(IdClaim, IdPatient)
         Return IdClaim
@@ -258,6 +258,28 @@ Public Class ElectronicBillingTests
         Assert.Contains(aSeg, Function(a) a(0) = "NM1" AndAlso a(1) = "PR" AndAlso a(9) = "PAYER01")
     End Sub
 
+    ' The Medicare file names the claim's supervising provider in its supervising provider NM1
+    ' (DQ), not the rendering provider.
+    <Fact>
+    Public Sub WriteMedicareSupervisingProvider()
+        EBFixture.Init()
+        Dim IdSup As Integer = ClaimsFixture.AddRow("PHYS", "CODE", "EBSUP", "LASTNAME", "Hart", "FIRSTNAME", "Sam", "PROVIDER", True, "TAXID", "369876543")
+        Dim IdClaim As Integer = AddClaim(IdPatE, New Date(2024, 5, 2), New Decimal() {100D})
+        DM.Execute("update CLAIMS set IDSVPROV=" & IdSup.ToString & " where ID=" & IdClaim.ToString)
+        Dim sFile As String = Path.Combine(StartFixture.DataDir, "MED837S.TXT")
+        Dim oFile As New EB_Medicare.ElectronicFileData
+        oFile.Load(New Integer() {IdClaim}, EB_Medicare.TransactionType.Original, PRIMARY, EBFixture.Medicare)
+        Using fs As New FileStream(sFile, FileMode.Create)
+            Dim oOut As IO.StreamWriter = New ElectronicStreamWriter(fs)
+            oFile.Write(oOut)
+            oOut.Flush()
+        End Using
+
+        Dim aDQ As List(Of String()) = Segments(sFile).FindAll(Function(a) a(0) = "NM1" AndAlso a(1) = "DQ")
+        Assert.NotEmpty(aDQ)
+        Assert.All(aDQ, Sub(a) Assert.Equal("Hart", a(3)))
+    End Sub
+
     ' Reprocess: once sent (EPROCESSED) the claims are listed for reprocessing; one of them is
     ' picked and written again as a resubmission (BHT purpose 18) with its one CLM.
     <Fact>
@@ -343,6 +365,37 @@ Public Class ElectronicBillingTests
         Assert.Equal(80D, CDec(dvPay(0)("AMOUNT")))
         Assert.True(CBool(dvPay(0)("ISEPAID")))
         Assert.Equal(dBefore - 80D, DM.GetClaimBalance(IdClaim2))
+    End Sub
+
+
+    ' Import an 835 whose service lines have their own dates, leave out the optional units paid
+    ' and carry two adjustment reasons in one CAS: each line is posted to its transaction and
+    ' the adjustment row holds both amounts of a line.
+    <Fact>
+    Public Sub ImportElectronicPaymentWithAdjustments()
+        EBFixture.Init()
+        Dim IdClaim As Integer = AddClaim(IdPatE, New Date(2024, 4, 1), New Decimal() {100D, 25D}, 1)
+        Dim sFile As String = Path.Combine(StartFixture.DataDir, "ERA835A.TXT")
+        File.WriteAllText(sFile, _
+            "ISA*00*          *00*          *ZZ*RCV01          *ZZ*SUB01          *240410*1200*U*00401*000000002*0*P*:~" & _
+            "GS*HP*RCV01*SUB01*20240410*1200*2*X*004010X091A1~ST*835*0002~" & _
+            "BPR*I*105*C*CHK************20240410~TRN*1*55502*1999999999~REF*2U*PAYER01~" & _
+            "N1*PR*EB Insurance~N1*PE*Stone Eve*FI*361234567~LX*1~" & _
+            "CLP*" & PANE & "*1*125*105*0*MC*CLAIM3~NM1*QC*1*BILLING*BELLA****MI*EB555~" & _
+            "SVC*HC:99213*100*90~DTM*472*20240401~CAS*CO*45*6*1*253*4~" & _
+            "SVC*HC:85025*25*15~DTM*472*20240402~CAS*CO*45*10~" & _
+            "SE*16*0002~GE*1*2~IEA*1*000000002~")
+
+        Dim Params As Hashtable = EP.GetGeneralData(sFile)
+        Dim Claims As epClaim = EP.GetClaimsData(sFile, Nothing)
+        Assert.NotNull(Claims)
+        Assert.Equal(IdClaim, Claims(0).IdClaim)
+        Assert.True(EP.SavePayAndAdj(Claims, Params))
+        Dim dvAdj As DataView = DM.GetData("select AMOUNT, SUMDET1, SUMDET2 from PAYNADJ where IDCLAIMS=" & IdClaim.ToString & " and PNBTYPE=" & CN_ADJUSTMENTS_3.ToString)
+        Assert.Equal(1, dvAdj.Count)
+        Assert.Equal(20D, CDec(dvAdj(0)("AMOUNT")))
+        Assert.Equal(10D, CDec(dvAdj(0)("SUMDET1")))
+        Assert.Equal(10D, CDec(dvAdj(0)("SUMDET2")))
     End Sub
 
 End Class
