@@ -415,4 +415,27 @@ Public Class ClaimsTests
         Assert.Equal(2, DM.GetData("select ID from TRANSACT where IDCLAIMS=" & aIds(aIds.Count - 1).ToString).Count)
     End Sub
 
+    ' Job 10: Add on a claim that has a line: the new lines take that line's type of service, not
+    ' the provider's default.
+    <Fact>
+    Public Sub AddedLinesTakeTheFirstLinesTypeOfService()
+        ClaimsFixture.Init()
+        Dim IdServTp As Integer = CInt(DM.GetDataRow("select ID from SERVTP")("ID"))
+        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 6, 10), "TOTALCHARG", 100D, "IDDIAGNOS1", IdDiag1, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        AddRow("TRANSACT", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "IDDIAGNOS", IdDiag1, "IDSERVTP", IdServTp, "SERVFROM", New Date(2024, 6, 10), "SERVTO", New Date(2024, 6, 10), "UNITSCHARG", 100D, "UNITSDAYS", 1D)
+        Dim fr As New FrClaimEdit(IdClaim)
+        RF.Run(fr)
+        Dim IdShown As Integer = -1
+        Using oAnswer As New ModalAnswer(Sub(f)
+                                             Dim fe As FrClaimsEdit6Tran = TryCast(f, FrClaimsEdit6Tran)
+                                             If fe Is Nothing Then Return
+                                             IdShown = fe.CmServTp.Value
+                                             fe.BtCancel.PerformClick()
+                                         End Sub)
+            fr.BtAdd.PerformClick()
+        End Using
+        fr.Close()
+        Assert.Equal(IdServTp, IdShown)
+    End Sub
+
 End Class

@@ -305,6 +305,12 @@ Public Class SetupTablesTests
     <Fact>
     Public Sub AdmissionTypes()
         WorkScreen(Function() OpenForm(New FrAdmTypes), FillCodeName("TxName"), "A1", "A2", "Code A1  already exist, please enter another")
+        ' An edited type is refused a code another type has.
+        Dim fr As Form = OpenForm(New FrAdmTypes)
+        Add(fr, FillCodeName("TxName")("A3", "Three A3"))
+        SelectRow(fr, "A3")
+        Refused(fr, FillCodeName("TxName")("A1", "Three A3"), "Code A1  already exist, please enter another", "BtEdit")
+        fr.Close()
     End Sub
 
     <Fact>
