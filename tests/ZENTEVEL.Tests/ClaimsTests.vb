@@ -438,4 +438,27 @@ Public Class ClaimsTests
         Assert.Equal(IdServTp, IdShown)
     End Sub
 
+    ' Job 10: the claim's Print with both reports checked, for an insurance the patient has no
+    ' details of: the HCFA form is skipped, and the statement is still shown.
+    <Fact>
+    Public Sub ClaimPrintShowsTheStatementWithoutInsuranceDetails()
+        ClaimsFixture.Init()
+        Dim IdOther As Integer = AddRow("INSUR", "CODE", "CLMOTH", "NAME", "Other Insurance", "BILLTYPE", "Paper")
+        Dim IdClaim As Integer = AddClaim1500(New Date(2024, 7, 8))
+        Dim fr As New FrClaimPrt(IdPatient, IdClaim, IdOther, True)
+        fr.Show()
+        Dim IsStatement As Boolean = False
+        Using oAnswer As New ModalAnswer(Sub(f)
+                                             If Not TypeOf f Is FrRptStatements Then Return
+                                             IsStatement = True
+                                             f.Close()
+                                         End Sub)
+            fr.ChIsHCFA1500.Checked = True
+            fr.ChIsStatements.Checked = True
+            fr.BtPrint.PerformClick()
+        End Using
+        Assert.True(IsStatement)
+        Assert.True(fr.IsDisposed)
+    End Sub
+
 End Class
