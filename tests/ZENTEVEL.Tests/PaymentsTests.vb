@@ -317,6 +317,24 @@ Public Class PaymentsTests
         Assert.Equal("R-15", CStr(rw("CHECKNO")).Trim)
     End Sub
 
+    ' Issue 29: a credit that was partly used keeps what is left of it when it is edited and
+    ' saved (the edit used to set BALANCE back to the whole AMOUNT).
+    <Fact>
+    Public Sub EditingAUsedCreditKeepsItsBalance()
+        Dim IdPatient As Integer = NewPatient("Creditedit")
+        Dim IdCredit As Integer = NewCredit(IdPatient, 40D)
+        ' 15 of the credit paid a claim.
+        DM.Execute("update COPAY set BALANCE=25 where ID=" & IdCredit.ToString)
+        Dim fr As New FrCopayEdit(IdCredit, IdPatient, "7001", "Creditedit, Pat", "03/04/1975")
+        fr.Show()
+        fr.TxCheck.Text = "C-40"
+        fr.BtSave.PerformClick()
+        Dim rw As DataRow = DM.CoPay.GetRowById2(IdCredit)
+        Assert.Equal(40D, CDec(rw("AMOUNT")))
+        Assert.Equal(25D, CDec(rw("BALANCE")))
+        Assert.Equal(IdPatient, CInt(rw("IDPATIENT")))
+    End Sub
+
     ' Job 12: a check entered in Checks pays a claim; the check's balance keeps what is left.
     <Fact>
     Public Sub CheckPaysAClaim()

@@ -190,6 +190,23 @@ Public Class SchedulesTests
         Assert.Contains("holiday", SH.CheckBooking(oDay, 600, 615, 0))
     End Sub
 
+    ' Issue 29: Holidays, a name entered, then the same month a year on and another name: each
+    ' is kept on its own date.
+    <Fact>
+    Public Sub HolidaysOfTheSameMonthInTwoYears()
+        SchInit()
+        Dim d As Date = Monday(11)
+        Dim f As New FrHolidays
+        f.Show()
+        f.oCalendar.SetDate(d)
+        f.TxName.Text = "This Year"
+        f.oCalendar.SetDate(d.AddYears(1))
+        f.TxName.Text = "Next Year"
+        f.Close()
+        Assert.Equal("This Year", SH.GetHolidayName(d))
+        Assert.Equal("Next Year", SH.GetHolidayName(d.AddYears(1)))
+    End Sub
+
     ' Schedules [82]: two appointments of two patients on one day, seen by day, week and
     ' provider; one is moved, the other deleted; a taken time is refused.
     <Fact>
