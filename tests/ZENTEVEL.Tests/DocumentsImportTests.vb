@@ -217,6 +217,21 @@ Public Class DocumentsImportTests
         Assert.Equal(Folder & "O'NEILL.TXT", New SysInfo().PartFile)
     End Sub
 
+    ' Issue 29: the claims list of a letter (FrDocsClaims) is refreshed after the patient's last
+    ' service line is gone.
+    <Fact>
+    Public Sub LetterClaimsListRefreshesWithNoServiceLeft()
+        Dim nIdPatient As Integer = SavePatient("Dunn", "Dora", "DOCDUNN", 0)
+        Dim nIdProc As Integer = PaymentsFixture.AddRow("PROCCODE", "CODE", "99212", "NAME", "Office visit")
+        Dim nIdTran As Integer = PaymentsFixture.AddRow("TRANSACT", "IDPATIENT", nIdPatient, "IDPROCCODE", nIdProc, "SERVFROM", New Date(2023, 5, 2))
+        Dim fr As New FrDocsClaims(nIdPatient, "Dunn, Dora")
+        fr.Show()
+        Assert.True(fr.BtNext.Enabled)
+        DM.Execute("delete from TRANSACT where ID=" & nIdTran.ToString)
+        Assert.Null(Record.Exception(Sub() fr.ReLoadData()))
+        fr.Close()
+    End Sub
+
     ' Job 7: Partners keeps its options; Network opens on the data folder; a provider's data in use
     ' lists its patient.
     <Fact>
