@@ -236,6 +236,22 @@ Public Class PaymentsTests
         Assert.Equal(-10D, CDec(dv(1)("AMOUNT")))
     End Sub
 
+    ' Job 12: a patient's payment on a claim not billed to the patient, kept with Save in the
+    ' form's question, is written to the audit trail as every other save is.
+    <Fact>
+    Public Sub NotBilledPaymentIsAudited()
+        Dim IdPatient As Integer = NewPatient("Notbilled")
+        Dim IdClaim As Integer = NewClaim(IdPatient, 100D)
+        DM.Execute("update CLAIMS set NOTBILLPAT=.T. where ID=" & IdClaim.ToString)
+        Dim fr As FrPatPaynAdj = OpenPayments(IdPatient)
+        OnModal = Sub(f) If TypeOf f Is FrSaveNotBillPat Then CType(f, FrSaveNotBillPat).BsBtSave1.PerformClick()
+        Post(fr, CN_PATIENT_3, CN_PAYMENT_1, 30D, CN_CASH_1)
+        OnModal = Nothing
+        fr.Close()
+        Assert.Equal(70D, ClaimBalanceOf(IdClaim))
+        Assert.Equal(1, DM.GetData("select ID from AUDITTRAIL where IDPATIENT=" & IdPatient.ToString).Count)
+    End Sub
+
     ' Job 12: a payment with no amount is refused with the form's own message and posts nothing.
     <Fact>
     Public Sub PaymentWithNoAmountIsRefused()
@@ -516,6 +532,28 @@ Public Class PaymentsTests
         fr.BtSave.PerformClick()
         Assert.Equal(35D, ClaimBalanceOf(IdClaim1))
         Assert.Equal(15D, ClaimBalanceOf(IdClaim2))
+        Assert.Equal(50D, PatientBalance(IdPatient))
+    End Sub
+
+    ' Balance rule: an amount that does not divide evenly among the claims is split in whole
+    ' cents, one claim taking the cent left over, so the posted rows add up to the amount.
+    <Fact>
+    Public Sub BatchPaymentSplitsInWholeCents()
+        Dim IdPatient As Integer = NewPatient("Batchcents")
+        Dim aIdClaim() As Integer = {NewClaim(IdPatient, 50D), NewClaim(IdPatient, 50D), NewClaim(IdPatient, 50D)}
+        Dim fr As New FrPaynAdjBatch(IdPatient)
+        fr.Show()
+        fr.CmPayer.Value = CN_PRIMARY_1
+        fr.CmTransaction.Value = CN_PAYMENT_1
+        fr.CmPMType.Value = CN_CHECK_2
+        fr.TxAmount.Value = 100D
+        fr.BtSave.PerformClick()
+        Dim aAmount As New List(Of Decimal)
+        For Each IdClaim As Integer In aIdClaim
+            aAmount.Add(CDec(PaynAdjRows(IdClaim)(0)("AMOUNT")))
+        Next
+        aAmount.Sort()
+        Assert.Equal(New Decimal() {33.33D, 33.33D, 33.34D}, aAmount.ToArray)
         Assert.Equal(50D, PatientBalance(IdPatient))
     End Sub
 
