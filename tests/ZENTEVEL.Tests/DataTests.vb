@@ -172,6 +172,36 @@ Public Class DataTests
         Assert.True(File.Exists(DbfDataPath & "PATIENT1.CDX"))
     End Sub
 
+    ' Issue 29: an archive that holds no tables is refused before any data file is deleted.
+    <Fact>
+    Public Sub DataKeptWhenArchiveHoldsNoTables()
+        Dim sArchives As String = Path.Combine(ExePath, "TESTARC2")
+        If Directory.Exists(sArchives) Then Directory.Delete(sArchives, True)
+        Directory.CreateDirectory(sArchives)
+        Dim nId As Integer = AddPatient("KEPTLIVE")
+        Dim sInfo As String = Path.Combine(sArchives, "INFO.TXT")
+        File.WriteAllText(sInfo, "Version: " & pcFullVersion & vbCrLf)
+        Using ps As Process = Process.Start("CABARC.EXE", "N " & Path.Combine(sArchives, "MED00001.CAB") & " " & sInfo)
+            ps.WaitForExit()
+        End Using
+        File.Delete(sInfo)
+        ' No tables are left over from an earlier restore in the work folder the archive is read into.
+        If Directory.Exists(TempPath & "ARC\") Then Array.ForEach(Directory.GetFiles(TempPath & "ARC\", "*.DBF"), AddressOf File.Delete)
+
+        Dim sArchivesPath As String = SI.ArchivesPath
+        SI.ArchivesPath = sArchives & "\"
+        Dim frR As New FrRestore
+        frR.Show()
+        SI.ArchivesPath = sArchivesPath
+        Assert.Equal(1, CType(frR.Grid1.DataSource, DataView).Count)
+        MessageBoxes.Queue(DialogResult.Yes)
+        MessageBoxes.Queue(DialogResult.Yes)
+        frR.BtRestore.PerformClick()
+        Assert.StartsWith("Cannot found archive files", MessageBoxes.LastShown())
+        frR.Close()
+        Assert.Equal(1, CountPatients("KEPTLIVE"))
+    End Sub
+
     ' Rule under reindex: a deleted record stays in the file, marked, until the table is packed.
     <Fact>
     Public Sub DeletedRecordGoneAfterPack()

@@ -800,6 +800,25 @@ Public Class ReportsTests
         AssertInked(PrintedPages(sFile), New Rectangle(12, 2, 200, 20), New Rectangle(19, 88, 150, 18), New Rectangle(452, 288, 300, 18), New Rectangle(8, 688, 200, 18))
     End Sub
 
+    ' Issue 29: Print with the print dialog cancelled prints nothing, so the claim stays unprocessed.
+    <Fact>
+    Public Sub FormCancelledPrintLeavesClaim()
+        Dim IdClaim As Integer = AddRow(New bsDbfDataset("CLAIMS"), "IDPATIENT", IdPatient2, "ISUB04", True, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 6, 3), "TOTALCHARG", 300D, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        AddRow(New bsDbfDataset("TRANSACT"), "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient2, "IDPROCCODE", IdProc1, "ISUB04", True, "SERVFROM", New Date(2024, 6, 3), "SERVTO", New Date(2024, 6, 3), "UNITSCHARG", 300D, "UNITSDAYS", 1D)
+        Dim dv As DataView = DM.GetData("select ID, IDPATIENT from CLAIMS where ID=" & IdClaim.ToString)
+        dv.Table.Columns.Add("_SELECT", GetType(Boolean))
+        dv(0)("_SELECT") = True
+        Try
+            RunReport(Sub() Call New Rep1500Form With {.ClaimType = 2}.CreateReport1500Form(dv, PRIMARY, False),
+                      Sub(f) If TypeOf f Is FrRpt1500 Then PrintAndClose(CType(f, FrRpt1500).BtPrint, CType(f, FrRpt1500).BtClose) Else f.DialogResult = DialogResult.Cancel)
+            Assert.False(CBool(DM.Claims.GetRowById2(IdClaim)("PROCESSED")))
+        Finally
+            ' The other reports' figures stay as the fixture made them.
+            DM.Execute("delete from TRANSACT where IDCLAIMS=" & IdClaim.ToString)
+            DM.Execute("delete from CLAIMS where ID=" & IdClaim.ToString)
+        End Try
+    End Sub
+
     ' [80] Reports Setup, Print Calibration Page (issue 20): the 1500 form's page, printed from its
     ' preview, has its texts on its rulers.
     <Fact>

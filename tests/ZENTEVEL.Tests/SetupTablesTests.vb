@@ -334,6 +334,22 @@ Public Class SetupTablesTests
         WorkScreen(Function() OpenScreen(75), FillCodeName("TxName"), "99213", "99214", Nothing)
     End Sub
 
+    ' Issue 29: a description of more than 250 characters, cut inside a word where it is stored in
+    ' two parts, reads back as it was typed.
+    <Fact>
+    Public Sub ProcedureLongDescription()
+        Dim sName As String = New String("a"c, 245) & " Longword ends the text"
+        Dim sRead As String = ""
+        Dim fr As Form = OpenScreen(75)
+        Add(fr, FillCodeName("TxName")("99217", sName))
+        Edit(fr, "99217", Sub(f)
+                              sRead = Ctl(Of Control)(f, "TxName").Text
+                              Ctl(Of Button)(f, "BtSave").PerformClick()
+                          End Sub)
+        fr.Close()
+        Assert.Equal(sName, sRead)
+    End Sub
+
     <Fact>
     Public Sub Providers()
         ' Its form takes an empty code and needs a first name, an address, a zip, a city and a
