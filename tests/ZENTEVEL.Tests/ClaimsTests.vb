@@ -259,6 +259,26 @@ Public Class ClaimsTests
         Assert.True(CBool(DM.Claims.GetRowById2(IdClaim)("ISPRIBILL")))
     End Sub
 
+    ' Job 13 (issue 29): a payment saved without details, edited and saved while the user's
+    ' details option is on, keeps its amount.
+    <Fact>
+    Public Sub TransactionEditKeepsTheAmount()
+        ClaimsFixture.Init()
+        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 3, 7), "TOTALCHARG", 80D, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        Dim IdPaynAdj As Integer = AddRow("PAYNADJ", "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "PNBTYPE", CN_PAYMENT_1, "PNBTYPE2", CN_PRIMARY_1, "PNBDATE", New Date(2024, 3, 8), "AMOUNT", 30D)
+        Dim rw As DataRow = DM.PaynAdj.GetRowById2(IdPaynAdj)
+        US.LsPaynAdjDetails = True
+        Try
+            Dim fr As New FrTransactionsClaimEdit(C_EDIT, rw, 80D)
+            fr.Show()
+            fr.BtSave.PerformClick()
+            fr.Dispose()
+        Finally
+            US.LsPaynAdjDetails = False
+        End Try
+        Assert.Equal(30D, CDec(rw("AMOUNT")))
+    End Sub
+
     ' Job 10: the patient's open claims list deletes a claim, with its lines, after the question.
     <Fact>
     Public Sub ClaimsListDeletesAClaim()

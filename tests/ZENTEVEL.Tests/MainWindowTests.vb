@@ -183,6 +183,23 @@ Public Class MainWindowTests
         fu.Close()
     End Sub
 
+    ' Issue 29: Security > Users, Edit: a login changed to one another user has is refused, and
+    ' the user keeps its own.
+    <Fact>
+    Public Sub UserEditRefusesATakenLogin()
+        StartFixture.OpenMainWindow()
+        Dim nId As Integer = NewUser("TAKEN", "taken", False)
+        Dim fe As New FrUserEdit(nId)
+        RF.Run(fe)
+        Pump()
+        fe.TxLoginId.Text = "DEMO"
+        Dim nShown As Integer = MessageBoxes.Shown.Count
+        fe.BtSave.PerformClick()
+        Assert.Contains(MessageBoxes.Since(nShown), Function(m) m.Contains("already exist"))
+        Assert.Equal("TAKEN", CStr(DM.Users.GetRowById(nId)("LOGINID")).Trim)
+        fe.Close()
+    End Sub
+
     ' Issue 19: in demo mode the tutorial panel is seen in front of the MDI area.
     <Fact>
     Public Sub DemoTutorialSeen()

@@ -819,6 +819,34 @@ Public Class ReportsTests
         End Try
     End Sub
 
+    ' UB-04 (issue 29): a UB-04 claim of seven service lines prints both its pages (the second
+    ' holds line 7). Its patient is one of its own, so the other reports' patients keep their data.
+    <Fact>
+    Public Sub FormUB04PrintsTwoPages()
+        Dim rw1 As DataRow = New bsDbfDataset("PATIENT1").GetRowAddById(0)
+        Dim rw2 As DataRow = New bsDbfDataset("PATIENT2").GetRowAddById(0)
+        rw1("LASTNAME") = "Seven" : rw1("FIRSTNAME") = "Sam" : rw1("PAN") = "9207" : rw1("_DOB") = "01/02/1970"
+        rw2("ADDRESS1") = "7 Elm Street" : rw2("CITY") = "Chicago" : rw2("ZIPCODE") = "60601" : rw2("SEX") = "M"
+        rw2("IDSTATE") = CInt(DM.GetDataRow("select ID from STATES")("ID")) : rw2("DOB") = New Date(1970, 1, 2) : rw2("IDPHYSPROV") = IdProvider
+        Dim IdPatient As Integer = PK.GetNewId
+        rw1("ID") = IdPatient : rw2("ID") = IdPatient
+        DS.GetInsertCommand("PATIENT1", rw1, IdPatient, DM.GetConnection).ExecuteNonQuery()
+        DS.GetInsertCommand("PATIENT2", rw2, IdPatient, DM.GetConnection).ExecuteNonQuery()
+        AddRow(DM.InsurDetails, "IDPATIENT", IdPatient, "INSTYPE", "Primary", "ISACTIVE", True, "IDINSUR", IdInsur, "IDNO", "RPT-Seven")
+        Dim IdClaim As Integer = AddRow(New bsDbfDataset("CLAIMS"), "IDPATIENT", IdPatient, "ISUB04", True, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 5, 7), "TOTALCHARG", 70D, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        For n As Integer = 1 To 7
+            AddRow(New bsDbfDataset("TRANSACT"), "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "ISUB04", True, "SERVFROM", New Date(2024, 5, 7), "SERVTO", New Date(2024, 5, 7), "UNITSCHARG", 10D, "UNITSDAYS", 1D)
+        Next
+        Dim dv As DataView = DM.GetData("select ID, IDPATIENT from CLAIMS where ID=" & IdClaim.ToString)
+        dv.Table.Columns.Add("_SELECT", GetType(Boolean))
+        dv(0)("_SELECT") = True
+        Dim sFile As String = Path.Combine(StartFixture.DataDir, "UB04TWO.PS")
+        Dim oRun As ReportRun = RunReport(Sub() Call New Rep1500Form With {.ClaimType = 2}.CreateReport1500Form(dv, PRIMARY, False),
+                                          Sub(f) If TypeOf f Is FrRpt1500 Then PrintAndClose(CType(f, FrRpt1500).BtPrint, CType(f, FrRpt1500).BtClose) Else PrintDialogToFile(f, sFile))
+        Assert.Empty(oRun.Messages)
+        Assert.Equal(2, PrintedPages(sFile).Count)
+    End Sub
+
     ' [80] Reports Setup, Print Calibration Page (issue 20): the 1500 form's page, printed from its
     ' preview, has its texts on its rulers.
     <Fact>
