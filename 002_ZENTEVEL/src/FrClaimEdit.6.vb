@@ -312,9 +312,11 @@ Partial Public Class FrClaimEdit
 
                 ' ANESFROM and ANESTO are stored as text: hours come from characters 0-1 and
                 ' minutes from characters 3-4, so "08:30" gives 8 h 30 min. Val yields 0 for
-                ' non-digits, and the text must be at least 5 characters long.
+                ' non-digits; a null time or one shorter than 5 characters is skipped.
+                If IsDBNull(rwAnother.Item("ANESFROM")) OrElse IsDBNull(rwAnother.Item("ANESTO")) Then Continue For
                 sAnstFrom = CType(rwAnother.Item("ANESFROM"), String)
                 sAnstTo = CType(rwAnother.Item("ANESTO"), String)
+                If sAnstFrom.Length < 5 OrElse sAnstTo.Length < 5 Then Continue For
 
                 dtSpFrom = CType(rwAnother.Item("SERVFROM"), Date)
                 dtSpFrom = dtSpFrom.AddHours(Val(sAnstFrom.Substring(0, 2)))
