@@ -611,11 +611,7 @@ Partial Public Class FrClaimEdit
             If Not CheckFacility() Then Return False
         End If
 
-        ' An overlap ends validation with True, so the future-date, patient-field and duplicate
-        ' checks below are not run in that case.
-        If IsOverlaping() Then
-            Return True
-        End If
+        IsOverlaping()
 
         If Not CheckDateForFuture(TxFirstDate.Value, True) Then
             TxFirstDate.Focus()
