@@ -141,21 +141,21 @@ Partial Public Class FrClaimsEdit6Tran
         End If
 
         If CmProcCode2.Value > 0 Then ' if Procedure code is full check dates
-            bReturn = CheckDateFromTo(TxDateFrom2.Value, TxDateTo2.Value)
+            bReturn = CheckDateFromTo(TxDateFrom2.Value, TxDateTo2.Value, TxDateFrom2, TxDateTo2)
             If (bReturn = False) Then
                 Return False
             End If
         End If
 
         If CmProcCode3.Value > 0 Then ' if Procedure code is full check dates
-            bReturn = CheckDateFromTo(TxDateFrom3.Value, TxDateTo3.Value)
+            bReturn = CheckDateFromTo(TxDateFrom3.Value, TxDateTo3.Value, TxDateFrom3, TxDateTo3)
             If (bReturn = False) Then
                 Return False
             End If
         End If
 
         If CmProcCode4.Value > 0 Then ' if Procedure code is full check dates
-            bReturn = CheckDateFromTo(TxDateFrom4.Value, TxDateTo4.Value)
+            bReturn = CheckDateFromTo(TxDateFrom4.Value, TxDateTo4.Value, TxDateFrom4, TxDateTo4)
             If (bReturn = False) Then
                 Return False
             End If
@@ -163,14 +163,14 @@ Partial Public Class FrClaimsEdit6Tran
 
 
         If CmProcCode5.Value > 0 Then ' if Procedure code is full check dates
-            bReturn = CheckDateFromTo(TxDateFrom5.Value, TxDateTo5.Value)
+            bReturn = CheckDateFromTo(TxDateFrom5.Value, TxDateTo5.Value, TxDateFrom5, TxDateTo5)
             If (bReturn = False) Then
                 Return False
             End If
         End If
 
         If CmProcCode6.Value > 0 Then ' if Procedure code is full check dates
-            bReturn = CheckDateFromTo(TxDateFrom6.Value, TxDateTo6.Value)
+            bReturn = CheckDateFromTo(TxDateFrom6.Value, TxDateTo6.Value, TxDateFrom6, TxDateTo6)
             If (bReturn = False) Then
                 Return False
             End If
