@@ -391,6 +391,7 @@ Partial Public Class EB_Clearinghouse
             Diagnoses_HI.cDiagnosisCodes = ""
 
             Dim i2 As Integer = 0
+            Dim aSentDiagnoses As New ArrayList
 
             For Each nDiagnControlNumber As Integer In aDiagnoses
                 ' The count goes up before the code is looked up, so only the first six distinct
@@ -402,6 +403,7 @@ Partial Public Class EB_Clearinghouse
                 ' Dots are removed, so "250.00" is written as "25000".
                 Dim s2 As String = Main.DM.Diagnos.GetCodeById(nDiagnControlNumber).Replace(".", "").Trim
                 If s2.Length > 0 Then
+                    aSentDiagnoses.Add(nDiagnControlNumber)
                     ' The first code gets ":" and each later one gets "*BF:". Codes A and B give
                     ' ":A*BF:B".
                     If Diagnoses_HI.cDiagnosisCodes.Length > 0 Then
@@ -411,6 +413,8 @@ Partial Public Class EB_Clearinghouse
                     End If
                 End If
             Next
+            ' Service line pointers refer only to the codes actually sent in HI.
+            aDiagnoses = aSentDiagnoses
 
             'ordering provider
             Dim rwOrdProvider As DataRow

@@ -258,6 +258,31 @@ Public Class ElectronicBillingTests
         Assert.Contains(aSeg, Function(a) a(0) = "NM1" AndAlso a(1) = "PR" AndAlso a(9) = "PAYER01")
     End Sub
 
+    ' A claim with seven diagnoses sends six in HI; a line's pointers name only those six, so a
+    ' line with the seventh and the second points to 2 alone.
+    <Fact>
+    Public Sub WriteClearinghousePointersOfSentDiagnoses()
+        EBFixture.Init()
+        Dim IdDiag(6) As Integer
+        For i As Integer = 0 To 6
+            IdDiag(i) = ClaimsFixture.AddRow("DIAGNOS", "CODE", "R5" & i.ToString, "NAME", "Test diagnosis " & i.ToString)
+        Next
+        Dim IdClaim As Integer = AddClaim(IdPatE, New Date(2024, 5, 3), New Decimal() {100D, 25D})
+        DM.Execute("update TRANSACT set IDDIAGNOS=" & IdDiag(0) & ",IDDIAGNOS2=" & IdDiag(1) & ",IDDIAGNOS3=" & IdDiag(2) & _
+                   ",IDDIAGNOS4=" & IdDiag(3) & ",IDDIAGNOS5=" & IdDiag(4) & ",IDDIAGNOS6=" & IdDiag(5) & _
+                   " where IDCLAIMS=" & IdClaim & " and UNITSCHARG=100")
+        DM.Execute("update TRANSACT set IDDIAGNOS=" & IdDiag(6) & ",IDDIAGNOS2=" & IdDiag(1) & " where IDCLAIMS=" & IdClaim & " and UNITSCHARG=25")
+        Dim sFile As String = Path.Combine(StartFixture.DataDir, "EB837P.TXT")
+        Dim oFile As New EB_Clearinghouse.ElectronicFileData
+        oFile.Load(New Integer() {IdClaim}, EB_Clearinghouse.TransactionType.Original, PRIMARY, EBFixture.Medicare)
+        Dim EW As New EB_Clearinghouse.ExportDataWriter(sFile)
+        oFile.Write(EW)
+        EW.Close()
+
+        Dim aSeg As List(Of String()) = Segments(sFile)
+        Assert.Equal("2", aSeg.Find(Function(a) a(0) = "SV1" AndAlso a(1) = "HC:85025")(7))
+    End Sub
+
     ' The Medicare file names the claim's supervising provider in its supervising provider NM1
     ' (DQ), not the rendering provider.
     <Fact>
