@@ -71,4 +71,8 @@ Public Class spCmbMedicare
         End Get
     End Property
 
+    Private Sub spCmbMedicare_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Not DM Is Nothing Then RemoveHandler DM.Medicare.DataChanged, AddressOf MedicareChanged
+    End Sub
+
 End Class

@@ -93,4 +93,9 @@ Public Class spCmbModifier
             Return MyBase.DropDownWidth
         End Get
     End Property
+
+    Private Sub spCmbModifier_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Not DM Is Nothing Then RemoveHandler DM.Modifier.DataChanged, AddressOf ModifierChanged
+    End Sub
+
 End Class

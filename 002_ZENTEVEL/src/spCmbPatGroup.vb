@@ -87,4 +87,9 @@ Public Class spCmbPatGroup
             Return MyBase.DropDownWidth
         End Get
     End Property
+
+    Private Sub spCmbPatGroup_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Not DM Is Nothing Then RemoveHandler DM.PatGroup.DataChanged, AddressOf PatGroupChanged
+    End Sub
+
 End Class

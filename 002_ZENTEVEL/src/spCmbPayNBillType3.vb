@@ -83,4 +83,8 @@ Public Class spCmbPayNBillType3
         End Get
     End Property
 
+    Private Sub spCmbPayNBillType3_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Not DM Is Nothing Then RemoveHandler DM.PayType.DataChanged, AddressOf PayTypeChanged
+    End Sub
+
 End Class
