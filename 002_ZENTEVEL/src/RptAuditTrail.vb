@@ -104,6 +104,7 @@ Implements IDisposable
     Private Function GetData() As Boolean
         ' BETWEEN includes both ends, so rows dated exactly ReportFrom or ReportTo are kept.
         Params.dvData = Main.DM.GetData("SELECT * FROM AUDITTRAIL WHERE DACTION BETWEEN " + Main.DtoC(Params.ReportFrom) + " AND " + Main.DtoC(Params.ReportTo))
+        If Params.dvData Is Nothing Then Return False
         If Not Params.IsAllUsers Then
             ' The user filter is applied to the DataView, not the SQL. Single quotes are doubled
             ' so a login id such as O'NEIL becomes 'O''NEIL' and still matches.

@@ -88,6 +88,7 @@ Public Class RptBirthdays
         Params.dvData = DM.GetData("select PATIENT2.ID, PATIENT2.DOB, PATIENT1.LASTNAME,PATIENT1.FIRSTNAME, PATIENT1.PAN, month(PATIENT2.DOB) as MONTHDOB, day(PATIENT2.DOB) as DAYDOB from PATIENT2,PATIENT1 where month(DOB)*100+day(DOB) >= " & (Params.FromMonth * 100 + Params.FromDay).ToString & " and month(DOB)*100+day(DOB) <= " & (Params.ToMonth * 100 + Params.ToDay).ToString & " and PATIENT2.ID=PATIENT1.ID order by MONTHDOB, DAYDOB, LASTNAME, FIRSTNAME")
 
         ' With no rows, RunReport stops here and no report is built.
+        If Params.dvData Is Nothing Then Return False
         If Params.dvData.Count = 0 Then
             MsgBox("No data found", , "Birthdays report")
             Return False
