@@ -595,13 +595,13 @@ Partial Public Class FrPatPaynAdj
         OldFormMode = FormMode
 
         Cursor = Cursors.WaitCursor
-        ' The flag is set before validation, so it stays set even when CheckData fails.
-        IsPressedSaveAdj = True
 
         If Not CheckData() Then
             Cursor = Cursors.Default
             Exit Sub
         End If
+
+        IsPressedSaveAdj = True
 
         ' The payer and date are kept so the next entry can reuse them.
         SaveAdjPrevPnbType2 = CmPayer.Value
