@@ -543,7 +543,7 @@ Public Class Reports
                     ret.arLines.ItemLast.Description = ""
                 Else
                     ret.arLines.ItemLast.Code = CStr(rwProc1("CODE")).Trim
-                    ret.arLines.ItemLast.Description = (CStr(rwProc1("NAME")).Trim & " " & CStr(rwProc1("NAME2"))).Trim
+                    ret.arLines.ItemLast.Description = (CStr(rwProc1("NAME")).TrimStart & CStr(rwProc1("NAME2"))).Trim
                 End If
             Next
 
@@ -640,7 +640,7 @@ Public Class Reports
                     ret.arLines.ItemLast.Description = ""
                 Else
                     ret.arLines.ItemLast.Code = CStr(rwProc1("CODE")).Trim
-                    ret.arLines.ItemLast.Description = (CStr(rwProc1("NAME")).Trim & " " & CStr(rwProc1("NAME2"))).Trim
+                    ret.arLines.ItemLast.Description = (CStr(rwProc1("NAME")).TrimStart & CStr(rwProc1("NAME2"))).Trim
                 End If
             Next
             For i = 0 To dvPnadj.Count - 1

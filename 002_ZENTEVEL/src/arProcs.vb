@@ -230,9 +230,8 @@ Public Class arProcs
             Id = rw("ID")
             ' Code is kept exactly as stored, while the other text columns are trimmed.
             Code = rw("CODE")
-            ' The two name parts are trimmed and joined with one space. Example: "Massage  " and "
-            ' 30 min" give "Massage 30 min". An empty NAME2 leaves a trailing space.
-            Name = CType(rw("NAME"), String).Trim + " " + CType(rw("NAME2"), String).Trim
+            ' The two name parts are joined directly, as FrProcCodeEdit split them, and trimmed.
+            Name = (CType(rw("NAME"), String).TrimStart + CType(rw("NAME2"), String)).Trim
             Shortcut = CType(rw("SCUT"), String).Trim
             Type = CType(rw("TYPE"), String).Trim
             Units = rw("UNIT")
@@ -245,7 +244,7 @@ Public Class arProcs
         Public Sub New(ByVal rw As DataRowView)
             Id = rw("ID")
             Code = rw("CODE")
-            Name = CType(rw("NAME"), String).Trim + " " + CType(rw("NAME2"), String).Trim
+            Name = (CType(rw("NAME"), String).TrimStart + CType(rw("NAME2"), String)).Trim
             Shortcut = CType(rw("SCUT"), String).Trim
             Type = CType(rw("TYPE"), String).Trim
             Units = rw("UNIT")
