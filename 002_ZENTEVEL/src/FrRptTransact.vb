@@ -129,24 +129,14 @@ Public Class FrRptTransact
         End If
 
         ' The unchecked partner is taken out of the tab order.
-        If RbDetail.Checked = True Then
-            RbSummary.TabStop = False
-        End If
+        RbSummary.TabStop = Not RbDetail.Checked
+        RbDetail.TabStop = Not RbSummary.Checked
 
-        If RbSummary.Checked = True Then
-            RbDetail.TabStop = False
-        End If
-
-        If RbFileDate.Checked = True Then
-            RbDOS.TabStop = False
-        End If
-
-        If RbDOS.Checked = True Then
-            RbFileDate.TabStop = False
-        End If
+        RbDOS.TabStop = Not RbFileDate.Checked
+        RbFileDate.TabStop = Not RbDOS.Checked
 
         If RbProvider.Checked = True Then
-            CmProvider.Enabled = True
+            RbProvider.TabStop = True : CmProvider.Enabled = True
             RbPatGroup.TabStop = False : CmPatGroup.Enabled = False
             RbFacility.TabStop = False : CmFacility.Enabled = False
         End If
@@ -154,13 +144,13 @@ Public Class FrRptTransact
         If RbPatGroup.Checked = True Then
             RbProvider.TabStop = False : CmProvider.Enabled = False
             RbFacility.TabStop = False : CmFacility.Enabled = False
-            CmPatGroup.Enabled = True
+            RbPatGroup.TabStop = True : CmPatGroup.Enabled = True
         End If
 
         If RbFacility.Checked = True Then
             RbProvider.TabStop = False : CmProvider.Enabled = False
             RbPatGroup.TabStop = False : CmPatGroup.Enabled = False
-            CmFacility.Enabled = True
+            RbFacility.TabStop = True : CmFacility.Enabled = True
         End If
 
     End Sub
