@@ -77,8 +77,10 @@ Public Class Notes
             drN.DOS = CDate(dr("DOS"))
             drN.Code = CStr(dr("CODE")).Trim
             drN.Note = CStr(dr("NOTE")).Trim
-            drN.FileName = IO.Path.GetFileName(CStr(dr("FILEFNAME"))).Trim
-            drN.FilePath = ZENTEVEL.Main.CheckFolderPath(IO.Path.GetDirectoryName(CStr(dr("FILEFNAME")))).Trim
+            If CStr(dr("FILEFNAME")).Trim <> "" Then
+                drN.FileName = IO.Path.GetFileName(CStr(dr("FILEFNAME"))).Trim
+                drN.FilePath = ZENTEVEL.Main.CheckFolderPath(IO.Path.GetDirectoryName(CStr(dr("FILEFNAME")))).Trim
+            End If
         End If
         Return drN
     End Function
