@@ -34,6 +34,7 @@ Public Class FrAutoCompletes
         SetControls()
         RePos()
         Main.WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown

@@ -35,6 +35,7 @@ Public Class FrBackup
         RePos()
 
         WaitDelete()
+        Me.ResumeLayout(False)
 
     End Sub
 

@@ -67,6 +67,7 @@ Partial Public Class FrClaimEdit
         End If
         Me.RePos()
         WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown

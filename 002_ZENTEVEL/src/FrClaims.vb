@@ -60,6 +60,7 @@ Public Class FrClaims
 		SetControls()
 		RePos()
 		WaitDelete()
+		Me.ResumeLayout(False)
 
 	End Sub
 

@@ -169,6 +169,7 @@ Partial Public Class FrClaimsEdit6Tran
         RePos()
 
         Main.WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
 
     Private Sub AddOldDiagnoses()

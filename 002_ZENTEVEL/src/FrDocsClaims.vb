@@ -28,6 +28,7 @@ Public Class FrDocsClaims
         SetControls()
         RePos() 'акцент
         WaitDelete()
+        ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown

@@ -74,6 +74,7 @@ Public Class FrDocuments : Inherits ZENTEVEL.bsFormRf
         StartFileWatcher()
 
         Main.WaitDelete()
+        Me.ResumeLayout(False)
 
     End Sub
     '-----------------------

@@ -41,6 +41,7 @@ Partial Public Class FrInsured : Inherits bsFormRf
         RePos()
 
         WaitDelete()
+        ResumeLayout(False)
 
     End Sub
 

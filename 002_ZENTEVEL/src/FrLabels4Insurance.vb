@@ -31,6 +31,7 @@ Public Class FrLabels4Insurance
 
         RePos()
         Main.WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
@@ -136,6 +137,7 @@ Public Class FrLabels4Insurance
         ' Resize fires during construction before GridInit, so columns are resized only once the
         ' grid is filled.
         If IsGridFilled Then Grid1.ResizeColumns()
+        Me.ResumeLayout(False)
     End Sub
 
     Private Function LoadData() As Boolean

@@ -37,6 +37,7 @@ Public Class FrLabels4Patient
         RePos()
 
         WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' Column 0 is the Print checkbox, so the cursor starts on PAN, column 1.

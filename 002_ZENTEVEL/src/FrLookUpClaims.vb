@@ -126,6 +126,7 @@ Public Class FrLookUpClaims
 
     RePos()
     WaitDelete()
+    Me.ResumeLayout(False)
   End Sub
 
 #Region " Overrides Form methods"

@@ -52,6 +52,7 @@ Public Class FrNotUsedSelPatients
         RePos()
 
         Main.WaitDelete()
+        Me.ResumeLayout(False)
 
     End Sub
 

@@ -53,6 +53,7 @@ Public Class FrNoteEdit : Inherits bsFormRf
         RePos()
 
         Main.WaitDelete()
+        Me.ResumeLayout(False)
 
     End Sub
 

@@ -41,6 +41,7 @@ Public Class FrNotesTemplateEdit
         SetControls()
         RePos()
         Main.WaitDelete()
+        Me.ResumeLayout(False)
     End Sub 'FormNew
 
 #End Region

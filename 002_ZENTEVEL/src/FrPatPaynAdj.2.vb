@@ -72,6 +72,7 @@ Partial Public Class FrPatPaynAdj
         ' Set again unconditionally, so the form counts as loaded even when a grid failed to
         ' initialise and no billing data was loaded.
         IsLoaded = True
+        ResumeLayout(False)
 
     End Sub
 

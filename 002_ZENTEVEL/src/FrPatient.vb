@@ -50,6 +50,7 @@ Public Class FrPatient
         SetControls()
         RePos()
         WaitDelete()
+        ResumeLayout(False)
     End Sub
 
     '               EVENT: After form has been Shown

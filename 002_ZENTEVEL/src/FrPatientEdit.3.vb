@@ -137,6 +137,7 @@ Partial Public Class FrPatientEdit
             RePos()
             SetControls()
             WaitDelete()
+            ResumeLayout(False)
 
         End Sub
 

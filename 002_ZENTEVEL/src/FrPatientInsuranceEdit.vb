@@ -182,6 +182,7 @@ Public Class FrPatientInsuranceEdit
         ' change.
         IsDataChanged = False
         WarnOnDataChanged = True
+        ResumeLayout(False)
     End Sub
 
 

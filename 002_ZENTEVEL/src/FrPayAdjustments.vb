@@ -67,6 +67,7 @@ Public Class FrPayAdjustments
         RePos()
 
         Main.WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
 
     Private IsGridFilled As Boolean = False

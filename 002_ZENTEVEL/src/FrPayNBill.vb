@@ -70,6 +70,7 @@ Public Class FrPayNBill
 
         RePos()
         Main.WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
 #End Region
 

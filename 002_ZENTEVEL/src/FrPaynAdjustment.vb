@@ -52,6 +52,7 @@ Public Class FrPaynAdjustment
         RePos()
 
         Main.WaitDelete()
+        ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown

@@ -36,6 +36,7 @@ Public Class FrPriorAutRep
         If LoadData() Then GridInit()
         RePos()
         Main.WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown

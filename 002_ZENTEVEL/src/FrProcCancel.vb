@@ -30,6 +30,7 @@ Public Class FrProcCancel
         SetControls()
         RePos()
         Main.WaitDelete()
+        ResumeLayout(False)
     End Sub
     ' Windows form proc
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown

@@ -44,6 +44,7 @@ Public Class FrRecall
         SetControls()
         RePos()
         WaitDelete()
+        ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown

@@ -48,6 +48,7 @@ Public Class FrReferringPhysician
 
         RePos()
         WaitDelete()
+        ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown

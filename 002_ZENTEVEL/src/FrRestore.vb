@@ -42,6 +42,7 @@ Public Class FrRestore
         Grid1.SelectRow(0)
 
         WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
 
     Public Sub New()

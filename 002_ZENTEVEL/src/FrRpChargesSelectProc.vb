@@ -37,6 +37,7 @@ Public Class FrRpChargesSelectProc
 
         RePos()
         WaitDelete()
+        ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown

@@ -35,6 +35,7 @@ Public Class FrRptCreditBalance
 
 
         WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown

@@ -34,6 +34,7 @@ Public Class FrRptPatDetailSelectPat
         If LoadData() Then GridInit()
         RePos()
         WaitDelete()
+        ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown

@@ -46,6 +46,7 @@ Public Class FrRptPatientLedger : Inherits bsFormRf
         RePos()
 
         WaitDelete()
+        ResumeLayout(False)
 
     End Sub
 

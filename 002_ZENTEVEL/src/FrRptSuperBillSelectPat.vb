@@ -32,6 +32,7 @@ Public Class FrRptSuperBillSelectPat : Inherits bsForm
         End If
         RePos()
         Main.WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
     Private Sub FormShown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         ' Column 0 is the checkbox, so focus lands on the first text column; skipped when there

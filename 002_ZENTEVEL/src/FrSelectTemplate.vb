@@ -48,6 +48,7 @@ Public Class FrSelectTemplate
         'resume layout
         RePos()
         Main.WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
     '*************************************************************
     '   Form Activation

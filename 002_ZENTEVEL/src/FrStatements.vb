@@ -67,6 +67,7 @@ Public Class FrStatements
         RePos()
 
         Main.WaitDelete()
+        ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown

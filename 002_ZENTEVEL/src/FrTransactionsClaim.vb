@@ -92,6 +92,7 @@ Public Class FrTransactionsClaim
 
         RePos() 'переразмещение элементов формы - выравнивании по форме
         WaitDelete()    'убирает курсор 'ждите' 
+        Me.ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown

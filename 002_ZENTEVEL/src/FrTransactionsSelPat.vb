@@ -24,6 +24,7 @@ Public Class FrTransactionsSelPat
         If LoadData() Then GridInit()
         RePos()
         WaitDelete()
+        ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown

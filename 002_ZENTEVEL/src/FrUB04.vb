@@ -28,6 +28,7 @@ Public Class FrUB04
         SetControls()
         RePos()
         WaitDelete()
+        Me.ResumeLayout(False)
 
     End Sub
 

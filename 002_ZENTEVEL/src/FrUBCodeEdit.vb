@@ -28,6 +28,7 @@ Public Class FrUBCodeEdit
     End If
     LoadData()
     SetControls()
+    Me.ResumeLayout(False)
 
   End Sub
 

@@ -13,6 +13,7 @@ Public Class FrUBGetClaimType
     Me.Text = "Select Claim Type"
     LoadData()
     SetControls()
+    Me.ResumeLayout(False)
 
   End Sub
 

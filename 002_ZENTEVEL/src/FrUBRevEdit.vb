@@ -29,6 +29,7 @@ Public Class FrUBRevEdit
         If UbRev.Id = 0 Then Me.Text = "Edit New Revenue Code" Else Me.Text = "Edit Revenue Code"
         LoadData()
         SetControls()
+        Me.ResumeLayout(False)
     End Sub
 
     Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

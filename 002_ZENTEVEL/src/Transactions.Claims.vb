@@ -48,6 +48,7 @@ Partial Public Class FrTransactionsClaims
 
         Me.RePos()
         WaitDelete()
+        Me.ResumeLayout(False)
     End Sub
 
     Private Sub FormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
