@@ -260,6 +260,7 @@ Public Class FrPatient
     '   In this routine we verify what key was pressed from the Data Grid:
     '   if Enter - Edit the current item
     Private Sub Grid1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
+        If Grid1.CurrentRowIndex = -1 Then Exit Sub
         If e.KeyChar = ControlChars.Cr Then
             EditItem()
         End If

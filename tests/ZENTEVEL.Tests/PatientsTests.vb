@@ -277,6 +277,21 @@ Public Class PatientsTests
         Assert.NotNull(DM.GetInsRowByType(IdKeep, "Primary"))
     End Sub
 
+    ' Issue 29: Enter in Patients Data with no patient listed opens nothing and throws nothing.
+    <Fact>
+    Public Sub EnterInAnEmptyListOpensNothing()
+        Dim fr As New FrPatient
+        RF.Add(fr)
+        fr.Show()
+        Try
+            CType(fr.Grid1.DataSource, DataView).RowFilter = "ID < 0"
+            Assert.Equal(-1, fr.Grid1.CurrentRowIndex)
+            GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(fr.Grid1, New Object() {New KeyPressEventArgs(ControlChars.Cr)})
+        Finally
+            fr.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub AnEmptyLastNameIsRefused()
         Dim fr As FrPatientEdit = OpenPatient(0)
