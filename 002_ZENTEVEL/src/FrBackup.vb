@@ -251,6 +251,7 @@ Public Class FrBackup
             PS = System.Diagnostics.Process.Start(CabPath & "CABARC.EXE", CabParam)
             Do
             Loop While Not PS.HasExited
+            PS.Dispose()
 
         Catch ex As Exception
             MsgBox("Cannot run " & CabPath & "CABARC.EXE" & vbCr & ex.ToString, MsgBoxStyle.Critical, "Backup error")
