@@ -279,11 +279,8 @@ Public Class spCmbProcGroup
         ReloadData()
     End Sub
 
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        If disposing AndAlso DM IsNot Nothing Then
-            RemoveHandler DM.ProcGroup.DataChanged, AddressOf Me.ProcGroupChanged
-        End If
-        MyBase.Dispose(disposing)
+    Private Sub spCmbProcGroup_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Not DM Is Nothing Then RemoveHandler DM.ProcGroup.DataChanged, AddressOf ProcGroupChanged
     End Sub
 
     ''' <summary>
@@ -384,11 +381,8 @@ Public Class spCmbProcPush
         ReloadData()
     End Sub
 
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        If disposing AndAlso DM IsNot Nothing Then
-            RemoveHandler DM.ProcPush.DataChanged, AddressOf Me.ProcPushChanged
-        End If
-        MyBase.Dispose(disposing)
+    Private Sub spCmbProcPush_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Not DM Is Nothing Then RemoveHandler DM.ProcPush.DataChanged, AddressOf ProcPushChanged
     End Sub
 
     ''' <summary>
@@ -778,11 +772,8 @@ Public Class spCmbReferring
         ReloadData()
     End Sub
 
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        If disposing AndAlso DM IsNot Nothing Then
-            RemoveHandler DM.Phys.DataChanged, AddressOf Me.PhysChanged
-        End If
-        MyBase.Dispose(disposing)
+    Private Sub spCmbReferring_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Not DM Is Nothing Then RemoveHandler DM.Phys.DataChanged, AddressOf PhysChanged
     End Sub
 
     ''' <summary>
