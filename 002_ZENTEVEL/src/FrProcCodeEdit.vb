@@ -68,12 +68,7 @@ Public Class FrProcCodeEdit
 
         FillTxText(TxCode, rwProcCode.Item("CODE"))
         FillTxText(TxSCut, rwProcCode.Item("SCUT"))
-        Dim lcName2 As String = CStr(rwProcCode.Item("NAME2")).TrimEnd
-        If lcName2 = "" Then
-            FillTxText(TxName, CStr(rwProcCode.Item("NAME")).Trim)
-        Else
-            FillTxText(TxName, CStr(rwProcCode.Item("NAME")).TrimStart + lcName2)
-        End If
+        FillTxText(TxName, (CStr(rwProcCode.Item("NAME")).TrimStart + CStr(rwProcCode.Item("NAME2"))).Trim)
         FillTxText(TxType, rwProcCode.Item("TYPE"))
 
         LbInformal1.Visible = False
