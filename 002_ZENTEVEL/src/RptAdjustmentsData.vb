@@ -196,14 +196,14 @@
 #Region " Calculate Totals "
 
     ''' <summary>
-    ''' Amounts add on every row. A claim's charge adds once per run of consecutive rows with the
-    ''' same IDCLAIMS. Claims 5, 5, 8 with charges 100, 100, 40 and amounts 10, 20, 5 give charge
+    ''' Amounts add on every row. A claim's charge adds once per distinct IDCLAIMS, wherever its
+    ''' rows fall. Claims 5, 5, 8 with charges 100, 100, 40 and amounts 10, 20, 5 give charge
     ''' 140 and amount 35. The view passed in is disposed.
     ''' </summary>
     Private Function CalcTotals(ByRef dvTotals As DataView) As Totals
 
-        ' Starting at -1 makes the first row add its charge unless its claim ID is -1.
-        Dim idclaims As Integer = -1
+        ' Claim IDs whose charge has already been added.
+        Dim idclaims As New System.Collections.Generic.List(Of Integer)
         Dim ttls As Totals = New Totals
 
         ttls.nAmount = 0
@@ -212,8 +212,8 @@
         For Each row As DataRow In dvTotals.Table.Rows
 
             ttls.nAmount += CDec(row.Item("AMOUNT"))
-            If idclaims <> CInt(row("IDCLAIMS")) Then
-                idclaims = CInt(row("IDCLAIMS"))
+            If Not idclaims.Contains(CInt(row("IDCLAIMS"))) Then
+                idclaims.Add(CInt(row("IDCLAIMS")))
                 ttls.nCharge += CDec(row.Item("TOTALCHARG"))
             End If
 
