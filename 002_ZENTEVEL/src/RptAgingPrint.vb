@@ -110,7 +110,7 @@ Public Class RptAgingPrint
         sql = "select CLAIMS.ID,CLAIMS.IDPATIENT,CLAIMS.DOS,CLAIMS.BALANCE,CLAIMS.TOTALCHARG,PATIENT1.PAN,PATIENT1.LASTNAME,PATIENT1.FIRSTNAME,PATIENT1.MIDDLENAME " & _
             "from CLAIMS,PATIENT1" & _
             " where CLAIMS.BALANCE<>0 and PATIENT1.ID=CLAIMS.IDPATIENT and  CLAIMS.IDRENDPROV=" & nIdProvider.ToString & _
-            " order by LASTNAME,FIRSTNAME,DOS"
+            " order by LASTNAME,FIRSTNAME,CLAIMS.IDPATIENT,DOS"
         dvRes = Main.DM.GetData(sql)
         ' DtRes holds one row per patient, with the claim amounts summed per bucket.
         DtRes = New DataTable("RES")
@@ -139,7 +139,7 @@ Public Class RptAgingPrint
 
             bal = CType(rv("BALANCE"), Decimal)
             ' Only consecutive claims of the same patient are merged, so one patient's claims
-            ' must arrive adjacent; the query's name ordering is what groups them.
+            ' must arrive adjacent; the query's ordering by name and then patient id groups them.
             If idpatient = CurrId Then
                 rwres2 = DtRes.Rows(DtRes.Rows.Count - 1)
                 arres = MyParent.GetDays(id, dosv, bal, idpatient)
