@@ -90,6 +90,7 @@ Public Class RptBirthdays
         ' With no rows, RunReport stops here and no report is built.
         If Params.dvData Is Nothing Then Return False
         If Params.dvData.Count = 0 Then
+            WaitDelete()
             MsgBox("No data found", , "Birthdays report")
             Return False
         End If
