@@ -173,12 +173,16 @@ Public Class RptCharges : Implements IDisposable
   '----------------------------------------------------------------------------------------------------------------------------------------
   Private Sub Print_OneProvider(ByVal Provider As arProviders.drProvider)
     ' Each entity gets a fresh data set, so Params.Data always holds the most recently loaded
-    ' entity, which the summary pages read.
+    ' entity that loaded successfully, which the summary pages read.
+    Dim PrevData As RptChargesData = Params.Data
     Params.Data = New RptChargesData
 
-    ' A failed load returns before a page is added, so that entity gets no page and CurPage is not
-    ' advanced.
-    If Not Params.Data.LoadDataProviders(Params, Provider) Then Return
+    ' A failed load restores the previous data set and returns before a page is added, so that
+    ' entity gets no page and CurPage is not advanced.
+    If Not Params.Data.LoadDataProviders(Params, Provider) Then
+      Params.Data = PrevData
+      Return
+    End If
     CurPage += 1
     RepSys.AddPage()
     Print_PageHeader(CurPage, CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE1"), String), CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE2"), String))
