@@ -295,7 +295,7 @@ Public Class RptClaimsStatus
 			CurPage = CurPage + 1
 			RepSys.AddPage()
 			Print_PageHeader(CurPage)
-			Print_TableHeader()
+			Print_TableProvHeader()
 		End If
 
 		Dim H As Integer = 20
@@ -324,7 +324,7 @@ Public Class RptClaimsStatus
 			CurPage = CurPage + 1
 			RepSys.AddPage()
 			Print_PageHeader(CurPage)
-			Print_TableHeader()
+			Print_TableProvHeader()
 		End If
 
 		Dim H As Integer = 20
@@ -353,7 +353,7 @@ Public Class RptClaimsStatus
 			CurPage = CurPage + 1
 			RepSys.AddPage()
 			Print_PageHeader(CurPage)
-			Print_TableHeader()
+			Print_TableProvHeader()
 		End If
 
 		Dim H As Integer = 20
@@ -508,7 +508,7 @@ Public Class RptClaimsStatus
 			CurPage = CurPage + 1
 			RepSys.AddPage()
 			Print_PageHeader(CurPage)
-			Print_TableHeader()
+			Print_TableProvHeader()
 		End If
 
 		H = 20
@@ -547,7 +547,7 @@ Public Class RptClaimsStatus
 			CurPage = CurPage + 1
 			RepSys.AddPage()
 			Print_PageHeader(CurPage)
-			Print_TableHeader()
+			Print_TableProvHeader()
 		End If
 
 		H = 20
@@ -586,7 +586,7 @@ Public Class RptClaimsStatus
 			CurPage = CurPage + 1
 			RepSys.AddPage()
 			Print_PageHeader(CurPage)
-			Print_TableHeader()
+			Print_TableProvHeader()
 		End If
 
 		H = 20
@@ -693,6 +693,7 @@ Public Class RptClaimsStatus
 		Dim oData As New RptClaimsStatusData(Params)
 
 		If Not oData.LoadData() Then
+			Main.WaitDelete()
 			Return False
 		End If
 
