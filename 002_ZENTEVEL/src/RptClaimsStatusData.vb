@@ -167,7 +167,7 @@ Public Class RptClaimsStatusData
          Next I5
          ' The far-future date marks "no service line found". The loop keeps the earliest
          ' SERVFROM, and that date replaces the claim's own DOS. A claim with no TRANSACT rows
-         ' keeps 12/31/9999 as its DOS.
+         ' keeps its own DOS.
          DateChar = New Date(9999, 12, 31)
          DVP = Main.DM.GetData("select IDCLAIMS,UNITSDAYS,SERVFROM from TRANSACT where IDCLAIMS=" + IDClaimsCurr.ToString)
          For I5 As Integer = DVP.Table.Rows.Count - 1 To 0 Step -1
@@ -177,7 +177,7 @@ Public Class RptClaimsStatusData
             Provider.Claims.ItemLast.Fin.Units += CDec(RD("UNITSDAYS"))
             If DateChar > CDate(RD("SERVFROM")) Then DateChar = RD("SERVFROM")
          Next
-         Provider.Claims.ItemLast.DOS = DateChar
+         If DVP.Table.Rows.Count > 0 Then Provider.Claims.ItemLast.DOS = DateChar
 
          If IsPatient Then
             Provider.Claims.ItemLast.Insurance = "Patient"
@@ -315,7 +315,7 @@ Public Class RptClaimsStatusData
             PatGroup.Claims.ItemLast.Fin.Units += CDec(RD("UNITSDAYS"))
             If DateChar > CDate(RD("SERVFROM")) Then DateChar = RD("SERVFROM")
          Next
-         PatGroup.Claims.ItemLast.DOS = DateChar
+         If DVP.Table.Rows.Count > 0 Then PatGroup.Claims.ItemLast.DOS = DateChar
 
          If IsPatient Then
             PatGroup.Claims.ItemLast.Insurance = "Patient"
@@ -361,7 +361,7 @@ Public Class RptClaimsStatusData
       Else
          DV = Main.DM.GetData("select CLAIMS.ID as IDCLAIMS, CLAIMS.IDPATIENT, MININUNITS, TOTALCHARG, CLAIMS.BALANCE, CLAIMS.FILEDATE, CLAIMS.DOS from CLAIMS where CLAIMS.IDFACILITY=" + IDFacility.ToString + " and ((CLAIMS.ID in (select IDCLAIMS from PAYNADJ group by IDCLAIMS where PNBDATE between " + Main.DtoC(Params.ReportFrom) + " and " + Main.DtoC(Params.ReportTo) + ")) or (CLAIMS.DOS between " + Main.DtoC(Params.ReportFrom) + " and " + Main.DtoC(Params.ReportTo) + " and not CLAIMS.PAID))")
          'Closed
-         DVC = Main.DM.GetData("select COPAY.IDPATIENT, COPAY.DATE, COPAY.AMOUNT, COPAY.BALANCE, COPAY.AMOUNT- COPAY.BALANCE as PAID from COPAY, CLAIMS order by COPAY.IDPATIENT where COPAY.DATE between " + Main.DtoC(Params.ReportFrom) + " and " + Main.DtoC(Params.ReportTo) + " and COPAY.BALANCE<>0 and CLAIMS.IDFACILITY=" + IDFacility.ToString + " and COPAY.IDPATIENT=CLAIMS.IDPATIENT")
+         DVC = Main.DM.GetData("select COPAY.IDPATIENT, COPAY.DATE, COPAY.AMOUNT, COPAY.BALANCE, COPAY.AMOUNT- COPAY.BALANCE as PAID from COPAY order by COPAY.IDPATIENT where COPAY.DATE between " + Main.DtoC(Params.ReportFrom) + " and " + Main.DtoC(Params.ReportTo) + " and COPAY.BALANCE<>0 and COPAY.IDPATIENT in (select IDPATIENT from CLAIMS group by IDPATIENT where CLAIMS.IDFACILITY=" + IDFacility.ToString + ")")
          For I = 0 To DVC.Table.Rows.Count - 1
             RC1 = DVC(I)
             IDPatientCurr = RC1("IDPATIENT")
@@ -444,7 +444,7 @@ Public Class RptClaimsStatusData
             Facility.Claims.ItemLast.Fin.Units += CDec(RD("UNITSDAYS"))
             If DateChar > CDate(RD("SERVFROM")) Then DateChar = RD("SERVFROM")
          Next
-         Facility.Claims.ItemLast.DOS = DateChar
+         If DVP.Table.Rows.Count > 0 Then Facility.Claims.ItemLast.DOS = DateChar
 
          If IsPatient Then
             Facility.Claims.ItemLast.Insurance = "Patient"
