@@ -75,7 +75,7 @@ Private dvData     As DataView
 
     For nI = 0 To dvData.Count - 1
       ' Pages break only between credit blocks; Print_PageHeader puts CurY back to 110.
-      If CurY > 950 Then
+      If CurY + 220 > 950 Then
         CurPage += 1
         RepSys.AddPage()
         Print_PageHeader(CurPage)
