@@ -139,7 +139,7 @@ Public Class RptEPayments
       ' adjustment lines.
       Dim nLnY As Integer = CurY
       For nI = 0 To eClaim.SVC(nRow).AdjLine.Count - 1
-        If nI <> 0 Then CurY += nLnWid
+        If nI <> 0 AndAlso NextDetailLine(eClaim, nLnWid) Then nLnY = CurY
         RepSys.AddText(Dnx9, Lnx10 - 2, CurY + 1, eClaim.SVC(nRow).AdjLine(nI).AMT.ToString("#0.00"), "R", "5")
         sStr = Params.GetReasonByCode(eClaim.SVC(nRow).AdjLine(nI).Reason)
         ' Reasons are cut into 35-character pieces for the 200-wide Reason column, one 20-high
@@ -149,7 +149,9 @@ Public Class RptEPayments
           sStr1 = sStr.Substring(0, 35)
           sStr = sStr.Substring(35)
           RepSys.AddText(DnX8, LnX9, CurY + 1, sStr1, "L", "5")
-          CurY += nLnWid
+          RepSys.AddRectangle(LnX8, Lnx10, nLnY, CurY + nLnWid, "1")
+          RepSys.AddLineVer(LnX9, nLnY, CurY + nLnWid, "1")
+          If NextDetailLine(eClaim, nLnWid) Then nLnY = CurY
         End While
         RepSys.AddText(DnX8, LnX9, CurY + 1, sStr, "L", "5")
         ' The box is redrawn for each adjustment, so the last one covers everything from nLnY to
@@ -159,6 +161,7 @@ Public Class RptEPayments
       Next
     Next
     CurY += nLnWid
+    CheckNewPage(False, eClaim)
     RepSys.AddText(DnX4, LnX5 - 5, CurY, "Totals", "R", "4")
     RepSys.AddRectangle(LnX5, Lnx10, CurY, CurY + nLnWid, "1")
     RepSys.AddLineVer(LnX6, CurY, CurY + nLnWid, "1")
@@ -169,11 +172,13 @@ Public Class RptEPayments
     RepSys.AddText(DnX7, LnX8 - 2, CurY + 1, eClaim.AmtPaid.ToString("#0.00"), "R", "5")
 
     CurY += nLnWid
+    CheckNewPage(False, eClaim)
     RepSys.AddText(DnX4, LnX7 - 5, CurY, "Claim Status", "R", "4")
     RepSys.AddRectangle(LnX7, Lnx10, CurY, CurY + nLnWid, "1")
     RepSys.AddText(DnX7, Lnx10, CurY + 1, eClaim.ClaimStatus, "C", "5")
 
     CurY += nLnWid
+    CheckNewPage(False, eClaim)
     RepSys.AddText(DnX4, LnX7 - 5, CurY, "Claim Forward", "R", "4")
     RepSys.AddRectangle(LnX7, Lnx10, CurY, CurY + nLnWid, "1")
     RepSys.AddText(DnX7, Lnx10, CurY + 1, eClaim.NextPayerName, "C", "5")
@@ -201,6 +206,13 @@ Public Class RptEPayments
     ' the +20 before the next service line place it on that redrawn row.
     CurY -= 20
   End Sub
+
+  Private Function NextDetailLine(ByVal eClaim As epClaim.drClaim, ByVal nLnWid As Integer) As Boolean
+    Dim nPage As Integer = CurPage
+    CheckNewPage(True, eClaim)
+    CurY += nLnWid
+    Return CurPage <> nPage
+  End Function
 
   '*********************************************************************************************
   Private Function CreateReportImage() As Boolean
@@ -237,7 +249,10 @@ Public Class RptEPayments
     '-------------------------------- Draw the table ------------------------------------------
     For nI = 0 To Params.Claims.Count - 1
       ' A break before a claim skips the table header because the next line draws it.
+      Dim nPage As Integer = CurPage
+      CurY += 30
       CheckNewPage(False, Params.Claims.Item(nI))
+      If CurPage = nPage Then CurY -= 30
       Print_TableHeader()
       Print_TableDetails(Params.Claims(nI))
       ' Leaves a 20-high gap between claim blocks.
