@@ -175,6 +175,7 @@ End Class
         DnX6 = LnX6 + 5
         DnX7 = LnX7 + 5
         DnX8 = LnX8 + 5
+        DnX9 = LnX9 + 5
 
         ' RepSys is created here, so this must run before any page or text is added.
         Print_Init()
