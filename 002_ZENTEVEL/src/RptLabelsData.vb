@@ -123,7 +123,7 @@ Public Class RptLabelsData
                 dr1("CITY") = dr2("CITY")
                 dr1("ZIPCODE") = dr2("ZIPCODE")
             End If
-            If TypeOf dr2("STATE") Is System.DBNull Then
+            If TypeOf dr2(CStr(IIf(CBool(dr2("IsGrn")) And PrintGrn, "GrSTATE", "STATE"))) Is System.DBNull Then
                 ' A missing state is stored as an empty string, because the label code
                 ' converts each field with CStr.
                 dr1("STATE") = ""
