@@ -74,10 +74,11 @@ Implements IDisposable
 
         Frm.IdPatients = IdPatients
 
-        Frm.ShowDialog()
+        Dim Result As DialogResult = Frm.ShowDialog()
+        Frm.Dispose()
         ' The dialog fills the same list object assigned on the line above, so patient ids are
         ' read back from IdPatients and not from the form.
-        If Frm.DialogResult = DialogResult.OK Then
+        If Result = DialogResult.OK Then
             GetPatients = True
         Else
             Return False
