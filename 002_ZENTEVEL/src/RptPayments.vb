@@ -93,14 +93,15 @@ Public Class RptPayments : Implements IDisposable
 
         ' Each section gets a fresh data set. After the section loop, Params.Data holds the last
         ' section loaded, which the summary page and Dispose then use.
-        Params.Data = New RptPaymentsData
+        Dim Data As New RptPaymentsData
         Select Case Params.ReportSelectBy
             ' When loading fails, the section is skipped before any page is added. CurPage stays
             ' unchanged, so page numbers remain consecutive.
-            Case Reports.ReportSelectBy.Providers : If Not Params.Data.LoadProviderData(Params, Provider) Then Exit Sub
-            Case Reports.ReportSelectBy.PatGroups : If Not Params.Data.LoadPatGroupData(Params, Group) Then Exit Sub
-            Case Else : If Not Params.Data.LoadFacilityData(Params, Facility) Then Exit Sub
+            Case Reports.ReportSelectBy.Providers : If Not Data.LoadProviderData(Params, Provider) Then Exit Sub
+            Case Reports.ReportSelectBy.PatGroups : If Not Data.LoadPatGroupData(Params, Group) Then Exit Sub
+            Case Else : If Not Data.LoadFacilityData(Params, Facility) Then Exit Sub
         End Select
+        Params.Data = Data
 
 
         ' The counter is increased before AddPage so that the printed number matches the page
@@ -142,7 +143,7 @@ Public Class RptPayments : Implements IDisposable
         RepSys.AddLineHor(50, 230, CurY + 20, "1")
         RepSys.AddLineHor(50, 230, CurY + 100, "1")
         RepSys.AddLineHor(50, 230, CurY + 120, "1")
-        RepSys.AddLineVer(145, CurY + 20, CurY + 120, "1")
+        RepSys.AddLineVer(145, CurY + 20, CurY + 140, "1")
 
         RepSys.AddText(55, 790, CurY + 2, "Totals :", "L", "4")
         RepSys.AddText(55, 790, CurY + 22, "Payments", "L", "4")
@@ -214,14 +215,14 @@ Public Class RptPayments : Implements IDisposable
             RepSys.AddText(235, 790, CurY + 20, "Cash", "L", "4")
             RepSys.AddText(235, 790, CurY + 40, "Check", "L", "4")
             RepSys.AddText(235, 790, CurY + 60, "Credit Card", "L", "4")
-            RepSys.AddText(235, 790, CurY + 100, "Other", "L", "4")
-            RepSys.AddText(235, 790, CurY + 120, "Sales Tax", "L", "4")
+            RepSys.AddText(235, 790, CurY + 80, "Other", "L", "4")
+            RepSys.AddText(235, 790, CurY + 100, "Sales Tax", "L", "4")
 
             RepSys.AddText(320, 395, CurY + 20, GetMoneyString(Params.Providers.SumFin.PaidPMCash), "R", "5")
             RepSys.AddText(320, 395, CurY + 40, GetMoneyString(Params.Providers.SumFin.PaidPMCheck), "R", "5")
             RepSys.AddText(320, 395, CurY + 60, GetMoneyString(Params.Providers.SumFin.PaidPMCreditCard), "R", "5")
-            RepSys.AddText(320, 395, CurY + 100, GetMoneyString(Params.Providers.SumFin.PaidPMAnother), "R", "5")
-            RepSys.AddText(320, 395, CurY + 120, GetMoneyString(Params.Providers.SumFin.SalesTax), "R", "5")
+            RepSys.AddText(320, 395, CurY + 80, GetMoneyString(Params.Providers.SumFin.PaidPMAnother), "R", "5")
+            RepSys.AddText(320, 395, CurY + 100, GetMoneyString(Params.Providers.SumFin.SalesTax), "R", "5")
         End If
 
         ' Moves CurY past the summary block so that anything added later starts beneath it.
@@ -240,7 +241,7 @@ Public Class RptPayments : Implements IDisposable
         Print_TableHeader()
         CurY += 10
 
-        RepSys.AddRectangle(50, 230, CurY, CurY + 120, "1")
+        RepSys.AddRectangle(50, 230, CurY, CurY + 140, "1")
         RepSys.AddLineHor(50, 230, CurY + 20, "1")
         RepSys.AddLineHor(50, 230, CurY + 100, "1")
         RepSys.AddLineHor(50, 230, CurY + 120, "1")
