@@ -99,6 +99,7 @@ Public Class RptPhones
 
     Private Sub Print_Init()
 		RepSys = New RepSys("Telephone List")
+		CurPage = 0
     End Sub
     Private Sub Print_PageHeader(ByVal nPage As Integer)
         RepSys.AddRectangle(50, 800, 25, 100, "1")
