@@ -214,7 +214,9 @@ Public Class RptPriorAut
                 ' The previous table is closed and a 30 gap added before the page check, so that
                 ' table always ends on the current page.
                 If OldPatient <> -1 Then Print_ClosedTable() : CurY += 30
-                If CurY > 900 Then
+                ' 85 covers the patient info, gap and column header drawn before the first row
+                ' (20 + 25 + 25 + 15), so the first row starts on the same page as its header.
+                If CurY + 85 > 900 Then
                     CurPage += 1
                     RepSys.AddPage()
                     Print_PageHeader(CurPage)
