@@ -91,7 +91,7 @@ Public Class RptProcedureCodes
         '====================================
         '   CREATING  PAGE # 
         '------------------------------------
-        CurPage += 1
+        CurPage = 1
         ' Print_Init must run first because it creates RepSys.
         RepSys.AddPage()
         '------------------------------------
@@ -192,7 +192,7 @@ Public Class RptProcedureCodes
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
             '------------
-            Me.arProcs.Clear()
+            If Me.arProcs IsNot Nothing Then Me.arProcs.Clear()
             Me.arProcs = Nothing
 
         End If
