@@ -78,7 +78,7 @@ Public Class RptProviders
         If rwPhys Is Nothing Then Return False
         If rwPhys.Table.Rows.Count <> 0 Then
 
-            Params.Providers(CurInt).MiddleName = CStr(rwPhys("MIDDLENAME"))
+            Params.Providers(CurInt).MiddleName = rwPhys("MIDDLENAME").ToString
             Params.Providers(CurInt).Title = CStr(rwPhys("TITLE"))
             Params.Providers(CurInt).License = CStr(rwPhys("LICENSE"))
             Params.Providers(CurInt).TaxID = CStr(rwPhys("TAXID"))
@@ -86,14 +86,14 @@ Public Class RptProviders
             Params.Providers(CurInt).UPIN = CStr(rwPhys("PROVUPIN"))
             Params.Providers(CurInt).NPI = CStr(rwPhys("PROVNPI"))
             Params.Providers(CurInt).Address1 = CStr(rwPhys("ADDRESS1"))
-            Params.Providers(CurInt).Address2 = CStr(rwPhys("ADDRESS2"))
+            Params.Providers(CurInt).Address2 = rwPhys("ADDRESS2").ToString
             Params.Providers(CurInt).City = CStr(rwPhys("CITY"))
             Params.Providers(CurInt).State = DM.States.GetCodeNameById(CInt(rwPhys("IDSTATE")))
             Params.Providers(CurInt).Zip = CStr(rwPhys("ZIP"))
             Params.Providers(CurInt).ZipExt = CStr(rwPhys("ZIPEXT"))
             Params.Providers(CurInt).Phone = CStr(rwPhys("PHONE"))
-            Params.Providers(CurInt).Fax = CStr(rwPhys("FAX"))
-            Params.Providers(CurInt).Cell = CStr(rwPhys("CELL"))
+            Params.Providers(CurInt).Fax = rwPhys("FAX").ToString
+            Params.Providers(CurInt).Cell = rwPhys("CELL").ToString
             If dvPhysIDs.Table.Rows.Count <> 0 Then
                 Dim ii As Integer
                 For ii = 0 To dvPhysIDs.Table.Rows.Count - 1
@@ -108,9 +108,9 @@ Public Class RptProviders
                     ' The four lists grow together, one item per PHYSIDS row. Print_OneProvider
                     ' indexes all of them by the count of InsuranceIDType, so they must stay the
                     ' same length.
-                    Params.Providers(CurInt).CODE24K.Add(CStr(dvPhysIDs(ii)("CODE24K")))
-                    Params.Providers(CurInt).CODE33.Add(CStr(dvPhysIDs(ii)("CODE33")))
-                    Params.Providers(CurInt).CODEEREF.Add(CStr(dvPhysIDs(ii)("CODEEREF")))
+                    Params.Providers(CurInt).CODE24K.Add(dvPhysIDs(ii)("CODE24K").ToString)
+                    Params.Providers(CurInt).CODE33.Add(dvPhysIDs(ii)("CODE33").ToString)
+                    Params.Providers(CurInt).CODEEREF.Add(dvPhysIDs(ii)("CODEEREF").ToString)
                 Next
             End If
         End If
