@@ -43,6 +43,7 @@ Public Class RptRecall
     Dim CurPage As Integer = 0
     Dim CurY As Integer
     Dim Params As RptParams
+    Dim ImLogo As Image 'the logo loaded for the letters, released when their preview closes
 
     Dim LnX1 As Integer
     Dim LnX2 As Integer
@@ -250,6 +251,7 @@ Public Class RptRecall
                 Try
                     Dim imFrame As System.Drawing.Bitmap = New System.Drawing.Bitmap(Params.Logo)
                     Params.ImLogo = imFrame
+                    ImLogo = imFrame
                 Catch
                     MsgBox("Invalid Logo file. An unintelligible format ignored.", MsgBoxStyle.Information, C_ZENTEVEL)
                     Params.ImLogo = Nothing
@@ -277,6 +279,7 @@ Public Class RptRecall
     ''' Runs when the preview closes. One answer applies to all patients: No saves none.
     ''' </summary>
     Private Sub FrPreview_HandleDestroyed() Handles RepSys.PreviewClosed
+        If ImLogo IsNot Nothing Then ImLogo.Dispose() : ImLogo = Nothing
         If Params.IsLetter Then 'show save letter messagebox, save all letters
             If MsgBox("Do you want to save letter as attachment?", MsgBoxStyle.YesNo, C_ZENTEVEL) = MsgBoxResult.No Then Exit Sub
             For i As Integer = 0 To Params.Patients.Count - 1
