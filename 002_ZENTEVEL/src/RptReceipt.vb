@@ -147,7 +147,7 @@ Public Class RptReceipt
         End If
         ' nIdPatient is an Integer, so only digits are concatenated into the query. DATE comes
         ' back as text and is printed as is.
-        Dim dv1 As DataView = DM.GetData("select ID, IDPATIENT, dtoc(DATE) as DATE, AMOUNT, BALANCE, IDPMTYPE, CHECKNO from COPAY where IDPATIENT=" & nIdPatient.ToString & " and BALANCE<>0 order by DATE")
+        Dim dv1 As DataView = DM.GetData("select ID, IDPATIENT, dtoc(DATE) as DATE, AMOUNT, BALANCE, IDPMTYPE, CHECKNO, COPAY.DATE as SORTDATE from COPAY where IDPATIENT=" & nIdPatient.ToString & " and BALANCE<>0 order by SORTDATE")
         For i As Integer = 0 To dv1.Count - 1
             ' Rows are 20 high. A new page with both headers starts once CurY passes 950.
             If CurY > 950 Then
