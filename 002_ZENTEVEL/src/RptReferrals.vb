@@ -79,7 +79,7 @@ Public Class RptReferrals : Implements IDisposable
                     Next i
                 End If
             End If
-            dv.Dispose() : dv = Nothing
+            If Not dv Is Nothing Then dv.Dispose() : dv = Nothing
         Else
             'Another provider
             Params.IdProviders.Add(Params.IdProvider)
@@ -133,7 +133,7 @@ Public Class RptReferrals : Implements IDisposable
         dv = DM.GetData("select PATIENT2.ID, PATIENT2.IDPHYSREF, PATIENT2.DATE, " & _
         "PHYS.LASTNAME,PHYS.FIRSTNAME from PATIENT2,PHYS where IDPHYSPROV=" & _
         IdProvider.ToString & " and DATE>=" & DtoC(Params.ReportFrom) & " and DATE<=" & _
-        DtoC(Params.ReportTo) & " and PATIENT2.IDPHYSREF = PHYS.ID order by PHYS.LASTNAME,PHYS.FIRSTNAME")
+        DtoC(Params.ReportTo) & " and PATIENT2.IDPHYSREF = PHYS.ID order by PHYS.LASTNAME,PHYS.FIRSTNAME,PHYS.ID")
 
         Dim sName As String = ""
         Dim nCount As Integer = 0
