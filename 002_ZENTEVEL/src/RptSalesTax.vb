@@ -161,7 +161,7 @@ Public Class RptSalesTax
         End If
 
         ' A provider with no taxable rows is left out entirely, with no header and no totals.
-        If dv Is Nothing Or dv.Count = 0 Then Exit Sub
+        If dv Is Nothing OrElse dv.Count = 0 Then Exit Sub
 
         ' Print table header
         Print_TableHeader(Provider)
