@@ -170,6 +170,10 @@ Public Class RptSchedules
         idProvider = CType(IdProvidersList(Ider), Integer)
         Print_OneProviderDayLS(idProvider, Index)
       Next
+    Else
+      MessageBox.Show("The landscape day report is available only with providers side by side.", C_MED, _
+                      MessageBoxButtons.OK, MessageBoxIcon.Information)
+      Return False
     End If
     Return True
   End Function
