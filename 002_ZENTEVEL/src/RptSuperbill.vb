@@ -81,8 +81,8 @@ Public Class RptSuperBill
                 Dim IDClaim As Integer = CType(RW("ID"), Integer)
 
                 Dim trans As DataView = DM.GetData("select * from TRANSACT where IDCLAIMS=" & IDClaim.ToString & " order by ID")
-                ' The selected lists in Params are replaced only when the patient has a claim;
-                ' otherwise any lists set before are kept. Each transaction adds up to six
+                ' The selected lists in Params are replaced for every patient and are left empty
+                ' when the patient has no claim. Each transaction adds up to six
                 ' diagnosis ids and one procedure id.
                 Params.SelectedDiagCodes = New arDiagCodes
                 If trans.Count > 0 Then
@@ -101,6 +101,9 @@ Public Class RptSuperBill
                         Params.SelectedProcCodes.CheckAddProc(CType(trans(i).Item("IDPROCCODE"), Integer))
                     Next
                 End If
+            Else
+                Params.SelectedDiagCodes = New arDiagCodes
+                Params.SelectedProcCodes = New arProcs
             End If
 
             If Params.SelectedDiagCodes Is Nothing Then Params.SelectedDiagCodes = New arDiagCodes
@@ -306,6 +309,7 @@ Public Class RptSuperBill
 
         ' The column headings are printed only while CurY is at or above 950; otherwise the visit
         ' rows below start a new page and print them there.
+        Dim HeadingsSkipped As Boolean = CurY > 950
         If CurY <= 950 Then
             RepSys.AddText(50, 700, CurY, "Date of Service", "L", "2")
             RepSys.AddText(175, 700, CurY, "Units", "L", "2")
@@ -321,7 +325,7 @@ Public Class RptSuperBill
             Dim DV As DataView = DM.GetData("select * from CLAIMS where IDPATIENT=" & Pat.Id.ToString & " order by DOS")
             ' A row may start as low as 1000, later than the 950 limit used before starting a
             ' block.
-            If CurY > 1000 Then
+            If CurY > 1000 Or (HeadingsSkipped And DV.Count > 0) Then
                 Print_OnePatient(Pat)
                 RepSys.AddText(50, 700, CurY, "Date of Service", "L", "2")
                 RepSys.AddText(175, 700, CurY, "Units", "L", "2")
