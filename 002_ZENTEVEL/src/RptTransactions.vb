@@ -814,7 +814,7 @@ Public Class RptTransactions
             RepSys.AddRectangle(450, 620, CurY + 160, CurY + 180, "1")
             RepSys.AddLineVer(535, CurY + 160, CurY + 180, "1")
             RepSys.AddText(455, 790, CurY + 160, "Total A/R", "L", "4")
-            RepSys.AddText(560, 615, CurY + 160, rw.Item("BALANCE"), "R", "5")
+            RepSys.AddText(560, 615, CurY + 160, GetMoneyString(rw.Item("BALANCE")), "R", "5")
         Else
             RepSys.AddRectangle(250, 420, CurY, CurY + 120, "1")
             RepSys.AddLineHor(250, 420, CurY + 20, "1")
@@ -980,6 +980,7 @@ Public Class RptTransactions
 
     Private Sub Print_Init()
         RepSys = New RepSys("Transactions")
+        CurPage = 0
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
