@@ -133,7 +133,10 @@ Public Class RunnedForms
       End If
     End If
 
-    If oForm.IsNeedClose Then Exit Sub
+    If oForm.IsNeedClose Then
+      If oForm.IsRunOneInstance Then ScreenLock(oForm, False)
+      Exit Sub
+    End If
 
 
     ' A form started from the external API is shown as an MDI child in mode 1, and otherwise as a
