@@ -16,8 +16,10 @@ Public Class StructureChangeDetails
     End Sub
 
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
-        oDetails.Clear()
-        oDetails = Nothing
+        If oDetails IsNot Nothing Then
+            oDetails.Clear()
+            oDetails = Nothing
+        End If
     End Sub
 
     Public Sub Add(ByVal cColumn As String, ByVal nOperation As DataStructure.StructureChangeOperation)
