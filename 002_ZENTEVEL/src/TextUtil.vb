@@ -31,6 +31,10 @@ Public Class TextUtil
         ' Only one character range is set, so the single region covers the whole text. Its bounds
         ' are rounded to whole pixels.
         Dim oRectangleF As Rectangle = Rectangle.Round(oRectangleFs(0).GetBounds(graphics))
+        For Each oRegion As Drawing.Region In oRectangleFs
+            oRegion.Dispose()
+        Next
+        oStringFormat.Dispose()
 
         Return New Size(oRectangleF.Width, oRectangleF.Height)
 
