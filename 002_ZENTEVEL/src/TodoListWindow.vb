@@ -336,6 +336,7 @@ Partial Public Class TodoListWindow
                 RePos()
                 SetSmallCalendarText()
                 SetWindowText()
+                LoadData()
             Case Microsoft.VisualBasic.ChrW(27)
                 e.Handled = True
                 CalendarExpanded = False
@@ -385,11 +386,11 @@ Partial Public Class TodoListWindow
     End Sub
 
     ''' <summary>
-    ''' Only the day changes here; the calendar selection is reset when the calendar is next
-    ''' committed or cancelled.
+    ''' The calendar selection follows the day, so a later commit of the calendar keeps it.
     ''' </summary>
     Private Sub BtPrevDay_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtPrevDay.Click
         MyParent.TodoDate = MyParent.TodoDate.AddDays(-1)
+        oCalendar.SetDate(MyParent.TodoDate)
         SetSmallCalendarText()
         SetWindowText()
         LoadData()
@@ -397,6 +398,7 @@ Partial Public Class TodoListWindow
 
     Private Sub BtNextDay_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtNextDay.Click
         MyParent.TodoDate = MyParent.TodoDate.AddDays(1)
+        oCalendar.SetDate(MyParent.TodoDate)
         SetSmallCalendarText()
         SetWindowText()
         LoadData()
@@ -499,6 +501,7 @@ Partial Public Class TodoListWindow
     ''' </summary>
     Public Sub TimerHighStop()
         TimerHigh.Enabled = False
+        TimerTickPhase2 = False
         Me.Icon = IC.GetIcon(IC.TdList)
         SetWindowText()
         LsTasks.Invalidate()
