@@ -174,7 +174,7 @@ Partial Public Class FrTransactionsClaims
                 End If
             End If
 
-            r("_RENDPROV") = CType(r("PHYSLNAME"), String).Trim & ", " & CType(r("PHYSFNAME"), String).Trim
+            r("_RENDPROV") = r("PHYSLNAME").ToString.Trim & ", " & r("PHYSFNAME").ToString.Trim
             ' Paid or zero balance closes a claim. Or evaluates both sides, so BALANCE and PAID
             ' must both convert even when one alone decides. Balance 0 with PAID false shows
             ' Closed.
