@@ -49,7 +49,7 @@ Public Class UBCodes
     '---Del UBCode
     Public Function DeleteRow(ByVal UbCode As arUbCodes.drUBCode) As Boolean
         ' Id 0 was never stored, so there is nothing to delete.
-        If UbCode.Id<>0 then Main.DM.Execute("delete from UBCODES where ID=" + UbCode.Id.ToString)
+        If UbCode.Id<>0 then Main.DM.Execute("delete from UBCODES where ID=" + UbCode.Id.ToString) : Return True
     End Function
     '---Save UBCode
     Public Function SaveUbCode(ByVal UbCode As arUbCodes.drUBCode) As Boolean
@@ -145,7 +145,7 @@ Public Class UBRevs
     End Function
     '---Del UBRev
     Public Function DeleteRow(ByVal UbRev As arUbRevs.drUBRev) As Boolean
-        If UbRev.Id<>0 then Main.DM.Execute("delete from UBRevs where ID=" + UbRev.Id.ToString())
+        If UbRev.Id<>0 then Main.DM.Execute("delete from UBRevs where ID=" + UbRev.Id.ToString()) : Return True
    End Function
 
     '---Save UBRev
