@@ -420,6 +420,7 @@ Partial Public Class EB_Clearinghouse
 
         Public Sub New(ByVal lMyParent As ElectronicFileData, ByVal sNameObj As String)
             MyParent = lMyParent
+            NameObj = sNameObj
         End Sub
         Public NameObj As String = ""
     End Class
