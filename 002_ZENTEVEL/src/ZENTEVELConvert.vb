@@ -82,7 +82,7 @@ Public Class ZENTEVELConvert
             Return False
         End If
 
-        Return Nothing
+        Return True
     End Function
 
     Public Function GetPhone(ByVal sValue As String) As String
