@@ -163,6 +163,7 @@ Public Class arAutoCompletes
             Me._Shortcut = Me.Old_Shortcut
             Me._Text = Me.Old_Text
             Me._TextGrid = Me.Old_TextGrid
+            IsEditing = False
         End Sub
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
             IsEditing = False
