@@ -251,6 +251,7 @@ Public Class arChecks
             Me._PayType = Me.Old_PayType
             Me._Amount = Me.Old_Amount
             Me._Balance = Me.Old_Balance
+            IsEditing = False
         End Sub
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
             IsEditing = False
