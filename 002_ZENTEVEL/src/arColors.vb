@@ -204,6 +204,7 @@ Public Class arColors
             Me._ColorName = Me.Old_ColorName
             Me._Brush = Me.Old_Brush
             Me._Label = Me.Old_Label
+            IsEditing = False
         End Sub
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
             IsEditing = False
