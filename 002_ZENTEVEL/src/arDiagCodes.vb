@@ -247,6 +247,7 @@ Public Class arDiagCodes
             _SCut = Old_SCut
             _SCutCode = Old_SCutCode
             _IsinActive = Old_IsinActive
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
