@@ -294,6 +294,7 @@ Public Class arDiagGroups
             _Code = Old_Code
             _Name = Old_Name
             _PrintCol = Old_PrintCol
+            IsEditing = False
         End Sub
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
             IsEditing = False
