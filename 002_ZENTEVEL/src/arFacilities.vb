@@ -114,6 +114,7 @@ Public Class arFacilities
             SumFin.ClaimsCount += Me.Item(i).Claims.SumFin.ClaimsCount
             SumFin.Paid += Me.Item(i).Claims.SumFin.Paid
             SumFin.PaidCredit += Me.Item(i).Claims.SumFin.PaidCredit
+            SumFin.PaidCredit2 += Me.Item(i).Claims.SumFin.PaidCredit2
             SumFin.PaidDeductible += Me.Item(i).Claims.SumFin.PaidDeductible
             SumFin.PaidRefund += Me.Item(i).Claims.SumFin.PaidRefund
             SumFin.Refund += Me.Item(i).Claims.SumFin.Refund
