@@ -165,6 +165,7 @@ Public Class arIds
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
             _Id = Old_Id
             _Order = Old_Order
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
