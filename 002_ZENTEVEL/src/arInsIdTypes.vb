@@ -168,6 +168,7 @@ Public Class arInsIdTypes
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
