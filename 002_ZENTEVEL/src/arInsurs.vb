@@ -405,6 +405,7 @@ Public Class arInsurs
         End Sub
 
         Public Sub CancelEdit() Implements IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name
@@ -417,6 +418,7 @@ Public Class arInsurs
             _Paid_90_XX = Old_Paid_90_XX
             _BillType = Old_BillType
             _Phone = Old_Phone
+            IsEditing = False
         End Sub
 
         ''' <summary>
