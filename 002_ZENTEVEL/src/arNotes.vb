@@ -391,6 +391,7 @@ Public Class arNotes
             _PatFullName = Old_PatFullName
             _IsNew = Old_IsNew
             _TextLines = Old_TextLines
+            IsEditing = False
         End Sub
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
             IsEditing = False
