@@ -114,6 +114,7 @@ Public Class arPatGroups
       SumFin.ClaimsCount += Me(i).Claims.SumFin.ClaimsCount
       SumFin.Paid += Me(i).Claims.SumFin.Paid
       SumFin.PaidCredit += Me(i).Claims.SumFin.PaidCredit
+      SumFin.PaidCredit2 += Me(i).Claims.SumFin.PaidCredit2
       SumFin.PaidDeductible += Me(i).Claims.SumFin.PaidDeductible
       SumFin.PaidRefund += Me(i).Claims.SumFin.PaidRefund
       SumFin.Refund += Me(i).Claims.SumFin.Refund
