@@ -520,6 +520,7 @@ Public Class arPatients
       _FullName = Old_FullName
       _PAN = Old_PAN
       _Amount = Old_Amount
+      IsEditing = False
 
     End Sub
 
