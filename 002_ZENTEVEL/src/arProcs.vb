@@ -377,6 +377,7 @@ Public Class arProcs
             _IsSalesTax = Old_IsSalesTax
             _Tax = Old_Tax
             _IsCancelVisit = Old_IsCancelVisit
+            IsEditing = False
         End Sub
         ''' <summary>
         ''' Clearing the flag lets the next BeginEdit take a fresh snapshot.
