@@ -221,6 +221,7 @@ Public Class arProviders
             SumFin.ClaimsCount += Me.Item(i).Claims.SumFin.ClaimsCount
             SumFin.Paid += Me.Item(i).Claims.SumFin.Paid
             SumFin.PaidCredit += Me.Item(i).Claims.SumFin.PaidCredit
+            SumFin.PaidCredit2 += Me.Item(i).Claims.SumFin.PaidCredit2
             SumFin.PaidDeductible += Me.Item(i).Claims.SumFin.PaidDeductible
             SumFin.PaidRefund += Me.Item(i).Claims.SumFin.PaidRefund
             SumFin.Refund += Me.Item(i).Claims.SumFin.Refund
@@ -436,6 +437,7 @@ Public Class arProviders
             _Code = Me.Old_Code
             _FirstName = Me.Old_FirstName
             _LastName = Me.Old_LastName
+            IsEditing = False
         End Sub
 
         ''' <summary>
