@@ -269,6 +269,7 @@ Public Class arRooms
             _Name = Me.Old_Name
             _IsProvider = Me.Old_IsProvider
             _IsRoom = Me.Old_IsRoom
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements IEditableObject.EndEdit
