@@ -286,6 +286,8 @@ Public Class arUbCodes
         ''' Restores all five values as they were at BeginEdit.
         ''' </summary>
         Public Sub CancelEdit() Implements IEditableObject.CancelEdit
+            If Not IsEditing Then Return
+            IsEditing = False
             _Id = Me.Old_Id
             _Code = Me.Old_Code
             _SCut = Me.Old_SCut
