@@ -204,6 +204,7 @@ Public Class arUbRevs
             _Code = Old_Code
             _Name = Old_Name
             _SCut = Old_SCut
+            IsEditing = False
         End Sub
 
         ' End the edit process and keep the current values. 
