@@ -203,6 +203,7 @@ Public Class arUniRecs
             _Bal30Days = Old_Bal30Days
             _Bal60Days = Old_Bal60Days
             _Bal90Days = Old_Bal90Days
+            IsEditing = False
         End Sub
 
         ' End the edit process and keep the current values. 
