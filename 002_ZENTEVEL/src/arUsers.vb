@@ -215,6 +215,8 @@ Public Class arUsers
         ' Restore the original values. 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
             ' Restores all thirteen values from the last BeginEdit snapshot.
+            If Not IsEditing Then Return
+            IsEditing = False
             _Id = Old_Id
             _FirstName = Old_FirstName
             _IsEnChanges = Old_IsEnChanges
