@@ -200,6 +200,7 @@ Public Class arProcGroups
         ''' </summary>
         Public Sub CancelEdit() Implements IEditableObject.CancelEdit
             ' restore values from backup
+            IsEditing = False
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name
