@@ -289,12 +289,12 @@ Public Class blPatients
         End Sub
 
         ''' <summary>
-        ''' Meant to follow BeginEdit. Without one, the Old_ fields still hold their defaults
-        ''' (Nothing strings, zero, Date.MinValue, or the values from an earlier snapshot), and
-        ''' those are written back. IsEditing is not cleared here, so the same snapshot stays in
+        ''' Meant to follow BeginEdit. Without one, there is no snapshot and nothing is written
+        ''' back. IsEditing is not cleared here, so the same snapshot stays in
         ''' force until EndEdit.
         ''' </summary>
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Exit Sub
             _Address1 = Old_Address1
             _Address2 = Old_Address2
             _City = Old_City
