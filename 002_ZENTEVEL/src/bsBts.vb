@@ -547,7 +547,7 @@ Public Class bsBtDepends
         Name = "BtDepends"
         Width = 90
         Height = 25
-        Text = "&Depen&dents"
+        Text = "&Dependents"
         Try
             Image = Main.IC.BtDepends_A
         Catch : End Try
@@ -1094,7 +1094,7 @@ Public Class bsBtProcs
         Name = "BtProcs"
         Width = 90
         Height = 25
-        Text = "Pr&oc & Info"
+        Text = "Pr&oc && Info"
         Try
             Image = Main.IC.BtProcs_A
         Catch : End Try
