@@ -113,25 +113,30 @@ Public MustInherit Class bsCombo
             Exit Sub
         End Try
         IsLoadedData = False
-        Dim dv As DataView = DM.Diagnos.GetDataView(Conn)
+        Try
+            Dim dv As DataView = DM.Diagnos.GetDataView(Conn)
+            ' The control itself is changed only on its own thread.
+            Me.Invoke(New Action(Of DataView)(AddressOf ApplyDownloadedData), dv)
+        Catch ex As Exception
+            ' A failed load ends here so the worker thread does not end the process.
+        Finally
+            'CloseConnection
+            Conn.Close()
+            Conn = Nothing
+        End Try
+    End Sub
 
+    Private Sub ApplyDownloadedData(ByVal dv As DataView)
         If dv Is Nothing Then
             Me.Enabled = False
-            Conn.Close()
             Exit Sub
         End If
         data = dv.Table.Rows
-
-        Conn.Close()
 
         dv.Sort = cSort
 
         LoadItems(dv)
         Value = nNewThreadValue
-
-        'CloseConnection
-        Conn.Close()
-        Conn = Nothing
     End Sub
 
 
@@ -384,10 +389,10 @@ Public MustInherit Class bsCombo
 
             Dim dv As DataView = LoadData()
             ' Captured before LoadItems, whose Items.Clear drops the selection.
-            Dim selValue As Object = SelectedValue
+            Dim selValue As Integer = Value
             LoadItems(dv)
             If DM IsNot Nothing Then
-                SelectedValue = selValue
+                Value = selValue
             Else
                 Value = C_ID_EMPTY
             End If
@@ -555,9 +560,9 @@ Public MustInherit Class bsCombo
 
 
         ' A cancelled add or edit entry returns C_ID_INVALID. The previous text, value and index
-        ' are restored, except when the rejected index is 0 or equals the remembered one.
+        ' are restored, except when the rejected index is negative or equals the remembered one.
         If nId = C_ID_INVALID Then
-            If nIndex > 0 And nIndex <> _SelectedIndexOld Then
+            If nIndex >= 0 And nIndex <> _SelectedIndexOld Then
                 _Value = _ValueOld
                 Text = _TextOld
                 SelectedIndex = _SelectedIndexOld
@@ -638,7 +643,7 @@ Public MustInherit Class bsCombo
             IncSeekCode = Trim(CStr(e.KeyChar).ToUpper)
         Else
             ' At MaxLength the last character is replaced, so the code never grows past MaxLength.
-            If LenCode = MaxLength Then IncSeekCode = IncSeekCode.Substring(0, MaxLength - 1)
+            If MaxLength > 0 And LenCode = MaxLength Then IncSeekCode = IncSeekCode.Substring(0, MaxLength - 1)
             IncSeekCode = Trim(IncSeekCode & CStr(e.KeyChar).ToUpper)
         End If
 
@@ -772,7 +777,7 @@ Public MustInherit Class bsCombo
         Dim s As String = ""
         If e.Index >= 0 And e.Index < ItemsCount Then
             s1 = ItemsCol2(e.Index).ToString.TrimEnd
-            If cNameColumn.Trim.Length = 0 Or ItemsCol3(e.Index) Is Nothing Then
+            If Trim(cNameColumn).Length = 0 Or ItemsCol3(e.Index) Is Nothing Then
                 Dim r As New Drawing.RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
 
                 If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
@@ -1104,7 +1109,7 @@ Public MustInherit Class bsCombo
         Set(ByVal value As Boolean)
             ' The color to restore is captured only when highlighting is first switched on, so it
             ' is never a highlight color.
-            If value AndAlso Not _IsMandatory Then
+            If value AndAlso Not _IsMandatory And Not _IsGreenEmptyAlways Then
                 BackColorNoMandatory = BackColor
             End If
             _IsMandatory = value
