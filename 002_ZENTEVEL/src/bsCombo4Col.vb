@@ -120,6 +120,7 @@ Public MustInherit Class bsCombo4Col
             Enabled = False
             Exit Sub
         End If
+        ComboRows.Clear()
         ' Stays C_ID_INVALID when empty values are not allowed.
         ItemEmptyIndex = C_ID_INVALID
         Dim i As Integer
@@ -267,9 +268,8 @@ Public MustInherit Class bsCombo4Col
             _TextOld = GetCodeById(nId)
         End If
 
-        ' Fires whenever _Value differs from __nOldValue, and only the Value setter updates
-        ' __nOldValue, so repeated selections or validations can raise ValueChanged again for
-        ' the same unchanged choice.
+        ' Fires whenever _Value differs from __nOldValue; OnValueChanged and the Value setter
+        ' update __nOldValue.
         OnValueChanged()
 
         IsInSelectedIndexChanged = False
@@ -330,6 +330,7 @@ Public MustInherit Class bsCombo4Col
     End Sub
     Protected Overridable Sub OnValueChanged()
         If __nOldValue <> _Value Then
+            __nOldValue = _Value
             RaiseEvent ValueChanged()
         End If
     End Sub
@@ -430,7 +431,7 @@ Public MustInherit Class bsCombo4Col
     Protected Overridable Function DynamicFont(ByVal index As Integer) As Font
         Return FN.FnCombo
     End Function
-    <Browsable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    <Browsable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)> _
     Public Property AllowEmptyValue() As Boolean
         Get
             Return _AllowEmptyValue
