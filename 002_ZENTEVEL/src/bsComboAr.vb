@@ -157,7 +157,7 @@ Public MustInherit Class bsComboAr
 
             If ComboRows.Item(i).Id = nId Then
 
-                cDescription = ComboRows.Item(i).Code
+                cDescription = ComboRows.Item(i).Desc
 
                 Exit For
 
