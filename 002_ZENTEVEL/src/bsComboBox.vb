@@ -26,7 +26,7 @@ Public Class bsComboBox
         Set(ByVal Value As Boolean)
             ' Save the colour only on the off-to-on change. Setting True a second time would
             ' otherwise store the highlight colour as the normal one.
-            If Value = True AndAlso _IsMandatory = False Then
+            If Value = True AndAlso _IsMandatory = False AndAlso _IsGreenEmptyAlways = False Then
                 BackColorNoMandatory = BackColor
             End If
             _IsMandatory = Value
@@ -78,7 +78,9 @@ Public Class bsComboBox
     ''' The open list shows the normal colour. It is re-evaluated on close.
     ''' </summary>
     Private Sub bsComboBox_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DropDown
-        BackColor = BackColorNoMandatory
+        If IsMandatory = True Or IsGreenEmptyAlways Then
+            BackColor = BackColorNoMandatory
+        End If
     End Sub
 
     Private Sub bsComboBox_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DropDownClosed
