@@ -35,10 +35,16 @@ Public Class bsDbfDataset
     oDA = New OleDb.OleDbDataAdapter
     oCommand = New OleDb.OleDbCommand("select * from " & TableName, oConnect)
     oDA.SelectCommand = oCommand
-    FullDataset = New DataSet()
-    oDA.Fill(FullDataset)
-    FullDataset.Tables(0).TableName = TableName
-    oConnect.Close()
+    Dim dsNew As New DataSet()
+    Try
+      oDA.Fill(dsNew)
+      dsNew.Tables(0).TableName = TableName
+    Catch e As Exception
+      Exit Sub
+    Finally
+      oConnect.Close()
+    End Try
+    FullDataset = dsNew
     oConnect = Nothing
     oDA = Nothing
     oCommand = Nothing
@@ -50,7 +56,7 @@ Public Class bsDbfDataset
 
     Dim i As Integer
     For i = 0 To FullDataset.Tables(0).Columns.Count - 1
-      If Trim(FullDataset.Tables(0).Columns.Item(i).ColumnName).ToUpper = ColumnName Then
+      If Trim(FullDataset.Tables(0).Columns.Item(i).ColumnName).ToUpper = Trim(ColumnName).ToUpper Then
         Return True
       End If
     Next i
