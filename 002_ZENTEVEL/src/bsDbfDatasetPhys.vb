@@ -119,7 +119,7 @@ Public Class bsDbfDatasetPhys
 
     ''' <summary>
     ''' Returns a two-character qualifier chosen by the IDTYPE of the first PHYSIDS row whose type
-    ''' is listed. Rows with unlisted types are skipped, and "" is returned when none match.
+    ''' equals nInsIdType and is listed. Other rows are skipped, and "" is returned when none match.
     ''' </summary>
     Public Function GetIDByInsType2(ByVal nPhysID As Integer, ByVal nInsIdType As Integer, ByVal nType As IDType) As String
         Dim dv1 As DataView
@@ -141,6 +141,7 @@ Public Class bsDbfDatasetPhys
         For Each rw In dv1.Table.Rows
 
             notelong = rw("IDTYPE")
+            If notelong <> nInsIdType Then Continue For
             Select Case (notelong)
                 Case 2
                     Return "1G"
