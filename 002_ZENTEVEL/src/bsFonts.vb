@@ -51,6 +51,7 @@ Public Class bsFonts
         ' 8.25! is a Single literal. 8.25 pt is the size of Control.DefaultFont.
         FnArial825 = GetNewFont("Arial", 8.25!, FontStyle.Regular)
         FnArial10 = GetNewFont("Arial", 10, FontStyle.Regular)
+        FnArial10Bold = GetNewFont("Arial", 10, FontStyle.Bold)
         FnArial16Bold = GetNewFont("Arial", 16, FontStyle.Bold)
 
         FnCourier8Bold = GetNewFont("Courier New", 8, FontStyle.Bold)
@@ -123,6 +124,11 @@ Public Class bsFonts
                 FnMsTrebuchet10 = Nothing
             End If
 
+            If Not FnMsTrebuchet10Bold_UnderLine Is Nothing Then
+                FnMsTrebuchet10Bold_UnderLine.Dispose()
+                FnMsTrebuchet10Bold_UnderLine = Nothing
+            End If
+
             If Not FnMsTrebuchet16Bold Is Nothing Then
                 FnMsTrebuchet16Bold.Dispose()
                 FnMsTrebuchet16Bold = Nothing
@@ -140,6 +146,10 @@ Public Class bsFonts
                 FnArial825.Dispose()
                 FnArial825 = Nothing
             End If
+            If Not FnArial10 Is Nothing Then
+                FnArial10.Dispose()
+                FnArial10 = Nothing
+            End If
             If Not FnArial10Bold Is Nothing Then
                 FnArial10Bold.Dispose()
                 FnArial10Bold = Nothing
@@ -149,6 +159,10 @@ Public Class bsFonts
                 FnArial16Bold = Nothing
             End If
 
+            If Not FnCourier8Bold Is Nothing Then
+                FnCourier8Bold.Dispose()
+                FnCourier8Bold = Nothing
+            End If
             If Not FnCourier9 Is Nothing Then
                 FnCourier9.Dispose()
                 FnCourier9 = Nothing
