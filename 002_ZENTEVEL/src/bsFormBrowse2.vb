@@ -175,6 +175,9 @@ Public Class bsFormBrowse2
 
     Private Sub Grid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Grid1.KeyPress
         If e.KeyChar = ChrW(Keys.Enter) Then
+            If Grid1.CurrentRowIndex = -1 Then
+                Exit Sub
+            End If
             EditItem()
         End If
     End Sub
