@@ -103,7 +103,7 @@ Public Class bsFormBrowse3 : Inherits bsFormRf
         BxGrid.Left = 5
         BxGrid.Top = 5
         BxGrid.Width = Me.ClientSize.Width - 10
-        BxGrid.Height = Me.ClientSize.Height - 11
+        BxGrid.Height = Y - BxGrid.Top - 5
         Grid1.Left = 10
         Grid1.Top = 10
         Grid1.Width = BxGrid.Width - 10
