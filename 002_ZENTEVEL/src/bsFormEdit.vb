@@ -67,6 +67,7 @@ Public Class bsFormEdit : Inherits bsFormRf
                 e.Cancel = True
             End If
         End If
+        MyBase.OnClosing(e)
     End Sub
 #End Region
 
