@@ -51,8 +51,8 @@ Public Class bsFormOkCancel : Inherits bsFormRf
     Private Sub BtOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtOK.Click
         ' When IsValid is False the dialog stays open and DialogResult is not set.
         If IsValid() Then
-            ' The result is set before Close so the caller of ShowDialog sees OK. OnClosing does
-            ' not check the result, so a True IsDataChanged still prompts.
+            ' The result is set before Close so the caller of ShowDialog sees OK. OnClosing checks
+            ' the result, so closing with OK does not prompt.
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         End If
@@ -79,10 +79,10 @@ Public Class bsFormOkCancel : Inherits bsFormRf
     End Property
 
     Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
-        If WarnOnDataChanged And IsDataChanged Then
+        If WarnOnDataChanged And IsDataChanged And Me.DialogResult <> Windows.Forms.DialogResult.OK Then
             If MessageBox.Show("Data was changed. Are you sure you want to cancel changes?", _
                                C_MED, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.No Then
-                ' No cancels the close, whether it came from OK, Cancel or Esc.
+                ' No cancels the close, whether it came from Cancel or Esc.
                 e.Cancel = True
             End If
         End If
