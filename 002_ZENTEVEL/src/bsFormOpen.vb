@@ -46,7 +46,7 @@ Partial Public Class bsFormOpen
 
   Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
     ' Returning True consumes Enter so it is not processed any further.
-    If ActiveControl is Grid1 andAlso keyData = Keys.enter andAlso Grid1.CurrentRowIndex > 0 then
+    If ActiveControl is Grid1 andAlso keyData = Keys.enter andAlso Grid1.CurrentRowIndex >= 0 then
       OpenItem()
       Return True
     End If
