@@ -31,6 +31,7 @@ Public Class bsColTextBox
             End If
         End Get
         Set(ByVal cValue As String)
+            _HeaderText = cValue
             MyBase.HeaderText = cValue
         End Set
     End Property
@@ -388,7 +389,7 @@ Public Class bsGrid
         ' сортируем 
         If index > -1 Then
             Sort(Columns(index), System.ComponentModel.ListSortDirection.Ascending)
-        ElseIf Columns.Count > 0 Then
+        ElseIf Columns.Count > 1 Then
             ' Falls back to Columns(1), skipping the id in column 0. This needs at least two
             ' columns.
             Sort(Columns(1), System.ComponentModel.ListSortDirection.Ascending)
