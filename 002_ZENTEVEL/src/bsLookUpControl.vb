@@ -143,7 +143,7 @@ Partial Public MustInherit Class bsLookUpControl
     'Returns row for index or Nothing if index wrong
     Function getRowByIndex(ByVal index As Integer) As DataRow
         ' The index is a position in the view.
-        if index >= 0 and index < data.Table.Rows.Count then
+        if index >= 0 and index < data.Count then
             return data(index).Row
         End If
         return nothing
@@ -230,7 +230,7 @@ Partial Public MustInherit Class bsLookUpControl
         ' wins.
         If IsInitialized Then
             Dim iRowIndex As Integer = -1, i As Integer, row As DataRow
-            For i = 0 To data.Table.Rows.Count - 1
+            For i = 0 To data.Count - 1
                 row = data(i).Row
                 If CInt(row(colValueIndex)) = value Then
                     iRowIndex = i
@@ -258,7 +258,7 @@ Partial Public MustInherit Class bsLookUpControl
             ' "abcx" give the ABC row (prefix 3), and the ABD row ends the scan.
             If near Then
                 Dim iMostLen As Integer = 0
-                For i = 0 To data.Table.Rows.Count - 1
+                For i = 0 To data.Count - 1
                     row = data(i).Row
                     cCodeInTable = CStr(row(colTextIndex)).Trim
                     For iEval = iMostLen To cCodeInInput.Length
@@ -279,7 +279,7 @@ Partial Public MustInherit Class bsLookUpControl
                 Next
 LSkipLoop:
             Else
-                For i = 0 To data.Table.Rows.Count - 1
+                For i = 0 To data.Count - 1
                     row = data(i).Row
                     If CStr(row(colTextIndex)).Trim = cCodeInInput Then
                         iRowIndex = i
