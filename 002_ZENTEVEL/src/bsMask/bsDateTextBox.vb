@@ -39,10 +39,10 @@ Namespace bsMask
                 Return Me._IsMandatory
             End Get
             Set(ByVal Value As Boolean)
-                ' The colour is captured only when switching from not mandatory to mandatory. A
-                ' later set while already mandatory would otherwise store the mandatory colour as
-                ' the colour to restore.
-                If Value = True AndAlso Me._IsMandatory = False Then
+                ' The colour is captured only when switching from not mandatory to mandatory while
+                ' green-empty mode is off. A later set while either mode is on would otherwise store
+                ' the mandatory colour as the colour to restore.
+                If Value = True AndAlso Me._IsMandatory = False AndAlso Me._IsGreenEmptyAlways = False Then
                     'Si Esta cambiando a obligatorio
                     'entonces preservar el valor anterior de backcolor
                     '        (Solo 1ra Vez)
@@ -118,7 +118,7 @@ Namespace bsMask
                 If Me._Value = bsTimeTextBox.EMPTYDATE Then
                     Me.Text = "  /  /    "
                 Else
-                    Me.Text = Value.ToString("MM/dd/yyyy")
+                    Me.Text = Value.ToString("MM/dd/yyyy", CultureInfo.InvariantCulture)
                 End If
                 ' When neither colour mode is on, setting Value leaves BackColor alone.
                 If Me.IsMandatory Or Me.IsGreenEmptyAlways Then
@@ -165,6 +165,7 @@ Namespace bsMask
             If lstrInputTextDate = "/  /" Then
                 e.Cancel = False
                 Me.Value = bsTimeTextBox.EMPTYDATE
+                Me.RaiseEvent_Validating(e)
                 Return
             End If
 
@@ -236,6 +237,7 @@ Namespace bsMask
                 dValueFecha = Date.Parse(Me.Text, Parser)
                 ' An unchanged date raises no event, but the text stays in its normalized form.
                 If Me.__dOldValue = dValueFecha Then
+                    Me.RaiseEvent_Validating(e)
                     Return
                 End If
                 Me.Value = dValueFecha
@@ -251,6 +253,7 @@ Namespace bsMask
                     e.Cancel = False
                 End If
             End Try
+            Me.RaiseEvent_Validating(e)
 
         End Sub
 

@@ -231,6 +231,13 @@ Namespace bsMask
             End If
         End Sub
 
+        ''' <summary>
+        ''' Raises Validating for the boxes that parse their own text instead of the reformat above.
+        ''' </summary>
+        Protected Sub RaiseEvent_Validating(ByVal e As CancelEventArgs)
+            MyBase.OnValidating(e)
+        End Sub
+
 
         Private Sub bsMaskedTextBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.GotFocus
             If Me.IsUseAreaCode And Me.ReadOnly = False Then
