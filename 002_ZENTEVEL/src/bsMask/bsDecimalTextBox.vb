@@ -39,7 +39,7 @@ Namespace bsMask
 
             ' 1345.1 with "###0.00" shows as "1345.10", left-padded with spaces to the mask length
             ' of 7.
-            Me.Text = Number.ToString(Me.InputMask).PadLeft(Me.InputMask.Length)
+            Me.Text = Value.ToString(Me.InputMask).PadLeft(Me.InputMask.Length)
          End Set
       End Property
 
@@ -78,6 +78,8 @@ Namespace bsMask
             ' this case as well.
             Me.Value = Me.Value
             Me.RaiseEvent_ValueChanged()
+         Finally
+            Me.RaiseEvent_Validating(e)
          End Try
 
       End Sub
