@@ -93,11 +93,11 @@ Public Class bsMask
                     ' A minus is accepted only at the start or after leading blanks, and only
                     ' once.
                     If text.SelectionStart = 0 Or text.Text.Substring(0, text.SelectionStart).Trim = "" Then
-                        If Not (text.Text(0) = "-"c) Then
+                        If text.Text.Length = 0 OrElse Not (text.Text(0) = "-"c) Then
                             ' Clearing a selection can itself remove a selected minus, so the
                             ' check is repeated afterwards.
                             ProcessSelectionDrop(text)
-                            If Not (text.Text(0) = "-"c) Then
+                            If text.Text.Length = 0 OrElse Not (text.Text(0) = "-"c) Then
                                 text.Text = "-" + text.Text
                                 text.SelectionStart = 1
                                 Return bsMaskedResult.Handled
@@ -530,6 +530,9 @@ Public Class bsMask
         Dim s3 As String
         Dim i As Integer
         Dim j As Integer
+        Dim padding As String
+        padding = GetEmptyValidString()
+        If cText.Length < padding.Length Then cText = cText + padding.Substring(cText.Length)
         s1 = cText.Substring(0, nOffset) + CStr(cCharacter)
         i = findDelimiterOffset(nOffset, 1)
         If (i >= 0) Then
