@@ -201,6 +201,7 @@ Namespace bsMask
         ' the user updates the text (for instance when the user
         ' exits the control).
         Protected Overrides Sub OnValidating(ByVal e As CancelEventArgs)
+            MyBase.OnValidating(e)
             ' If the value is unchanged, there is no reformat and no event.
             Dim sText As String = Me.oMask.getValue(Me.Text, Me.ExcludeMaskFromValue)
             If Me.Value = sText Then
@@ -244,7 +245,7 @@ Namespace bsMask
                 ' An empty box gets "(" + area code + ")". The caret goes to 5, just past a
                 ' three-character code. A blank area code leaves the box untouched.
                 Dim strTmp As String = Me.Value.Trim
-                If strTmp = "" Or strTmp = Me.ValueEmpty Or strTmp = Me.ValueEmpty.Trim Then
+                If strTmp = "" Or strTmp = Me.ValueEmpty Or strTmp = Trim(Me.ValueEmpty) Then
                     If Main.SI.AreaCode.Trim <> "" Then
                         Me.Value = "(" & Main.SI.AreaCode & ")"
                         Me.Select(5, 0) 'set selected texbox
