@@ -94,7 +94,8 @@ Public Class bsTimeTextBox
 
             End If
 
-            If Me.__dOldValue = dValueFecha Then
+            If Me.__dOldValue <> bsTimeTextBox.EMPTYDATE AndAlso _
+               Me.__dOldValue.Hour = dValueFecha.Hour AndAlso Me.__dOldValue.Minute = dValueFecha.Minute Then
                 Return
             End If
 
@@ -122,6 +123,7 @@ Public Class bsTimeTextBox
         ' A click puts the caret at the start with nothing selected.
         Me.SelectionStart = 0
         Me.SelectionLength = 0
+        MyBase.OnClick(e)
     End Sub
 
 End Class
