@@ -110,7 +110,7 @@ Public Class bsMultilineDataGrid
 					' Walking up from the current row, nToRow becomes the nearest row whose key
 					' differs, the bottom row of the group above. If there is none it stays -1 and
 					' is still passed on.
-					If Not (SelKey = CInt(Me.Item(I, 3))) Then
+					If Not (SelKey = CInt(Me.Item(I, nGroupColIndex))) Then
 						nToRow = I
 						Exit For
 					End If
@@ -125,7 +125,7 @@ Public Class bsMultilineDataGrid
 				Dim I As Integer
 				Dim nToRow As Integer = -1
 				For I = Me.CurrentRowIndex + 1 To Me.RowCount - 1
-					If Not (SelKey = CInt(Me.Item(I, 3))) Then
+					If Not (SelKey = CInt(Me.Item(I, nGroupColIndex))) Then
 						nToRow = I
 						Exit For
 					End If
@@ -377,7 +377,7 @@ Public Class bsMultilineDataGrid
 		' vrirtualno nasljedjivanje, prepisivanje metoda
         Protected Overrides Sub Paint(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal backBrush As Brush, ByVal foreBrush As Brush, ByVal alignToRight As Boolean)
 			' dohvati label iz datasource
-			Dim label As String = CStr(Me.GetColumnValueAtRow(source, rowNum))
+			Dim label As String = Convert.ToString(Me.GetColumnValueAtRow(source, rowNum))
 			
 			' Marker values are read by grid column index and converted with CBool. A value that
 			' cannot convert to Boolean, such as DBNull, makes CBool throw during painting.
@@ -386,10 +386,14 @@ Public Class bsMultilineDataGrid
 			
 			' selektovan red
 			If (Not bFirstRow) And Me.DataGridTableStyle.DataGrid.IsSelected(rowNum) Then
-				g.FillRectangle(New SolidBrush(Me.DataGridTableStyle.BackColor), bounds)
+				Using oBackBrush As New SolidBrush(Me.DataGridTableStyle.BackColor)
+					g.FillRectangle(oBackBrush, bounds)
+				End Using
 			Else
 				If Me.DataGridTableStyle.DataGrid.CurrentRowIndex = rowNum Then
-					g.FillRectangle(New SolidBrush(Me.DataGridTableStyle.SelectionBackColor), bounds)
+					Using oSelBrush As New SolidBrush(Me.DataGridTableStyle.SelectionBackColor)
+						g.FillRectangle(oSelBrush, bounds)
+					End Using
 				Else
 					g.FillRectangle(backBrush, bounds)
 				End If
