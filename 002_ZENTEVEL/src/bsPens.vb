@@ -86,11 +86,14 @@ Public Class bsPens
     ' own unmanaged resources itself, but leave the other methods
     ' exactly as they are. 
 
+    Private disposedValue As Boolean
+
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
 
         ' Resources are released only on an explicit Dispose call. With disposing False, nothing
         ' is touched.
-        If disposing Then
+        If disposing AndAlso Not Me.disposedValue Then
+            Me.disposedValue = True
 
             Me.PnSystemColorsControl.Dispose()
 
