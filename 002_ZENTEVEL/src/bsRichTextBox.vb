@@ -41,7 +41,7 @@ Public Class bsRichTextBox
             Return False
         End If
 
-        If (keyData And (Keys.A Or Keys.Alt)) = (Keys.A Or Keys.Alt) Then
+        If (keyData And Keys.KeyCode) = Keys.A AndAlso (keyData And Keys.Alt) = Keys.Alt Then
             ' A new shortcut starts at the caret. Text typed from here is dark orange until the
             ' shortcut ends.
             IsBeginShortcut = True
@@ -58,7 +58,7 @@ Public Class bsRichTextBox
 
         ' Enter is consumed while a shortcut is active, even when no text is found. The shortcut
         ' then stays active and no line break is inserted.
-        If (keyData And Keys.Enter) = (Keys.Enter) Then
+        If (keyData And Keys.KeyCode) = (Keys.Enter) Then
             If IsBeginShortcut = True Then
                 Dim InsertText As String = DM.AutoCompletes.GetAutoCompleteText(Shortcut)
                 If InsertText.Trim <> "" Then
@@ -92,8 +92,9 @@ Public Class bsRichTextBox
     End Sub
 
     Public Sub InsertAutoComplete(ByVal AutoCompl As arAutoCompletes.drAutoComplete)
-        Me.Text = Me.Text.Insert(Me.SelectionStart, AutoCompl.Text)
+        Dim InsertPosition As Integer = Me.SelectionStart
+        Me.Text = Me.Text.Insert(InsertPosition, AutoCompl.Text)
         IsBeginShortcut = False
-        Me.SelectionStart = Me.SelectionStart + AutoCompl.Text.Length
+        Me.SelectionStart = InsertPosition + AutoCompl.Text.Length
     End Sub
 End Class
