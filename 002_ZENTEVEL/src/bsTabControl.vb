@@ -60,6 +60,7 @@ Public Class bsTabControl
         e.Graphics.ResetTransform()
         brush3.Dispose()
         brush4.Dispose()
+        strformat.Dispose()
 
     End Sub
 
