@@ -7,7 +7,9 @@ Public Class drRptStmLineComparer
   Implements IComparer.Compare
         Dim r1 As arRptStmLines.drRptStmLine = CType(x, arRptStmLines.drRptStmLine)
         Dim r2 As arRptStmLines.drRptStmLine = CType(y, arRptStmLines.drRptStmLine)
-        If r1.DateLine >= r2.DateLine Then
+        If r1.DateLine > r2.DateLine Then
+            Return 1
+        ElseIf r1.DateLine = r2.DateLine Then
             Return 0
         Else
             Return -1
