@@ -135,6 +135,7 @@ Public Class RptUsers : Implements IDisposable
 	''' </summary>
 	Private Sub Print_Init()
 		RepSys = New RepSys("Users List")
+		CurPage = 0
 	End Sub
 	
 	Private Sub Print_PageHeader(ByVal nPage As Integer)
