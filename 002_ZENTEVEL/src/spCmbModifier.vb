@@ -63,12 +63,13 @@ Public Class spCmbModifier
                 CType(Parent, FrClaimsEdit6Tran).RefreshDataModifier()
             ElseIf TypeOf (Parent) Is FrClaimsEditTran Then
                 CType(Parent, FrClaimsEditTran).RefreshDataModifier()
-            ElseIf TypeOf (Parent) Is FrInsurEdit Then
+            ElseIf TypeOf (Parent) Is FrInsuranceOptions Then
                 CType(Parent, FrInsuranceOptions).RefreshDataModifier()
             End If
         Else
             nNewID = -1
         End If
+        f.Dispose()
         f = Nothing
         Return nNewID
     End Function
