@@ -219,12 +219,12 @@ Public Class spGridClaims
                                 ByVal instantText As String, _
                                 ByVal cellIsVisible As Boolean)
       'Clear old row highlitening
-      If SelectedRow > -1 And SelectedRow < source.List.Count + 1 Then
-        If SelectedRow <> rowNum Then
+      If SelectedRow <> rowNum Then
+        If SelectedRow > -1 And SelectedRow < source.List.Count + 1 Then
           Me.DataGridTableStyle.DataGrid.UnSelect(SelectedRow)
-          SelectedRow = rowNum
-          Me.DataGridTableStyle.DataGrid.Select(SelectedRow)
         End If
+        SelectedRow = rowNum
+        Me.DataGridTableStyle.DataGrid.Select(SelectedRow)
       End If
     End Sub
 
@@ -591,7 +591,7 @@ Public Class spGridClaims
       ' is a case-insensitive prefix.
       For index = 0 To view.Count - 1
         row = view(index).Row
-        value = CStr(row.Item(columnindex)).ToUpper
+        value = row.Item(columnindex).ToString.ToUpper
         If value.StartsWith(text.ToUpper) Then
           ri = index
           Exit For
