@@ -34,7 +34,6 @@ Public Class spLineGor
             e.DrawLine(PN.PnControlDark, 0, 0, Width - 1, 0)
         End If
 
-        e.Dispose()
         e = Nothing
     End Sub
 End Class
