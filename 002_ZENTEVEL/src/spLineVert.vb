@@ -27,7 +27,7 @@ Public Class spLineVert
 
         ' The background is filled with the system control colour first, so the line is drawn over
         ' it.
-        e.FillRectangle(SystemBrushes.Control, 0, 0, Width - 1, Height - 1)
+        e.FillRectangle(SystemBrushes.Control, 0, 0, Width, Height)
 
         ' At design time a fixed DarkGray pen is used instead of PN.PnControlDark.
         If IsDesign Then
@@ -36,7 +36,6 @@ Public Class spLineVert
             e.DrawLine(PN.PnControlDark, 0, 0, 0, Height - 1)
         End If
 
-        e.Dispose()
         e = Nothing
 
     End Sub
