@@ -177,7 +177,12 @@ Public Class tbPreview
             Me.SetControls()
             RaiseEvent OnPreviewCurrentPageChanged(Me.CurrentPage)
         Else
-            CurrentPage = CInt(TxCurPage.Value)
+            ' Only a changed page refreshes the buttons: the constructor's Minimum = 1 lands here
+            ' before the buttons exist.
+            If CurrentPage <> CInt(TxCurPage.Value) Then
+                CurrentPage = CInt(TxCurPage.Value)
+                Me.SetControls()
+            End If
             RaiseEvent OnPreviewCurrentPageChanged(Me.CurrentPage)
         End If
     End Sub
