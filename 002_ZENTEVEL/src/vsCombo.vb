@@ -305,6 +305,7 @@ Public Class vsCombo
                     End If
                     OnKeyPressEnter()
                     e.Handled = True
+                    e.SuppressKeyPress = True
                 End If
         End Select
     End Sub
@@ -403,11 +404,13 @@ Public Class vsCombo
             If nResult = DialogResult.OK Then
                 'Add new
                 nId = CInt(oDiag.rwProcCode.Item("ID"))
+                oDiag.Dispose()
                 DM.LoadalProcCode(Nothing)
                 Me.SetData(DM.AlProcCode)
                 Me.Value = nId
             Else
-                SelectRow(0)
+                oDiag.Dispose()
+                Me.Value = OldValueId
                 Exit Sub
             End If
         End If
