@@ -611,6 +611,7 @@ Public Class vsComboExtWindow
                 Me.MyParent.SelectedIndex = Me.MyParent.ItemsCount - 1
                 ' Puts the last item on the bottom visible row.
                 Me.MyParent.TopIndex = Me.MyParent.ItemsCount - Me.MyParent.DropDownRows
+                If (Me.MyParent.TopIndex < 0) Then Me.MyParent.TopIndex = 0
                 Me.VScrBar.Value = Me.MyParent.TopIndex
                 Me.MyParent.SelectRow(Me.MyParent.SelectedIndex)
                 Me.Invalidate()
@@ -645,6 +646,7 @@ Public Class vsComboExtWindow
                 If (Me.MyParent.SelectedIndex > (Me.MyParent.ItemsCount - 1)) Then Me.MyParent.SelectedIndex = Me.MyParent.ItemsCount - 1
                 ' Reaching the last item pins the view so that the item sits on the bottom row.
                 If (Me.MyParent.SelectedIndex = (Me.MyParent.ItemsCount - 1)) Then Me.MyParent.TopIndex = Me.MyParent.ItemsCount - Me.MyParent.DropDownRows
+                If (Me.MyParent.TopIndex < 0) Then Me.MyParent.TopIndex = 0
                 Me.VScrBar.Value = Me.MyParent.TopIndex
                 Me.MyParent.SelectRow(Me.MyParent.SelectedIndex)
                 Me.Invalidate()
@@ -683,7 +685,14 @@ Public Class vsComboExtWindow
     Private Sub BtFindNext_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtFindNext.Click
         ' Searches forward from the row after the selection. If nothing is found there, it starts
         ' again from the first item.
-        If Me.FindText(Me.MyParent.SelectedIndex + 1) Then Return
+        Dim nNext As Integer = Me.MyParent.SelectedIndex + 1
+        If Me.MyParent.AllowEmptyValue And Me.MyParent.AllowAddItem Then
+            nNext -= 2
+        ElseIf Me.MyParent.AllowEmptyValue Or Me.MyParent.AllowAddItem Then
+            nNext -= 1
+        End If
+        If nNext < 0 Then nNext = 0
+        If Me.FindText(nNext) Then Return
         Me.FindText(0)
     End Sub
 
