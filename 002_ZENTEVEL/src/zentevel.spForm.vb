@@ -115,6 +115,7 @@ Public Class spBox : Inherits UserControl
         ' equal when they share the same target and method.
         RemoveHandler Me.Paint, New System.Windows.Forms.PaintEventHandler(AddressOf Me.OnPaint)
         RemoveHandler Me.Resize, New EventHandler(AddressOf Me.OnResize)
+        MyBase.Dispose(disposing)
     End Sub
     Private Sub OnPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         _Draw(e.Graphics)
@@ -147,7 +148,7 @@ Public Class spBox : Inherits UserControl
             e.DrawLine(PN.PnControlLightLight, 0, Height - 1, Width - 1, Height - 1)
             e.DrawLine(PN.PnControlLightLight, Width - 1, 0, Width - 1, Height - 1)
         End If
-        e.Dispose() : e = Nothing
+        e = Nothing
     End Sub
 End Class
 
@@ -164,6 +165,7 @@ Public Class spCalBorder : Inherits UserControl
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         RemoveHandler Me.Paint, New System.Windows.Forms.PaintEventHandler(AddressOf Me.OnPaint)
         RemoveHandler Me.Resize, New EventHandler(AddressOf Me.OnResize)
+        MyBase.Dispose(disposing)
     End Sub
     Private Sub OnPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         _Draw(e.Graphics)
@@ -193,7 +195,7 @@ Public Class spCalBorder : Inherits UserControl
             e.DrawLine(PN.PnBlue, 0, Height - 1, Width - 1, Height - 1)
             e.DrawLine(PN.PnBlue, Width - 1, 0, Width - 1, Height - 1)
         End If
-        e.Dispose() : e = Nothing
+        e = Nothing
     End Sub
 End Class
 
@@ -563,6 +565,7 @@ Public Class spCmbCoPay : Inherits bsCombo
         ' Lists only co-payments with a non-zero balance. The date and balance come back as
         ' display text, e.g. a balance of 25 shows as "$ 25.00".
         oView = DM.GetData("select ID, IDPATIENT, dtoc(DATE) as _DATE, '$ ' + alltrim(transf(BALANCE,'9999999.99')) as _BALANCE, IDPMTYPE, CHECKNO from COPAY where IDPATIENT=" & IdPatient.ToString & " and BALANCE<>0 order by DATE")
+        If oView Is Nothing Then Return Nothing
         oView.Table.TableName = "COPAY"
         Return oView
     End Function
