@@ -4,6 +4,7 @@ Partial Public Class zspBox
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         RemoveHandler Paint, AddressOf _OnPaint
         RemoveHandler Resize, AddressOf _OnResize
+        MyBase.Dispose(disposing)
     End Sub
 
 End Class
