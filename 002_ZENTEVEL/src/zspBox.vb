@@ -51,7 +51,7 @@ Partial Public Class zspBox
         End If
 
 
-        e.Dispose()
+        brush.Dispose()
         e = Nothing
     End Sub
 
