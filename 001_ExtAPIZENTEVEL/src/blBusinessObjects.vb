@@ -87,6 +87,7 @@ Public Class blErrorCodes
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
             _Code = Old_Code
             _Message = Old_Message
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
@@ -259,6 +260,7 @@ Public Class blExtAPIFunctions
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
             _Name = Old_Name
             _Declaration = Old_Declaration
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
@@ -561,6 +563,7 @@ Public Class blInsurances
             _Fax = Old_Fax
             _Contact = Old_Contact
             _PayerId = Old_PayerId
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
@@ -711,6 +714,7 @@ Public Class blServicePlaces
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
@@ -861,6 +865,7 @@ Public Class blServiceTypes
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
@@ -1128,6 +1133,7 @@ Public Class blFacilities
             _Fax = Old_Fax
             _NPI = Old_NPI
             _ServicePlaceCode = Old_ServicePlaceCode
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
@@ -1363,6 +1369,7 @@ Public Class blPatInsurances
             _StartDate = Old_StartDate
             _ExpDate = Old_ExpDate
             _IsActive = Old_IsActive
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
@@ -1685,6 +1692,7 @@ Public Class blProcedureLines
             _UnitsDays = Old_UnitsDays
             _IdUBRev = Old_IdUBRev
             _IdUBCode = Old_IdUBCode
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
@@ -1938,6 +1946,7 @@ Public Class blClaims
             _DOS = Old_DOS
             _TotalCharge = Old_TotalCharge
             _ProcedureLines = Old_ProcedureLines
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
@@ -2226,6 +2235,7 @@ Public Class blUB04Claims
             _IdAdmType = Old_IdAdmType
             _IdBillType = Old_IdBillType
             _ProcedureLines = Old_ProcedureLines
+            IsEditing = False
         End Sub
 
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit

@@ -263,6 +263,7 @@ Public Class arFacs
             _Code = Old_Code
             _Fee = Old_Fee
             _Units = Old_Units
+            IsEditing = False
         End Sub
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
             IsEditing = False

@@ -263,6 +263,7 @@ Public Class arFiles
             _Name = Old_Name
             _Path = Old_Path
             _Note = Old_Note
+            IsEditing = False
         End Sub
         Public Sub EndEdit() Implements System.ComponentModel.IEditableObject.EndEdit
             IsEditing = False
