@@ -45,6 +45,94 @@ Public Class ControlsTests
         WndProc.Invoke(tx, New Object() {Message.Create(tx.Handle, &H101, New IntPtr(nKey), IntPtr.Zero)})
     End Sub
 
+    ''' <summary>
+    ''' A code box's list (vsCombo: a claim's procedure or diagnosis box) opened as the Down key in
+    ''' the box opens it; its window.
+    ''' </summary>
+    Private Function OpenList(ByVal cm As vsCombo) As vsComboExtWindow
+        Press(cm.TxCode, Keys.Down)
+        Return CType(GetType(vsCombo).GetField("ExtWindow", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(cm), vsComboExtWindow)
+    End Function
+
+    ' A claim line's procedure box, its list holding fewer codes than its rows: End selects the
+    ' last code.
+    <Fact>
+    Public Sub ProcedureListEndSelectsTheLastCode()
+        ClaimsFixture.Init()
+        Using fr As New Form
+            Dim cm As New vsCmProcCode
+            fr.Controls.Add(cm)
+            fr.Show()
+            Dim ext As vsComboExtWindow = OpenList(cm)
+            GetType(vsComboExtWindow).GetMethod("ProcessDialogKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ext, New Object() {Keys.End})
+            Assert.Equal(CType(cm.ArData(cm.ArData.Count - 1), AlRwUniData).Id, cm.Value)
+            ext.Close()
+        End Using
+    End Sub
+
+    ' A claim's diagnosis box, its list's find (Ctrl+F) given a word two diagnoses have: the first
+    ' is selected, Next selects the second.
+    <Fact>
+    Public Sub DiagnosisListNextSelectsTheNextMatch()
+        ClaimsFixture.Init()
+        Dim Ids As New List(Of Integer)
+        For Each sCode As String In {"Z98.1", "Z98.2"}
+            Dim Diag As arDiagCodes.drDiagCode = DM.Diagnos.GetNewDiagCode()
+            Diag.Code = sCode
+            Diag.Name = "Nextfind " & sCode
+            Diag.SCut = sCode.Replace(".", "")
+            DM.Diagnos.SaveDiagCode(Diag)
+            Ids.Add(Diag.Id)
+        Next
+        DM.Diagnos.IsLoaded = False
+        DM.ReloadDiagnosis = True
+        Using fr As New Form
+            Dim cm As New vsCmDiagnos
+            fr.Controls.Add(cm)
+            fr.Show()
+            Dim ext As vsComboExtWindow = OpenList(cm)
+            Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            GetType(vsComboExtWindow).GetMethod("ProcessCmdKey", Flags).Invoke(ext, New Object() {New Message, Keys.Control Or Keys.F})
+            CType(GetType(vsComboExtWindow).GetProperty("TxFind", Flags).GetValue(ext, Nothing), TextBox).Text = "Nextfind"
+            Assert.Equal(Ids(0), cm.Value)
+            CType(GetType(vsComboExtWindow).GetProperty("BtFindNext", Flags).GetValue(ext, Nothing), Button).PerformClick()
+            Assert.Equal(Ids(1), cm.Value)
+            ext.Close()
+        End Using
+    End Sub
+
+    ' Enter in a claim's diagnosis box moves on once: the claim form's Enter handler (which a
+    ' loaded push group skips once) runs once.
+    <Fact>
+    Public Sub EnterInACodeBoxIsTakenOnce()
+        ClaimsFixture.Init()
+        Using fr As New Form
+            Dim cm As New vsCmDiagnos
+            fr.Controls.Add(cm)
+            fr.Controls.Add(New TextBox)
+            fr.Show()
+            Dim nEnter As Integer = 0
+            AddHandler cm.KeyPressEnter, Sub() nEnter += 1
+            cm.TxCode.Focus()
+            Press(cm.TxCode, Keys.Enter, vbCr)
+            Assert.Equal(1, nEnter)
+        End Using
+    End Sub
+
+    ' The report preview's toolbar on a three-page report: page 2 typed into its page box lets
+    ' First and Prev go back.
+    <Fact>
+    Public Sub PreviewPageTypedEnablesFirstAndPrev()
+        StartFixture.Init()
+        Using tb As New tbPreview
+            tb.SetLastPage(3)
+            Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            CType(GetType(tbPreview).GetProperty("TxCurPage", Flags).GetValue(tb, Nothing), NumericUpDown).Value = 2
+            Assert.True(CType(GetType(tbPreview).GetProperty("BtFirst", Flags).GetValue(tb, Nothing), Control).Enabled)
+            Assert.True(CType(GetType(tbPreview).GetProperty("BtPrev", Flags).GetValue(tb, Nothing), Control).Enabled)
+        End Using
+    End Sub
+
     ' Job 15: the fee schedule's rate box (Set Up > Fee Schedules > Add, anaesthesia minutes on
     ' as Main sets them in demo mode), its amount selected: BackSpace, then "90.00" stores 90.00.
     <Fact>
