@@ -85,6 +85,7 @@ Public Class blErrorCodes
         End Sub
 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Code = Old_Code
             _Message = Old_Message
             IsEditing = False
@@ -258,6 +259,7 @@ Public Class blExtAPIFunctions
         End Sub
 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Name = Old_Name
             _Declaration = Old_Declaration
             IsEditing = False
@@ -550,6 +552,7 @@ Public Class blInsurances
         End Sub
 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name
@@ -711,6 +714,7 @@ Public Class blServicePlaces
         End Sub
 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name
@@ -862,6 +866,7 @@ Public Class blServiceTypes
         End Sub
 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name
@@ -1121,6 +1126,7 @@ Public Class blFacilities
         End Sub
 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name
@@ -1360,6 +1366,7 @@ Public Class blPatInsurances
         End Sub
 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _IdInsur = Old_IdInsur
             _InsuranceCode = Old_InsuranceCode
@@ -1677,6 +1684,7 @@ Public Class blProcedureLines
         End Sub
 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _IdProcCode = Old_IdProcCode
             _ProcCode = Old_ProcCode
@@ -1936,6 +1944,7 @@ Public Class blClaims
         End Sub
 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _IdPatient = Old_IdPatient
             _PAN = Old_PAN
@@ -2223,6 +2232,7 @@ Public Class blUB04Claims
         End Sub
 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _IdPatient = Old_IdPatient
             _PAN = Old_PAN

@@ -159,6 +159,7 @@ Public Class arAutoCompletes
             End If
         End Sub
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             Me._Id = Me.Old_Id
             Me._Shortcut = Me.Old_Shortcut
             Me._Text = Me.Old_Text

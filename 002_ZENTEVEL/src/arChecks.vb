@@ -244,6 +244,7 @@ Public Class arChecks
             End If
         End Sub
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             Me._Id = Me.Old_Id
             Me._Name = Me.Old_Name
             Me._Date = Me.Old_Date

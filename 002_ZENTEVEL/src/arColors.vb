@@ -199,6 +199,7 @@ Public Class arColors
             End If
         End Sub
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             Me._Id = Me.Old_Id
             Me._Color = Me.Old_Color
             Me._ColorName = Me.Old_ColorName

@@ -238,6 +238,7 @@ Public Class arDiagCodes
         End Sub
 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name

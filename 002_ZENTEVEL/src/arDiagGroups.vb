@@ -289,6 +289,7 @@ Public Class arDiagGroups
         ''' PrintCol was already clamped.
         ''' </summary>
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _IsSelected = Old_IsSelected
             _Code = Old_Code

@@ -259,6 +259,7 @@ Public Class arFacs
         ''' Writes the snapshot back into the fields, bypassing the setters.
         ''' </summary>
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _Code = Old_Code
             _Fee = Old_Fee

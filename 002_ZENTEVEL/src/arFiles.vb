@@ -259,6 +259,7 @@ Public Class arFiles
         ''' Writes the snapshot back into the fields, bypassing the setters.
         ''' </summary>
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _Name = Old_Name
             _Path = Old_Path

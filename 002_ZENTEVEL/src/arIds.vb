@@ -163,6 +163,7 @@ Public Class arIds
         ''' Restores the values saved by the first BeginEdit of the edit.
         ''' </summary>
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _Order = Old_Order
             IsEditing = False

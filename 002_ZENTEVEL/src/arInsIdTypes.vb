@@ -165,6 +165,7 @@ Public Class arInsIdTypes
         ''' Restores the values saved by the first BeginEdit of the edit.
         ''' </summary>
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name

@@ -379,6 +379,7 @@ Public Class arNotes
         ''' setter. The pair returns exactly as saved, even if StrDOS had been set by hand.
         ''' </summary>
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _IdPatient = Old_IdPatient
             _IdClaim = Old_IdClaim

@@ -513,6 +513,7 @@ Public Class arPatients
 
     '===============================================================================================
     Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+      If Not IsEditing Then Return
       _Id = Old_Id
       _LastName = Old_LastName
       _FirstName = Old_FirstName

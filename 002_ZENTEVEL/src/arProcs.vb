@@ -366,6 +366,7 @@ Public Class arProcs
         End Sub
 
         Public Sub CancelEdit() Implements IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name

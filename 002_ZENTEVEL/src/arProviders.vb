@@ -432,6 +432,7 @@ Public Class arProviders
         End Sub
 
         Public Sub CancelEdit() Implements IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Me.Old_Id
             _IsSelected = Me.Old_IsSelected
             _Code = Me.Old_Code

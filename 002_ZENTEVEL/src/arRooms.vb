@@ -264,6 +264,7 @@ Public Class arRooms
         ''' Puts back all five values as they were at BeginEdit.
         ''' </summary>
         Public Sub CancelEdit() Implements IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Me.Old_Id
             _Code = Me.Old_Code
             _Name = Me.Old_Name

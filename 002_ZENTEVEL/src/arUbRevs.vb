@@ -200,6 +200,7 @@ Public Class arUbRevs
 
         ' Restore the original values. 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Return
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name

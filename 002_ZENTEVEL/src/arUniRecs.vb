@@ -189,6 +189,7 @@ Public Class arUniRecs
         ' Restore the original values. 
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
             ' Restores all fourteen values from the last BeginEdit snapshot.
+            If Not IsEditing Then Return
             _Id = Old_Id
             _Code = Old_Code
             _Name = Old_Name

@@ -200,6 +200,7 @@ Public Class arProcGroups
         ''' </summary>
         Public Sub CancelEdit() Implements IEditableObject.CancelEdit
             ' restore values from backup
+            If Not IsEditing Then Return
             IsEditing = False
             _Id = Old_Id
             _Code = Old_Code
