@@ -204,6 +204,77 @@ Public Class StartTests
         Assert.Equal("Test Practice", SI.Company)
     End Sub
 
+    ' Job 8: the to-do list's calendar, a day picked and taken by Enter: the list shows the
+    ' tasks of that day.
+    <Fact>
+    Public Sub TodoCalendarEnterShowsTheDaysTasks()
+        StartFixture.Init()
+        Assert.True(SC.Login("demo", "demo"))
+        OpenMainWindow()
+        Dim rw As TodoListRow = NewTodoTask(Today.AddDays(2), "Order the flu vaccine")
+        Dim oTodo As New TodoList
+        Dim fr As TodoListWindow = ShowTodoList(oTodo)
+        Try
+            Assert.DoesNotContain(rw.Id, TodoTaskIds(fr))
+            fr.oSmallCalendar.PerformClick()
+            fr.oCalendar.SetDate(Today.AddDays(2))
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fr.oCalendar, New Object() {New KeyPressEventArgs(ControlChars.Cr)})
+            Assert.Equal(Today.AddDays(2), oTodo.TodoDate)
+            Assert.Contains(rw.Id, TodoTaskIds(fr))
+        Finally
+            fr.Dispose()
+        End Try
+    End Sub
+
+    ' Job 8: the to-do list's next-day arrow, then its calendar opened and taken with Ok: the
+    ' list stays on the arrow's day.
+    <Fact>
+    Public Sub TodoCalendarOkKeepsTheArrowsDay()
+        StartFixture.Init()
+        Assert.True(SC.Login("demo", "demo"))
+        OpenMainWindow()
+        Dim rw As TodoListRow = NewTodoTask(Today.AddDays(1), "Call the pharmacy")
+        Dim oTodo As New TodoList
+        Dim fr As TodoListWindow = ShowTodoList(oTodo)
+        Try
+            fr.BtNextDay.PerformClick()
+            Assert.Contains(rw.Id, TodoTaskIds(fr))
+            fr.oSmallCalendar.PerformClick()
+            fr.BtCalOk.PerformClick()
+            Assert.Equal(Today.AddDays(1), oTodo.TodoDate)
+            Assert.Contains(rw.Id, TodoTaskIds(fr))
+        Finally
+            fr.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A daily task of the user from dDate on, as the task form saves it.
+    ''' </summary>
+    Private Shared Function NewTodoTask(ByVal dDate As Date, ByVal sText As String) As TodoListRow
+        Dim rw As New TodoListRow
+        rw.IdUser = IdUser
+        rw.TaskDate = dDate
+        rw.TaskText = sText
+        TD.SaveNewRow(rw)
+        Return rw
+    End Function
+
+    ''' <summary>
+    ''' The list's window as TodoList.Show opens it, on its own (not in the main window).
+    ''' </summary>
+    Private Shared Function ShowTodoList(ByVal oTodo As TodoList) As TodoListWindow
+        oTodo.InitFrTodoList()
+        oTodo.LoadTodoData()
+        oTodo.CheckHighTasks()
+        oTodo.FrTodoList.Show()
+        Return oTodo.FrTodoList
+    End Function
+
+    Private Shared Function TodoTaskIds(ByVal fr As TodoListWindow) As List(Of Integer)
+        Return fr.LsTasks.Items.Cast(Of TodoListRow).Select(Function(r) r.Id).ToList
+    End Function
+
     ' Job 8: a new to-do task is stored for the user.
     <Fact>
     Public Sub TodoTaskSaved()
