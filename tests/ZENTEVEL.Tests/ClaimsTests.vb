@@ -259,6 +259,27 @@ Public Class ClaimsTests
         Assert.True(CBool(DM.Claims.GetRowById2(IdClaim)("ISPRIBILL")))
     End Sub
 
+    ' Job 13: Transactions lists a claim whose rendering provider was deleted in Set-up (that
+    ' delete asks only whether patients use the provider), the provider's name left blank.
+    <Fact>
+    Public Sub TransactionsListAClaimOfADeletedProvider()
+        ClaimsFixture.Init()
+        Dim IdGone As Integer = AddRow("PHYS", "CODE", "GONEPROV", "LASTNAME", "Gone", "FIRSTNAME", "Gus", "PROVIDER", True)
+        Dim IdClaim As Integer = AddRow("CLAIMS", "IDPATIENT", IdPatient, "IDRENDPROV", IdGone, "IDINSUR", IdInsur, "DOS", New Date(2024, 3, 11), "TOTALCHARG", 80D, "ANESFROM", "  :  ", "ANESTO", "  :  ")
+        DM.Phys.DeleteRowById(IdGone)
+        Try
+            Dim frClaims As New FrTransactionsClaims(IdPatient, DM.Patient.GetRowById1(IdPatient))
+            Dim dvClaims As DataView = CType(frClaims.Grid1.DataSource, DataView)
+            dvClaims.RowFilter = "ID=" & IdClaim.ToString
+            Assert.Equal(1, dvClaims.Count)
+            Assert.Equal(", ", CStr(dvClaims(0)("_RENDPROV")))
+            frClaims.Dispose()
+        Finally
+            ' The other tests' screens list the patient's claims with their providers.
+            DM.Execute("delete from CLAIMS where ID=" & IdClaim.ToString)
+        End Try
+    End Sub
+
     ' Job 13 (issue 29): a payment saved without details, edited and saved while the user's
     ' details option is on, keeps its amount.
     <Fact>
