@@ -214,7 +214,7 @@ Public Class bsMask
                         If text.SelectionLength > 0 Then
                             ProcessSelectionDrop(text)
                         Else
-                            If AllowUnaryMinus AndAlso text.SelectionStart = 0 AndAlso text.Text(0) = "-"c Then
+                            If AllowUnaryMinus AndAlso text.SelectionStart = 0 AndAlso text.Text.Length > 0 AndAlso text.Text(0) = "-"c Then
                                 RemoveUnaryMinus(text)
                                 Return bsMaskedResult.Handled
                             Else
