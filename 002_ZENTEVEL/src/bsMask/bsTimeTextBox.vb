@@ -114,6 +114,8 @@ Public Class bsTimeTextBox
                 Me.RaiseEvent_ValueChanged()
             End If
 
+        Finally
+            Me.RaiseEvent_Validating(e)
         End Try
 
     End Sub
