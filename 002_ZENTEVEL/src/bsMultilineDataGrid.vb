@@ -449,13 +449,15 @@ Public Class bsMultilineDataGrid
 			' other row is always gray.
 			If bFirstRow Then
 				If Me.DataGridTableStyle.DataGrid.CurrentRowIndex = rowNum Then
-					g.DrawString(CType(label, String), Me.DataGridTableStyle.DataGrid.Font, New SolidBrush(Me.DataGridTableStyle.SelectionForeColor), text_x, bounds.Y + 2)
+					Using oSelForeBrush As New SolidBrush(Me.DataGridTableStyle.SelectionForeColor)
+						g.DrawString(CType(label, String), Me.DataGridTableStyle.DataGrid.Font, oSelForeBrush, text_x, bounds.Y + 2)
+					End Using
 				Else
 					g.DrawString(CType(label, String), Me.DataGridTableStyle.DataGrid.Font, foreBrush, text_x, bounds.Y + 2)
 				End If
 			Else
 				If Me.DataGridTableStyle.DataGrid.IsSelected(rowNum) Then
-					g.DrawString(CType(label, String), Me.DataGridTableStyle.DataGrid.Font, New SolidBrush(Color.Gray), text_x, bounds.Y + 2)
+					g.DrawString(CType(label, String), Me.DataGridTableStyle.DataGrid.Font, Brushes.Gray, text_x, bounds.Y + 2)
 
 					' Left and right edges are drawn only in the first and last visible columns.
 					' Together with the bottom edge on the last row, they outline the selected
@@ -475,7 +477,7 @@ Public Class bsMultilineDataGrid
 	                    g.DrawLine(PN.PnDataGridTableStyleSelectionBackColor, bounds.Left, bounds.Bottom - 2, bounds.Right, bounds.Bottom - 2)
 					End If
 				Else
-					g.DrawString(CType(label, String), Me.DataGridTableStyle.DataGrid.Font, New SolidBrush(Color.Gray), text_x, bounds.Y + 2)
+					g.DrawString(CType(label, String), Me.DataGridTableStyle.DataGrid.Font, Brushes.Gray, text_x, bounds.Y + 2)
 				End If
 			End If
 			
@@ -563,10 +565,14 @@ Public Class bsMultilineDataGrid
 			' #### napuni pozadinu celije
 			' selektovan red
 			If (Not bFirstRow) And Me.DataGridTableStyle.DataGrid.IsSelected(rowNum) Then
-				g.FillRectangle(New SolidBrush(Me.DataGridTableStyle.BackColor), bounds)
+				Using oBackBrush As New SolidBrush(Me.DataGridTableStyle.BackColor)
+					g.FillRectangle(oBackBrush, bounds)
+				End Using
 			Else
 				If Me.DataGridTableStyle.DataGrid.CurrentRowIndex = rowNum Then
-					g.FillRectangle(New SolidBrush(Me.DataGridTableStyle.SelectionBackColor), bounds)
+					Using oSelBrush As New SolidBrush(Me.DataGridTableStyle.SelectionBackColor)
+						g.FillRectangle(oSelBrush, bounds)
+					End Using
 				Else
 					g.FillRectangle(backBrush, bounds)
 				End If
