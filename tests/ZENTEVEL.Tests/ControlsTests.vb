@@ -35,6 +35,67 @@ Public Class ControlsTests
     End Sub
 
     ''' <summary>
+    ''' The box in a shown window: Act works it, then the focus moves on to the next box as a Tab
+    ''' moves it, and the window validates the box.
+    ''' </summary>
+    Private Sub WorkAndLeave(ByVal tx As Control, ByVal Act As Action)
+        Using fr As New Form
+            Dim txNext As New TextBox
+            txNext.Top = 40
+            fr.Controls.Add(tx)
+            fr.Controls.Add(txNext)
+            fr.Show()
+            tx.Focus()
+            Act()
+            txNext.Focus()
+            Application.DoEvents()
+        End Using
+    End Sub
+
+    ' A date box on a system whose culture writes dates with dots (de-DE): the date is shown with
+    ' slashes, and passing through the box keeps it.
+    <Fact>
+    Public Sub DateIsKeptUnderACultureWithAnotherSeparator()
+        Dim oCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim tx As New bsDateTextBox
+            tx.Value = #5/3/2006#
+            Assert.Equal("05/03/2006", tx.Text)
+            WorkAndLeave(tx, Sub()
+                             End Sub)
+            Assert.Equal(#5/3/2006#, tx.Value)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
+    End Sub
+
+    ' The claim's anaesthesia times load an empty time as 12/30/1899 (FrClaimEdit): passing through
+    ' the box leaves it empty, it does not become today's midnight.
+    <Fact>
+    Public Sub EmptyTimeStaysEmptyWhenPassedThrough()
+        Dim tx As New bsTimeTextBox
+        tx.Value = #12/30/1899#
+        WorkAndLeave(tx, Sub()
+                         End Sub)
+        Assert.Equal(#12/30/1899#, tx.Value)
+    End Sub
+
+    ' The payment screens clear their amount boxes (Value 0, then Text ""): an amount typed into
+    ' such a box, here a negative one, is taken.
+    <Fact>
+    Public Sub AmountTypedIntoAClearedBoxIsTaken()
+        Dim tx As New bsDecimalTextBox
+        tx.Value = 0
+        tx.Text = ""
+        WorkAndLeave(tx, Sub()
+                             Press(tx, Keys.OemMinus, "-")
+                             Press(tx, Keys.D5, "5")
+                         End Sub)
+        Assert.Equal(-5D, tx.Value)
+    End Sub
+
+    ''' <summary>
     ''' A key typed into a box as mono's message loop hands it over: its key-down, its character
     ''' (if it has one) and its key-up, through the box's own WndProc.
     ''' </summary>
