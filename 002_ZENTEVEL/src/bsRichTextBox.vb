@@ -20,7 +20,7 @@ Public Class bsRichTextBox
 
 
         'Paste in Plain Text
-        If ((keyData And (Keys.V Or Keys.Control)) = (Keys.V Or Keys.Control)) Or ((keyData And (Keys.LButton Or Keys.MButton Or Keys.Back Or Keys.Space Or Keys.Shift)) = (Keys.LButton Or Keys.MButton Or Keys.Back Or Keys.Space Or Keys.Shift)) Then
+        If ((keyData And Keys.KeyCode) = Keys.V AndAlso (keyData And Keys.Control) = Keys.Control) Or ((keyData And Keys.KeyCode) = Keys.Insert AndAlso (keyData And Keys.Shift) = Keys.Shift) Then
             Dim text As String = Clipboard.GetText
             Clipboard.Clear()
             Clipboard.SetText(text)
