@@ -698,10 +698,11 @@ Public Class blProviders
         End Sub
 
         ''' <summary>
-        ''' Without a prior BeginEdit this writes back default Old_ values (Nothing strings,
-        ''' zero Id). The flag stays set until EndEdit.
+        ''' Without a prior BeginEdit there is no snapshot and nothing is written back. The flag
+        ''' stays set until EndEdit.
         ''' </summary>
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
+            If Not IsEditing Then Exit Sub
             _Address1 = Old_Address1
             _Address2 = Old_Address2
             _City = Old_City
