@@ -92,6 +92,19 @@ Public Class ExtAPITests
         Assert.True(Api.CheckPatient(Patient), Api.ErrorMessage)
     End Sub
 
+    ' Issue 31: a grid of an outside program, bound to a patient list, commits a changed row
+    ' (EndEdit); a cancel (Esc) after that, with no edit begun, keeps what was committed.
+    <Fact> _
+    Public Sub CancelAfterACommittedEditKeepsThePatient()
+        Dim Patients As New blPatients
+        Patients.Add(Data.NewPatient("Before"))
+        Dim Bs As New BindingSource(Patients, Nothing)
+        Patients(0).LastName = "After"
+        Bs.EndEdit()
+        Bs.CancelEdit()
+        Assert.Equal("After", Patients(0).LastName)
+    End Sub
+
     <Fact> _
     Public Sub AddedPatientAndClaimShowInTheProgramsData()
         Dim Api As IExtAPI = New ZENTEVEL.ZENTEVELExtAPI
