@@ -290,8 +290,7 @@ Public Class blPatients
 
         ''' <summary>
         ''' Meant to follow BeginEdit. Without one, there is no snapshot and nothing is written
-        ''' back. IsEditing is not cleared here, so the same snapshot stays in
-        ''' force until EndEdit.
+        ''' back. The next BeginEdit takes a new snapshot.
         ''' </summary>
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
             If Not IsEditing Then Exit Sub
@@ -314,6 +313,7 @@ Public Class blPatients
             _IsSignature = Old_IsSignature
             _InsurPrimary = Old_InsurPrimary
             _InsurSecondary = Old_InsurSecondary
+            IsEditing = False
         End Sub
 
         ''' <summary>
@@ -698,8 +698,8 @@ Public Class blProviders
         End Sub
 
         ''' <summary>
-        ''' Without a prior BeginEdit there is no snapshot and nothing is written back. The flag
-        ''' stays set until EndEdit.
+        ''' Without a prior BeginEdit there is no snapshot and nothing is written back. The next
+        ''' BeginEdit takes a new snapshot.
         ''' </summary>
         Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
             If Not IsEditing Then Exit Sub
@@ -720,6 +720,7 @@ Public Class blProviders
             _Phone = Old_Phone
             _Taxid = Old_Taxid
             _Title = Old_Title
+            IsEditing = False
         End Sub
 
         ''' <summary>
