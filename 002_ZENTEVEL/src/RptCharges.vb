@@ -203,9 +203,13 @@ Public Class RptCharges : Implements IDisposable
   End Sub
   '----------------------------------------------------------------------------------------------------------------------------------------
   Private Sub Print_OnePatGroup(ByVal Group As arPatGroups.drPatGroup)
+    Dim PrevData As RptChargesData = Params.Data
     Params.Data = New RptChargesData
 
-    If Not Params.Data.LoadDataPatGroups(Params, Group) Then Return
+    If Not Params.Data.LoadDataPatGroups(Params, Group) Then
+      Params.Data = PrevData
+      Return
+    End If
     CurPage += 1
     RepSys.AddPage()
     Print_PageHeader(CurPage, CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE1"), String), CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE2"), String))
@@ -220,9 +224,13 @@ Public Class RptCharges : Implements IDisposable
   End Sub
   '----------------------------------------------------------------------------------------------------------------------------------------
   Private Sub Print_OneFacility(ByVal Facility As arFacilities.drFacility)
+    Dim PrevData As RptChargesData = Params.Data
     Params.Data = New RptChargesData
 
-    If Not Params.Data.LoadDataFacility(Params, Facility) Then Return
+    If Not Params.Data.LoadDataFacility(Params, Facility) Then
+      Params.Data = PrevData
+      Return
+    End If
     CurPage += 1
     RepSys.AddPage()
     Print_PageHeader(CurPage, CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE1"), String), CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE2"), String))
