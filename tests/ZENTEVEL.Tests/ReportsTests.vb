@@ -428,11 +428,73 @@ Public Class ReportsTests
         Next
     End Sub
 
+    ' Adjustments: a claim adjusted twice, another claim's adjustment dated between them, adds its
+    ' charge to the total once (February 2022, which no other test uses).
+    <Fact>
+    Public Sub AdjustmentsChargeOncePerClaim()
+        Dim aIds As New List(Of Integer)
+        Try
+            For Each nDay As Integer In New Integer() {1, 2, 3}
+                Dim nIdClaim As Integer = If(nDay = 2, IdClaim2, IdClaim1)
+                Dim nIdPatient As Integer = If(nDay = 2, IdPatient2, IdPatient1)
+                aIds.Add(AddRow(New bsDbfDataset("PAYNADJ"), "IDCLAIMS", nIdClaim, "IDPATIENT", nIdPatient, "PNBTYPE", CN_ADJUSTMENTS_3, "PNBTYPE2", CN_PRIMARY_1, "AMOUNT", CDec(nDay), "PNBDATE", New Date(2022, 2, nDay), "IDPAYTYPE", IdPayType))
+            Next
+            Dim oParams As New RptAdjustments.RptParams
+            oParams.IdProvider = IdProvider : oParams.IdInsurance = IdInsur
+            oParams.ReportFrom = New Date(2022, 2, 1) : oParams.ReportTo = New Date(2022, 2, 28)
+            Dim oData As New RptAdjustmentsData
+            Assert.True(oData.LoadData(oParams))
+            Assert.Equal(3, oData.Tables("DATA").Rows.Count)
+            Assert.Equal(6D, CDec(oData.Tables("TOTALS").Rows(0)("AMOUNT")))
+            Assert.Equal(240D, CDec(oData.Tables("TOTALS").Rows(0)("CHARGE")))
+        Finally
+            For Each nId As Integer In aIds
+                DM.Execute("delete from PAYNADJ where ID=" & nId.ToString)
+            Next
+        End Try
+    End Sub
+
     ' [1002] Aging: the provider's open balances by age (the claims are over 90 days old).
     <Fact>
     Public Sub Aging()
         AssertShows(RunMenu(Of FrRptAging)(1002, Sub(fr) RunProviders(fr.Grid1, fr.BtOk, IdProvider)), "Ashby, Alice", "Brook, Ben", "30.00", "-20.00", ">90 days")
         AssertShowsNone(RunMenu(Of FrRptAging)(1002, Sub(fr) RunProviders(fr.Grid1, fr.BtOk, IdProvEmpty)), "Ashby", "Brook")
+    End Sub
+
+    ' Aging: two patients of the same name, their claims' dates of service interleaved, get a row
+    ' each, each with its own claims' balance.
+    <Fact>
+    Public Sub AgingSameNamePatients()
+        Dim aPatients As New List(Of Integer)
+        Dim aClaims As New List(Of Integer)
+        Try
+            For n As Integer = 1 To 2
+                Dim rw1 As DataRow = New bsDbfDataset("PATIENT1").GetRowAddById(0)
+                Dim rw2 As DataRow = New bsDbfDataset("PATIENT2").GetRowAddById(0)
+                rw1("LASTNAME") = "Twin" : rw1("FIRSTNAME") = "Tom" : rw1("PAN") = "920" & n.ToString : rw1("_DOB") = "01/02/1970"
+                rw2("DOB") = New Date(1970, 1, 2)
+                Dim IdPatient As Integer = PK.GetNewId
+                rw1("ID") = IdPatient : rw2("ID") = IdPatient
+                DS.GetInsertCommand("PATIENT1", rw1, IdPatient, DM.GetConnection).ExecuteNonQuery()
+                DS.GetInsertCommand("PATIENT2", rw2, IdPatient, DM.GetConnection).ExecuteNonQuery()
+                aPatients.Add(IdPatient)
+            Next
+            ' The first patient's claims on the 3rd and the 5th (3.00 and 5.00 due), the second's on the 4th.
+            For Each nDay As Integer In New Integer() {3, 4, 5}
+                aClaims.Add(AddRow(New bsDbfDataset("CLAIMS"), "IDPATIENT", aPatients(If(nDay = 4, 1, 0)), "IDRENDPROV", IdProvider, "DOS", New Date(2022, 1, nDay), "TOTALCHARG", CDec(nDay), "BALANCE", CDec(nDay)))
+            Next
+            Dim oRun As ReportRun = RunMenu(Of FrRptAging)(1002, Sub(fr) RunProviders(fr.Grid1, fr.BtOk, IdProvider))
+            AssertShows(oRun, "Twin, Tom", "8.00", "4.00")
+            Assert.Equal(2, oRun.Texts.Where(Function(s) s IsNot Nothing AndAlso s.Contains("Twin, Tom")).Count)
+        Finally
+            For Each nId As Integer In aClaims
+                DM.Execute("delete from CLAIMS where ID=" & nId.ToString)
+            Next
+            For Each nId As Integer In aPatients
+                DM.Execute("delete from PATIENT1 where ID=" & nId.ToString)
+                DM.Execute("delete from PATIENT2 where ID=" & nId.ToString)
+            Next
+        End Try
     End Sub
 
     ' [1003] Aging Payments: the month's payments by the age of their claims.
@@ -500,6 +562,32 @@ Public Class ReportsTests
                                                                         End Sub)
             If dFrom = FromDate Then AssertShows(oRun, "Ashby", "Brook", "140.00", "30.00") Else AssertShowsNone(oRun, "Ashby", "Brook")
         Next
+    End Sub
+
+    ' Claims Status by facility: Ben's unused copay is listed once, though he has two claims at the
+    ' facility (dated outside the range, so only the copay is listed).
+    <Fact>
+    Public Sub ClaimsStatusFacilityCopayOnce()
+        Dim IdFacility As Integer = AddRow(DM.Facility, "CODE", "RPTFC", "FACILITY", "Report Clinic")
+        Dim aClaims As New List(Of Integer)
+        Try
+            For Each nDay As Integer In New Integer() {1, 2}
+                aClaims.Add(AddRow(New bsDbfDataset("CLAIMS"), "IDPATIENT", IdPatient2, "IDFACILITY", IdFacility, "DOS", New Date(2024, 7, nDay), "TOTALCHARG", 10D))
+            Next
+            Dim oRun As ReportRun = RunMenu(Of FrRptClaimsStatus)(1006, Sub(fr)
+                                                                            fr.RbFacilities.Checked = True
+                                                                            fr.CmFacilities.Value = IdFacility
+                                                                            fr.TxFrom.Value = FromDate : fr.TxTo.Value = ToDate
+                                                                            fr.ChIsOpenClaims.Checked = False
+                                                                            fr.BtOK.PerformClick()
+                                                                        End Sub)
+            AssertShows(oRun, "Brook, Ben", "15.00")
+            Assert.Equal(1, oRun.Texts.Where(Function(s) s IsNot Nothing AndAlso s.Contains("Brook, Ben")).Count)
+        Finally
+            For Each nId As Integer In aClaims
+                DM.Execute("delete from CLAIMS where ID=" & nId.ToString)
+            Next
+        End Try
     End Sub
 
     ' [1007] Diagnosis Codes: the list of codes.
