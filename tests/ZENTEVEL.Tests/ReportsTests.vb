@@ -734,6 +734,35 @@ Public Class ReportsTests
         AssertShows(oRun, "Super Bill", "Ashby", "R51.9", "R0001")
     End Sub
 
+    ' Super Bill, Last Visit: each patient gets the codes of his own last claim, so a patient with
+    ' no claim (one of its own, printed after Alice) gets none, not Alice's.
+    <Fact>
+    Public Sub SuperBillLastVisitNoClaim()
+        Dim rw1 As DataRow = New bsDbfDataset("PATIENT1").GetRowAddById(0)
+        Dim rw2 As DataRow = New bsDbfDataset("PATIENT2").GetRowAddById(0)
+        rw1("LASTNAME") = "Zorn" : rw1("FIRSTNAME") = "Zack" : rw1("PAN") = "9208" : rw1("_DOB") = "01/02/1970"
+        rw2("IDSTATE") = CInt(DM.GetDataRow("select ID from STATES")("ID")) : rw2("DOB") = New Date(1970, 1, 2) : rw2("IDPHYSPROV") = IdProvider
+        Dim IdPatient As Integer = PK.GetNewId
+        rw1("ID") = IdPatient : rw2("ID") = IdPatient
+        DS.GetInsertCommand("PATIENT1", rw1, IdPatient, DM.GetConnection).ExecuteNonQuery()
+        DS.GetInsertCommand("PATIENT2", rw2, IdPatient, DM.GetConnection).ExecuteNonQuery()
+        Try
+            Dim oRun As ReportRun = RunReport(Sub()
+                                                  Dim fr As New FrSuperBill
+                                                  RF.Run(fr)
+                                                  fr.RbLastVisit.PerformClick()
+                                                  fr.ChVisits.Checked = False
+                                                  fr.BtOk.PerformClick()
+                                              End Sub, Sub(f) TickAndOK(f, "ID", IdPatient1, IdPatient))
+            AssertShows(oRun, "Ashby", "Zorn", "R51.9")
+            Assert.Single(oRun.Texts, Function(s) s IsNot Nothing AndAlso s.StartsWith("R51.9"))
+        Finally
+            ' The other reports' patients stay as the fixture made them.
+            DM.Execute("delete from PATIENT1 where ID=" & IdPatient.ToString)
+            DM.Execute("delete from PATIENT2 where ID=" & IdPatient.ToString)
+        End Try
+    End Sub
+
     ' [1022] Telephone list: the chosen patients' telephones.
     <Fact>
     Public Sub TelephoneList()
@@ -781,6 +810,32 @@ Public Class ReportsTests
         AssertShowsNone(RunMenu(Of FrRptCreditBalance)(1028, Sub(fr) TickAndOK(fr, "ID", IdProvEmpty)), "Brook")
     End Sub
 
+    ' The patient's Copay window, Receipt: the copays not yet used listed by their date
+    ' (12/20/2022 before 03/02/2023), not by the date's text.
+    <Fact>
+    Public Sub ReceiptListsCopaysByDate()
+        Try
+            For Each dDate As Date In New Date() {New Date(2023, 3, 2), New Date(2022, 12, 20)}
+                Dim frCopay As New FrCopayEdit(0, IdPatient1, "", "Ashby, Alice", "")
+                frCopay.Show()
+                frCopay.TxDate.Value = dDate
+                frCopay.TxAmount.Value = 5D
+                frCopay.BtSave.PerformClick()
+            Next
+            Dim oRun As ReportRun = RunReport(Sub()
+                                                  Dim fr As New FrCoPay(IdPatient1, "", "Ashby, Alice", "")
+                                                  fr.Show()
+                                                  fr.BtReceipt.PerformClick()
+                                                  fr.Close()
+                                              End Sub)
+            AssertShows(oRun, "12/20/2022", "03/02/2023")
+            Assert.True(oRun.Texts.IndexOf("12/20/2022") < oRun.Texts.IndexOf("03/02/2023"), String.Join(" | ", oRun.Texts))
+        Finally
+            ' The other reports' figures stay as the fixture made them (Alice has no copay).
+            DM.Execute("delete from COPAY where IDPATIENT=" & IdPatient1.ToString)
+        End Try
+    End Sub
+
     ' [1029] Prior Authorizations: the chosen authorizations with their patient and visits.
     <Fact>
     Public Sub PriorAuthorizations()
@@ -820,6 +875,17 @@ Public Class ReportsTests
     Public Sub StatementPrintsCents()
         Dim ar As New ArrayList From {New Reports().GetRepStatementOnePatient(IdClaim1.ToString)}
         AssertShows(RunReport(Sub() Call New FrRptStatements(ar, False).ShowDialog(), Sub(f) CType(f, FrRptStatements).BtPreview.PerformClick()), "30.00", "-80.00")
+    End Sub
+
+    ' Statement: Alice's lines listed by their date: the insurance's payment (03/20), its
+    ' adjustment (03/21), then her own payment (03/22).
+    <Fact>
+    Public Sub StatementListsLinesByDate()
+        Dim ar As New ArrayList From {New Reports().GetRepStatementOnePatient(IdClaim1.ToString)}
+        Dim oRun As ReportRun = RunReport(Sub() Call New FrRptStatements(ar, False).ShowDialog(), Sub(f) CType(f, FrRptStatements).BtPreview.PerformClick())
+        AssertShows(oRun, "03/20/2023", "03/21/2023", "03/22/2023")
+        Dim aDates As List(Of String) = oRun.Texts.Where(Function(s) s = "03/20/2023" OrElse s = "03/21/2023" OrElse s = "03/22/2023").ToList
+        Assert.Equal(New String() {"03/20/2023", "03/21/2023", "03/22/2023"}, aDates)
     End Sub
 
     ' Electronic payments: an 835 file paying Alice's claim, viewed before it is saved.
