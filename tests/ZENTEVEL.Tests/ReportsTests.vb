@@ -769,6 +769,43 @@ Public Class ReportsTests
         AssertShows(RunMenu(Of Form)(1022, Sub(f) TickAndOK(f, "ID", IdPatient1, IdPatient2)), "Ashby, Alice", "Brook, Ben", "04/07/1980", "(312)555-0105", "(312)555-0103")
     End Sub
 
+    ' [25] Labels (issue 31), patients with Print guarantor: each label has the guarantor's city,
+    ' state and zip, not the patient's state: Gray has none, her guarantor has one; Gale has one,
+    ' her guarantor none. The patients are their own (no provider, insurance or claim), so the
+    ' other reports keep their data.
+    <Fact>
+    Public Sub LabelsGuarantorState()
+        Dim rwState As DataRow = DM.GetDataRow("select ID, CODE from STATES")
+        Dim sState As String = CStr(rwState("CODE")).Trim
+        Dim aIds As New List(Of Integer)
+        For Each aPatient As String() In New String()() {New String() {"Gray", "0", "Albany", CStr(rwState("ID"))}, New String() {"Gale", CStr(rwState("ID")), "Troy", "0"}}
+            Dim rw1 As DataRow = New bsDbfDataset("PATIENT1").GetRowAddById(0)
+            Dim rw2 As DataRow = New bsDbfDataset("PATIENT2").GetRowAddById(0)
+            rw1("LASTNAME") = aPatient(0) : rw1("FIRSTNAME") = "Gus" : rw1("PAN") = "93" & aIds.Count.ToString : rw1("_DOB") = "01/03/1970"
+            rw2("ADDRESS1") = "3 Elm Street" : rw2("CITY") = "Chicago" : rw2("ZIPCODE") = "60601" : rw2("IDSTATE") = CInt(aPatient(1)) : rw2("DOB") = New Date(1970, 1, 3)
+            rw2("ISGRN") = True : rw2("GRLASTNAME") = "Hale" : rw2("GRFIRSTNAM") = "Hank" : rw2("GRADDRESS1") = "9 Pine Road"
+            rw2("GRCITY") = aPatient(2) : rw2("GRIDSTATE") = CInt(aPatient(3)) : rw2("GRZIPCODE") = "12207"
+            Dim IdPatient As Integer = PK.GetNewId
+            rw1("ID") = IdPatient : rw2("ID") = IdPatient
+            DS.GetInsertCommand("PATIENT1", rw1, IdPatient, DM.GetConnection).ExecuteNonQuery()
+            DS.GetInsertCommand("PATIENT2", rw2, IdPatient, DM.GetConnection).ExecuteNonQuery()
+            aIds.Add(IdPatient)
+        Next
+        Dim oRun As ReportRun = RunMenu(Of Form)(25, Sub(f)
+                                                      If TypeOf f Is FrRptLabels Then
+                                                          CType(f, FrRptLabels).RbPatients.Checked = True
+                                                          CType(f, FrRptLabels).ChPrintGrn.Checked = True
+                                                          CType(f, FrRptLabels).BtOK.PerformClick()
+                                                      ElseIf TypeOf f Is FrLabels4Patient Then
+                                                          For Each rw As DataRowView In CType(CType(f, FrLabels4Patient).Grid1.DataSource, DataView)
+                                                              rw("_SELECT") = aIds.Contains(CInt(rw("ID")))
+                                                          Next
+                                                          CType(f, FrLabels4Patient).BtPrint.PerformClick()
+                                                      End If
+                                                  End Sub)
+        AssertShows(oRun, "Hale", "Albany, " & sState & " 12207", "Troy,  12207")
+    End Sub
+
     ' [1024] Transactions: the provider's charges, payments and adjustments in the range.
     <Fact>
     Public Sub Transactions()
@@ -909,6 +946,42 @@ Public Class ReportsTests
         Assert.Equal(25D, oParams.Claims(0).AmtPaid)
         Dim oRun As ReportRun = RunReport(Sub() Call New RptEPayments(oParams).RunReport())
         AssertShows(oRun, "Electronic Payment", "Report Insurance", "Ashby, Alice", "R0002", "40.00", "25.00", "15.00", "140.00")
+    End Sub
+
+    ' Electronic payments (issue 31): an 835 file paying seven claims in full runs onto a second
+    ' page; every table header, on either page, has its claim's service line right under it.
+    <Fact>
+    Public Sub ElectronicPaymentsPageBreak()
+        Dim sFile As String = Path.Combine(StartFixture.DataDir, "RPT835P.TXT")
+        Dim sClaims As String = ""
+        For n As Integer = 1 To 7
+            sClaims &= "CLP*" & CStr(DM.Patient.GetRowById1(IdPatient1)("PAN")).Trim & "*1*40*40**MC*RPTCLAIM" & n.ToString & "~NM1*QC*1*ASHBY*ALICE****MI*RPT-Ashby~" & _
+                "SVC*HC:R0002*40*40**1~DTM*472*20230306~"
+        Next
+        File.WriteAllText(sFile, _
+            "ISA*00*          *00*          *ZZ*RCV01          *ZZ*SUB01          *230325*1200*U*00401*000000002*0*P*:~" & _
+            "GS*HP*RCV01*SUB01*20230325*1200*2*X*004010X091A1~ST*835*0002~" & _
+            "BPR*I*280*C*CHK************20230325~TRN*1*77702*1999999999~REF*2U*RPTPAYER~" & _
+            "N1*PR*Report Insurance~N1*PE*Reed Rita*FI*361234599~LX*1~" & sClaims & _
+            "SE*42*0002~GE*1*2~IEA*1*000000002~")
+        Dim oParams As New RptEPayments.RptParams
+        oParams.FileInfo = EP.GetGeneralData(sFile)
+        oParams.Claims = EP.GetClaimsData(sFile, Nothing)
+        Assert.Equal(7, oParams.Claims.Count)
+        Dim oReport As New RptEPayments(oParams)
+        AssertShows(RunReport(Sub() oReport.RunReport()), "Ashby, Alice", "R0002")
+        Dim oRepSys As RepSys = CType(GetType(RptEPayments).GetField("RepSys", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oReport), RepSys)
+        Assert.Equal(2, oRepSys.Pages.Count)
+        ' The header's Proc label is drawn 5 below its top, the line's code 1 below the 30-high header.
+        For Each oPage As RepSysPage In oRepSys.Pages
+            Dim aHeaders As New List(Of Integer)
+            Dim aLines As New List(Of Integer)
+            For Each oText As RepSysText In oPage.Texts
+                If oText.Text = "Proc" Then aHeaders.Add(oText.Y1 + 26)
+                If oText.Text = "R0002" Then aLines.Add(oText.Y1)
+            Next
+            Assert.Equal(aHeaders, aLines)
+        Next
     End Sub
 
     ' [21] HCFA 1500 (issue 20): the ticked claims' forms printed (Print, the print dialog's OK),
