@@ -172,17 +172,14 @@ Public Class RptCharges : Implements IDisposable
 
   '----------------------------------------------------------------------------------------------------------------------------------------
   Private Sub Print_OneProvider(ByVal Provider As arProviders.drProvider)
-    ' Each entity gets a fresh data set, so Params.Data always holds the most recently loaded
-    ' entity that loaded successfully, which the summary pages read.
-    Dim PrevData As RptChargesData = Params.Data
-    Params.Data = New RptChargesData
+    ' Each entity gets a fresh data set, which becomes Params.Data only once it has loaded, so
+    ' Params.Data holds the last entity that loaded, which the summary pages read.
+    Dim Data As New RptChargesData
 
-    ' A failed load restores the previous data set and returns before a page is added, so that
-    ' entity gets no page and CurPage is not advanced.
-    If Not Params.Data.LoadDataProviders(Params, Provider) Then
-      Params.Data = PrevData
-      Return
-    End If
+    ' A failed load returns before a page is added, so that entity gets no page and CurPage is not
+    ' advanced.
+    If Not Data.LoadDataProviders(Params, Provider) Then Return
+    Params.Data = Data
     CurPage += 1
     RepSys.AddPage()
     Print_PageHeader(CurPage, CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE1"), String), CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE2"), String))
@@ -203,13 +200,10 @@ Public Class RptCharges : Implements IDisposable
   End Sub
   '----------------------------------------------------------------------------------------------------------------------------------------
   Private Sub Print_OnePatGroup(ByVal Group As arPatGroups.drPatGroup)
-    Dim PrevData As RptChargesData = Params.Data
-    Params.Data = New RptChargesData
+    Dim Data As New RptChargesData
 
-    If Not Params.Data.LoadDataPatGroups(Params, Group) Then
-      Params.Data = PrevData
-      Return
-    End If
+    If Not Data.LoadDataPatGroups(Params, Group) Then Return
+    Params.Data = Data
     CurPage += 1
     RepSys.AddPage()
     Print_PageHeader(CurPage, CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE1"), String), CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE2"), String))
@@ -224,13 +218,10 @@ Public Class RptCharges : Implements IDisposable
   End Sub
   '----------------------------------------------------------------------------------------------------------------------------------------
   Private Sub Print_OneFacility(ByVal Facility As arFacilities.drFacility)
-    Dim PrevData As RptChargesData = Params.Data
-    Params.Data = New RptChargesData
+    Dim Data As New RptChargesData
 
-    If Not Params.Data.LoadDataFacility(Params, Facility) Then
-      Params.Data = PrevData
-      Return
-    End If
+    If Not Data.LoadDataFacility(Params, Facility) Then Return
+    Params.Data = Data
     CurPage += 1
     RepSys.AddPage()
     Print_PageHeader(CurPage, CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE1"), String), CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE2"), String))
