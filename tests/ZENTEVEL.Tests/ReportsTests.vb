@@ -1009,6 +1009,16 @@ Public Class ReportsTests
         AssertInked(aPages, New Rectangle(400, 25, 397, 25), New Rectangle(10, 160, 290, 20), New Rectangle(10, 728, 290, 17), New Rectangle(0, 955, 400, 50))
     End Sub
 
+    ' Prints a UB-04 claim's form from its preview, the claim selected as the menu's list does;
+    ' OnPrintDialog answers the print dialog.
+    Private Shared Function PrintUB04(ByVal IdClaim As Integer, ByVal OnPrintDialog As Action(Of Form)) As ReportRun
+        Dim dv As DataView = DM.GetData("select ID, IDPATIENT from CLAIMS where ID=" & IdClaim.ToString)
+        dv.Table.Columns.Add("_SELECT", GetType(Boolean))
+        dv(0)("_SELECT") = True
+        Return RunReport(Sub() Call New Rep1500Form With {.ClaimType = 2}.CreateReport1500Form(dv, PRIMARY, False),
+                         Sub(f) If TypeOf f Is FrRpt1500 Then PrintAndClose(CType(f, FrRpt1500).BtPrint, CType(f, FrRpt1500).BtClose) Else OnPrintDialog(f))
+    End Function
+
     ' UB-04 (issue 20; licence: off in demo mode, so the UB-04 view the menu's lookup hands the 1500
     ' form's class once licensed is given to it directly): a UB-04 claim's form printed with its data.
     <Fact>
@@ -1016,12 +1026,8 @@ Public Class ReportsTests
         Assert.False(LC.EnbUB04)
         Dim IdClaim As Integer = AddRow(New bsDbfDataset("CLAIMS"), "IDPATIENT", IdPatient2, "ISUB04", True, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 5, 6), "TOTALCHARG", 300D, "ANESFROM", "  :  ", "ANESTO", "  :  ")
         AddRow(New bsDbfDataset("TRANSACT"), "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient2, "IDPROCCODE", IdProc1, "ISUB04", True, "SERVFROM", New Date(2024, 5, 6), "SERVTO", New Date(2024, 5, 6), "UNITSCHARG", 300D, "UNITSDAYS", 1D)
-        Dim dv As DataView = DM.GetData("select ID, IDPATIENT from CLAIMS where ID=" & IdClaim.ToString)
-        dv.Table.Columns.Add("_SELECT", GetType(Boolean))
-        dv(0)("_SELECT") = True
         Dim sFile As String = Path.Combine(StartFixture.DataDir, "UB04.PS")
-        Dim oRun As ReportRun = RunReport(Sub() Call New Rep1500Form With {.ClaimType = 2}.CreateReport1500Form(dv, PRIMARY, False),
-                                          Sub(f) If TypeOf f Is FrRpt1500 Then PrintAndClose(CType(f, FrRpt1500).BtPrint, CType(f, FrRpt1500).BtClose) Else PrintDialogToFile(f, sFile))
+        Dim oRun As ReportRun = PrintUB04(IdClaim, Sub(f) PrintDialogToFile(f, sFile))
         Assert.Empty(oRun.Messages)
         ' The provider (box 1), the patient (box 8), the service line's date and charge, the payer (box 50).
         AssertInked(PrintedPages(sFile), New Rectangle(12, 2, 200, 20), New Rectangle(19, 88, 150, 18), New Rectangle(452, 288, 300, 18), New Rectangle(8, 688, 200, 18))
@@ -1032,12 +1038,8 @@ Public Class ReportsTests
     Public Sub FormCancelledPrintLeavesClaim()
         Dim IdClaim As Integer = AddRow(New bsDbfDataset("CLAIMS"), "IDPATIENT", IdPatient2, "ISUB04", True, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 6, 3), "TOTALCHARG", 300D, "ANESFROM", "  :  ", "ANESTO", "  :  ")
         AddRow(New bsDbfDataset("TRANSACT"), "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient2, "IDPROCCODE", IdProc1, "ISUB04", True, "SERVFROM", New Date(2024, 6, 3), "SERVTO", New Date(2024, 6, 3), "UNITSCHARG", 300D, "UNITSDAYS", 1D)
-        Dim dv As DataView = DM.GetData("select ID, IDPATIENT from CLAIMS where ID=" & IdClaim.ToString)
-        dv.Table.Columns.Add("_SELECT", GetType(Boolean))
-        dv(0)("_SELECT") = True
         Try
-            RunReport(Sub() Call New Rep1500Form With {.ClaimType = 2}.CreateReport1500Form(dv, PRIMARY, False),
-                      Sub(f) If TypeOf f Is FrRpt1500 Then PrintAndClose(CType(f, FrRpt1500).BtPrint, CType(f, FrRpt1500).BtClose) Else f.DialogResult = DialogResult.Cancel)
+            PrintUB04(IdClaim, Sub(f) f.DialogResult = DialogResult.Cancel)
             Assert.False(CBool(DM.Claims.GetRowById2(IdClaim)("PROCESSED")))
         Finally
             ' The other reports' figures stay as the fixture made them.
@@ -1064,12 +1066,8 @@ Public Class ReportsTests
         For n As Integer = 1 To 7
             AddRow(New bsDbfDataset("TRANSACT"), "IDCLAIMS", IdClaim, "IDPATIENT", IdPatient, "IDPROCCODE", IdProc1, "ISUB04", True, "SERVFROM", New Date(2024, 5, 7), "SERVTO", New Date(2024, 5, 7), "UNITSCHARG", 10D, "UNITSDAYS", 1D)
         Next
-        Dim dv As DataView = DM.GetData("select ID, IDPATIENT from CLAIMS where ID=" & IdClaim.ToString)
-        dv.Table.Columns.Add("_SELECT", GetType(Boolean))
-        dv(0)("_SELECT") = True
         Dim sFile As String = Path.Combine(StartFixture.DataDir, "UB04TWO.PS")
-        Dim oRun As ReportRun = RunReport(Sub() Call New Rep1500Form With {.ClaimType = 2}.CreateReport1500Form(dv, PRIMARY, False),
-                                          Sub(f) If TypeOf f Is FrRpt1500 Then PrintAndClose(CType(f, FrRpt1500).BtPrint, CType(f, FrRpt1500).BtClose) Else PrintDialogToFile(f, sFile))
+        Dim oRun As ReportRun = PrintUB04(IdClaim, Sub(f) PrintDialogToFile(f, sFile))
         Assert.Empty(oRun.Messages)
         Assert.Equal(2, PrintedPages(sFile).Count)
     End Sub
