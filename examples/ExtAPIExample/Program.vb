@@ -18,7 +18,7 @@ Module Program
             ProgramFolder = IO.Path.GetFullPath(args(0))
         Else
             ProgramFolder = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, _
-                "../../../../../002_ZENTEVEL/src/bin/Debug/net48"))
+                "../../../../../ZENTEVEL/src/bin/Debug/net48"))
         End If
         ' ZENTEVEL.exe and ExtAPIZENTEVEL.dll are not copied beside this program; they are loaded
         ' from the program's folder, before Run needs them.
