@@ -119,14 +119,14 @@ Public Class FrEBSelectClaims
     ''' True when the selected tab has at least one ticked claim; it also records that tab as
     ''' ClaimsMedicares.SelectedIndex.
     ''' </summary>
-    Private Function IsTabSelected() As Boolean
+    Private Function IsSomeClaimSelected() As Boolean
         If TbClaims.TabCount = 0 Then Return False
         ClaimsMedicares.SelectedIndex = TbClaims.SelectedIndex
         Return Main.DM.IsSomeSelected(ClaimsMedicares.ItemSelected.dvClaims)
     End Function
 
     Private Sub BtElectronic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtElectronic.Click
-        If IsTabSelected() Then
+        If IsSomeClaimSelected() Then
             IsElectronicClicked = True
             Me.DialogResult = DialogResult.OK
             Me.Close()
@@ -136,7 +136,7 @@ Public Class FrEBSelectClaims
     End Sub
 
     Private Sub BtPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrint.Click
-        If IsTabSelected() Then
+        If IsSomeClaimSelected() Then
             Me.DialogResult = DialogResult.Ignore
             Me.Close()
         Else
