@@ -47,7 +47,7 @@ Public Class FrClaimPrt
         If ChIsHCFA1500.Checked = True Then
             Dim s As String = ""
 
-            Dim IsIndependent As Integer
+            Dim typeIndex As Integer
             Dim rdr As DataRow
             rdr = Main.DM.GetDataRow("Select INSTYPE from INSURDETAILS where IDPATIENT = " & IdPatient.ToString & " and IDINSUR = " & Me.IdInsurance.ToString)
             ' If the patient has no INSURDETAILS row for this insurance, the HCFA form is skipped.
@@ -56,7 +56,7 @@ Public Class FrClaimPrt
                 ' The match is trimmed and case-insensitive. Independent pairs with Tertiary, and
                 ' every other type pairs with Primary and Secondary.
                 If Trim(CStr(rdr("INSTYPE")).ToUpper) = "INDEPENDENT" Then
-                    IsIndependent = Main.INDEPENDENT
+                    typeIndex = Main.INDEPENDENT
                     s = "select PATIENT1.PAN, str(val(PATIENT1.PAN),10,0) as PANNUM, CLAIMS.ID, CLAIMS.ISUB04, CLAIMS.IDPATIENT, PATIENT1.LASTNAME, PATIENT1.FIRSTNAME, " & _
                         "PATIENT2.DOB, CLAIMS.IDRENDPROV AS IDPHYSPROV, PINS.IDINSUR AS PIIDINSUR, SINS.IDINSUR AS SIIDINSUR, PATIENT2.NOINSUR, CLAIMS.DATEPROC, MIN(TRANSACT.SERVFROM) as SERVFROM from CLAIMS join PATIENT1 on CLAIMS.IDPATIENT=PATIENT1.ID " & _
                           "join PATIENT2 on CLAIMS.IDPATIENT=PATIENT2.ID " & _
@@ -65,7 +65,7 @@ Public Class FrClaimPrt
                           "left join TRANSACT on CLAIMS.ID = TRANSACT.IDCLAIMS " & _
                           "GROUP BY 1,2,3,4,5,6,7,8,9,10,11,12,13  where CLAIMS.ID = " & IdClaim.ToString
                 Else
-                    IsIndependent = Main.PRIMARY
+                    typeIndex = Main.PRIMARY
                     s = "select PATIENT1.PAN, str(val(PATIENT1.PAN),10,0) as PANNUM, CLAIMS.ID, CLAIMS.ISUB04, CLAIMS.IDPATIENT, PATIENT1.LASTNAME, PATIENT1.FIRSTNAME, " & _
                         "PATIENT2.DOB, CLAIMS.IDRENDPROV AS IDPHYSPROV, PINS.IDINSUR AS PIIDINSUR, SINS.IDINSUR AS SIIDINSUR, PATIENT2.NOINSUR, CLAIMS.DATEPROC, MIN(TRANSACT.SERVFROM) as SERVFROM from CLAIMS join PATIENT1 on CLAIMS.IDPATIENT=PATIENT1.ID " & _
                           "join PATIENT2 on CLAIMS.IDPATIENT=PATIENT2.ID " & _
@@ -81,7 +81,7 @@ Public Class FrClaimPrt
                 ' with _SELECT.
                 dv.Table.Rows(0)("_SELECT") = True
                 Dim FrmRep As New Rep1500Form
-                FrmRep.CreateReport1500Form(dv, IsIndependent, True, True)
+                FrmRep.CreateReport1500Form(dv, typeIndex, True, True)
             End If
         End If
         If ChIsStatements.Checked = True Then
