@@ -35,15 +35,13 @@ Public Class PreviewCont
             Case &H114 ' WM_HSCROLL
                 Try
                     ' Bar 0 is SB_HORZ; a failed read keeps the previous value.
-                    Dim hPos As Integer = W32.GetScrollPos(Me.Handle, 0)
-                    HorizontalScrollBarValue = hPos
+                    HorizontalScrollBarValue = W32.GetScrollPos(Me.Handle, 0)
                 Catch ex As Exception
                 End Try
             Case &H115 ' WM_VSCROLL
                 Try
                     ' Bar 1 is SB_VERT.
-                    Dim vPos As Integer = W32.GetScrollPos(Me.Handle, 1)
-                    VerticalScrollBarValue = vPos
+                    VerticalScrollBarValue = W32.GetScrollPos(Me.Handle, 1)
                 Catch ex As Exception
                 End Try
         End Select
