@@ -523,8 +523,7 @@ Public Class RepSys
                 Dim [cStr] As String = lsSlider.Substring(0, lsSlider.IndexOf(Chr(13)))
                 lsSlider = lsSlider.Substring(lsSlider.IndexOf(Chr(13)) + 2)
                 arrStr = Main.GetArrayStringForPrint([cStr], cFont, nLength)
-                Dim iCount As Integer = arrStr.Count
-                Select Case iCount
+                Select Case arrStr.Count
                     Case 1
                         If StrB.Length = 0 Then
                             StrB = [cStr]
@@ -540,8 +539,7 @@ Public Class RepSys
                 ' Text after the second break goes to StrC only; only its first wrapped line is
                 ' kept.
                 arrStr = Main.GetArrayStringForPrint(lsSlider, cFont, nLength)
-                Dim iCount2 As Integer = arrStr.Count
-                Select Case iCount2
+                Select Case arrStr.Count
                     Case 1
                         StrC = lsSlider
                     Case Else
@@ -550,8 +548,7 @@ Public Class RepSys
                 Exit Sub
             Else
                 arrStr = Main.GetArrayStringForPrint(lsSlider, cFont, nLength)
-                Dim iCount As Integer = arrStr.Count
-                Select Case iCount
+                Select Case arrStr.Count
                     Case 1
                         If StrB.Length = 0 Then
                             StrB = CStr(arrStr.Item(0))
