@@ -153,8 +153,7 @@ Public Class FrRptCharges
 
         Params = RP.LoadRptChargesParams
 
-        Dim mSelect As Reports.ReportSelectBy = Params.ReportSelectBy
-        Select Case mSelect
+        Select Case Params.ReportSelectBy
             Case ReportSelectBy.Providers
 
                 RbProvider.Checked = True
