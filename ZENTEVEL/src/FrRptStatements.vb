@@ -197,8 +197,7 @@ Public Class FrRptStatements
     Private Sub BtSmEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtSmEdit.Click
         Dim FrEdit As FrRepSetEditStatements
         Dim Index As Integer = CmSavedSettings.Value
-        Dim sType As String = "STATEMENTS"
-        FrEdit = New FrRepSetEditStatements(Index, sType)
+        FrEdit = New FrRepSetEditStatements(Index, "STATEMENTS")
         FrEdit.ShowDialog()
         ' A CurID above 0 means the edit dialog saved a row. The list is reloaded so new names and
         ' ids appear.
@@ -217,8 +216,7 @@ Public Class FrRptStatements
     Private Sub BtSmAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtSmAdd.Click
         Dim FrEdit As FrRepSetEditStatements
         Dim Index As Integer = 0
-        Dim sType As String = "STATEMENTS"
-        FrEdit = New FrRepSetEditStatements(Index, sType)
+        FrEdit = New FrRepSetEditStatements(Index, "STATEMENTS")
         FrEdit.ShowDialog()
         Index = FrEdit.CurID
         FrEdit.Dispose()
@@ -1234,8 +1232,7 @@ Public Class FrRptStatements
                 End If
             End If
 
-            Dim ts As TimeSpan = Today.Subtract(dFrom)
-            nSpentDays = ts.Days
+            nSpentDays = Today.Subtract(dFrom).Days
 
             ' A dFrom later than Today would give a negative age, so the age is clamped to 0 and
             ' the default footer is kept.
