@@ -680,8 +680,7 @@ Public Class GetDataUB04
         ' page's own slice is picked out by position below.
         idClaim = rwMain.Item("ID")
         For i = 0 To dvTransact.Count - 1
-            Dim rwTrans As DataRow = dvTransact.Table.Rows(i)
-            aPayNAdjs.Add(rwTrans)
+            aPayNAdjs.Add(dvTransact.Table.Rows(i))
         Next
 
         If aPayNAdjs.Count > 0 Then
