@@ -209,8 +209,7 @@ Public Class RptCharges : Implements IDisposable
     Print_PageHeader(CurPage, CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE1"), String), CType(Params.Data.Tables("CAPTION").Rows(0)("SUBTITLE2"), String))
     Print_TableHeader()
     For Idx As Int32 = 0 To (Params.Data.Tables(1).Rows.Count - 1)
-      Dim row As DataRow = Params.Data.Tables(1).Rows(Idx)
-      Print_TableDetails(row)
+      Print_TableDetails(Params.Data.Tables(1).Rows(Idx))
     Next Idx
     CurY += 10
     Print_Totals(Params.Data.Tables(2).Rows(0), Params.Data.Tables(3).Rows(0))
@@ -228,8 +227,7 @@ Public Class RptCharges : Implements IDisposable
     Print_TableHeader()
 
     For Idx As Int32 = 0 To (Params.Data.Tables(1).Rows.Count - 1)
-      Dim row As DataRow = Params.Data.Tables(1).Rows(Idx)
-      Print_TableDetails(row)
+      Print_TableDetails(Params.Data.Tables(1).Rows(Idx))
     Next Idx
 
     CurY += 10
