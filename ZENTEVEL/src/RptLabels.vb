@@ -101,8 +101,7 @@ Public Class RptLabels
         Dim i As Integer
 
         For i = 0 To data.Tables("DATA").Rows.Count - 1
-            Dim row As DataRow = data.Tables("DATA").Rows(i)
-            PrintOneLabel(row)
+            PrintOneLabel(data.Tables("DATA").Rows(i))
         Next
 
     End Sub
