@@ -665,8 +665,8 @@ Public Class RepSys
         Dim oImage As RepSysImage
         Dim oLine As RepSysLine
         Dim oText As RepSysText
-        Dim new1 As Rectangle
-        Dim new2 As Rectangle
+        Dim SrcRect As Rectangle
+        Dim DestRect As Rectangle
 
         ' Boxes are drawn first so shading lies under text. Lines and images are drawn over both.
         For I = 0 To loPage.Boxes.Count - 1
@@ -691,11 +691,11 @@ Public Class RepSys
         For I = 0 To loPage.Images.Count - 1
             oImage = CType(loPage.Images.Item(I), RepSysImage)
             If oImage.IsScalled Then
-                new1 = New Rectangle(0, 0, oImage.MyImage.Width, oImage.MyImage.Height)
+                SrcRect = New Rectangle(0, 0, oImage.MyImage.Width, oImage.MyImage.Height)
                 ' Scaled images take the width X2 - X1 and keep the aspect ratio, so Y2 is not
                 ' used. Example: a 400x200 image at width 100 is drawn 100x50.
-                new2 = New Rectangle(oImage.X1, oImage.Y1, oImage.X2 - oImage.X1, CInt(oImage.MyImage.Height * ((oImage.X2 - oImage.X1) / oImage.MyImage.Width)))
-                loGraphics.DrawImage(oImage.MyImage, new2, new1, GraphicsUnit.Pixel)
+                DestRect = New Rectangle(oImage.X1, oImage.Y1, oImage.X2 - oImage.X1, CInt(oImage.MyImage.Height * ((oImage.X2 - oImage.X1) / oImage.MyImage.Width)))
+                loGraphics.DrawImage(oImage.MyImage, DestRect, SrcRect, GraphicsUnit.Pixel)
             Else
                 loGraphics.DrawImageUnscaled(oImage.MyImage, oImage.X1, oImage.Y1)
             End If
