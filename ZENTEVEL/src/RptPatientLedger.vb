@@ -163,10 +163,10 @@ Public Class RptPatientLedger : Implements IDisposable
         Dim rwIns2 As DataRow
         Dim rwInsur1 As DataRow
         Dim rwInsur2 As DataRow
-        Dim zzDoc As String = ""
+        Dim ProviderName As String = ""
 
         ' rwPatient2 must carry an IDPHYSPROV that converts to Integer.
-        zzDoc = Main.DM.Patient.GetFullName(Main.DM.Phys.GetRowById2(CInt(rwPatient2.Item("IDPHYSPROV"))))
+        ProviderName = Main.DM.Patient.GetFullName(Main.DM.Phys.GetRowById2(CInt(rwPatient2.Item("IDPHYSPROV"))))
 
         Me.RepSys.AddRectangle(50, 800, 25, 150, "1")             'Logo
         Me.RepSys.AddText(650, 790, 30, "Page: " & nPage.ToString, "R", "2")      'Page
@@ -174,7 +174,7 @@ Public Class RptPatientLedger : Implements IDisposable
 
         Me.RepSys.AddText(50, 800, 30, "Patient Ledger", "C", "1")       'Title
         Me.RepSys.AddText(50, 390, 55, "Provider:", "R", "2")
-        Me.RepSys.AddText(400, 795, 55, zzDoc, "L", "3")
+        Me.RepSys.AddText(400, 795, 55, ProviderName, "L", "3")
 
         ' With a date filter, the PAN value is narrowed to end at 515 to make room for the date
         ' range on the right. Otherwise it runs to 795.
