@@ -370,10 +370,10 @@ Public Class RptPatientLedger : Implements IDisposable
         Dim drv As DataRowView
 
         Dim sDiagCodes As String
-        Dim zzDiag1 As String
-        Dim zzDiag2 As String
-        Dim zzDiag3 As String
-        Dim zzDiag4 As String
+        Dim sDiag1 As String
+        Dim sDiag2 As String
+        Dim sDiag3 As String
+        Dim sDiag4 As String
         Dim sDateOfServ As String
         Dim sDateOfServTo As String
         Dim sDateOfServRange As String
@@ -402,10 +402,10 @@ Public Class RptPatientLedger : Implements IDisposable
 
                 drv = dv.Item(i1)
 
-                zzDiag1 = ""
-                zzDiag2 = ""
-                zzDiag3 = ""
-                zzDiag4 = ""
+                sDiag1 = ""
+                sDiag2 = ""
+                sDiag3 = ""
+                sDiag4 = ""
 
                 sDateOfServ = ""
                 sDateOfServTo = ""
@@ -423,26 +423,26 @@ Public Class RptPatientLedger : Implements IDisposable
                 sModifiers = ""
 
                 '*** Get Diagnosis Code
-                zzDiag1 = Main.DM.Diagnos.GetCodeById(CInt(drv.Item("IDDIAGNOS"))).Trim
-                zzDiag2 = Main.DM.Diagnos.GetCodeById(CInt(drv.Item("IDDIAGNOS2"))).Trim
-                zzDiag3 = Main.DM.Diagnos.GetCodeById(CInt(drv.Item("IDDIAGNOS3"))).Trim
-                zzDiag4 = Main.DM.Diagnos.GetCodeById(CInt(drv.Item("IDDIAGNOS4"))).Trim
+                sDiag1 = Main.DM.Diagnos.GetCodeById(CInt(drv.Item("IDDIAGNOS"))).Trim
+                sDiag2 = Main.DM.Diagnos.GetCodeById(CInt(drv.Item("IDDIAGNOS2"))).Trim
+                sDiag3 = Main.DM.Diagnos.GetCodeById(CInt(drv.Item("IDDIAGNOS3"))).Trim
+                sDiag4 = Main.DM.Diagnos.GetCodeById(CInt(drv.Item("IDDIAGNOS4"))).Trim
 
-                If zzDiag2.Length > 0 Then
-                    zzDiag2 = ", " & zzDiag2
+                If sDiag2.Length > 0 Then
+                    sDiag2 = ", " & sDiag2
                 End If
 
-                If zzDiag3.Length > 0 Then
-                    zzDiag3 = ", " & zzDiag3
+                If sDiag3.Length > 0 Then
+                    sDiag3 = ", " & sDiag3
                 End If
 
-                If zzDiag4.Length > 0 Then
-                    zzDiag4 = ", " & zzDiag4
+                If sDiag4.Length > 0 Then
+                    sDiag4 = ", " & sDiag4
                 End If
 
                 ' Non-empty codes are joined with ", ", e.g. "A", "", "B", "" gives "A, B". When
                 ' the first code is empty, one leading comma is removed.
-                sDiagCodes = (zzDiag1 & zzDiag2 & zzDiag3 & zzDiag4).Trim
+                sDiagCodes = (sDiag1 & sDiag2 & sDiag3 & sDiag4).Trim
                 If sDiagCodes.Length > 0 Then
                     If sDiagCodes.Substring(0, 1) = "," Then
                         sDiagCodes = sDiagCodes.Substring(1)
