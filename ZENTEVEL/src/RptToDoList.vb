@@ -211,7 +211,7 @@ Public Class RptToDoList
         ' bottom line.
         CheckNewPage(False)
         Dim TextRowVer As Integer = 0
-        Dim intStiepnis As Integer
+        Dim nBottomPadding As Integer
         Dim strOper As String = ""
 
         ' The wrapped lines are separated by CR LF, and the code below splits on that pair.
@@ -221,9 +221,9 @@ Public Class RptToDoList
         ' Wrapped text uses 15 px per line plus 5 px of padding at the bottom. One line takes 20
         ' px. For example, a three-line task takes 3 x 15 + 5 = 50 px.
         If IsLong Then
-            nY1 = 15 : intStiepnis = 5
+            nY1 = 15 : nBottomPadding = 5
         Else
-            nY1 = 20 : intStiepnis = 0
+            nY1 = 20 : nBottomPadding = 0
         End If
 
         RepSys.AddLine(LnX1, LnX1, CurY, CurY + nY1, "1")
@@ -256,16 +256,16 @@ Public Class RptToDoList
         Loop
 
         ' These short segments extend the column lines over the padding. The horizontal rule then
-        ' closes the row at CurY + nY1 + intStiepnis.
-        RepSys.AddLine(LnX1, LnX1, CurY + nY1, CurY + nY1 + intStiepnis, "1")
-        RepSys.AddLine(LnX2, LnX2, CurY + nY1, CurY + nY1 + intStiepnis, "1")
-        RepSys.AddLine(LnX3, LnX3, CurY + nY1, CurY + nY1 + intStiepnis, "1")
-        RepSys.AddLine(LnX4, LnX4, CurY + nY1, CurY + nY1 + intStiepnis, "1")
-        RepSys.AddLine(LnX5, LnX5, CurY + nY1, CurY + nY1 + intStiepnis, "1")
+        ' closes the row at CurY + nY1 + nBottomPadding.
+        RepSys.AddLine(LnX1, LnX1, CurY + nY1, CurY + nY1 + nBottomPadding, "1")
+        RepSys.AddLine(LnX2, LnX2, CurY + nY1, CurY + nY1 + nBottomPadding, "1")
+        RepSys.AddLine(LnX3, LnX3, CurY + nY1, CurY + nY1 + nBottomPadding, "1")
+        RepSys.AddLine(LnX4, LnX4, CurY + nY1, CurY + nY1 + nBottomPadding, "1")
+        RepSys.AddLine(LnX5, LnX5, CurY + nY1, CurY + nY1 + nBottomPadding, "1")
 
-        RepSys.AddLine(LnX1, LnX6, CurY + nY1 + intStiepnis, CurY + nY1 + intStiepnis, "1")
+        RepSys.AddLine(LnX1, LnX6, CurY + nY1 + nBottomPadding, CurY + nY1 + nBottomPadding, "1")
 
-        CurY = CurY + nY1 + intStiepnis
+        CurY = CurY + nY1 + nBottomPadding
 
     End Sub
 
@@ -274,16 +274,16 @@ Public Class RptToDoList
         ' Same layout rules as the day rows, with the extra Date column.
         CheckNewPage(False)
         Dim TextRowVer As Integer = 0
-        Dim intStiepnis As Integer
+        Dim nBottomPadding As Integer
         Dim strOper As String = ""
 
         strOper = Main.SplitString(CStr(rwTodo("TEXT")).Trim, 60)
         Dim IsLong As Boolean = strOper.Contains(Chr(13) + Chr(10))
         Dim nY1 As Integer
         If IsLong Then
-            nY1 = 15 : intStiepnis = 5
+            nY1 = 15 : nBottomPadding = 5
         Else
-            nY1 = 20 : intStiepnis = 0
+            nY1 = 20 : nBottomPadding = 0
         End If
 
         RepSys.AddLine(LnX1, LnX1, CurY, CurY + nY1, "1")
@@ -318,16 +318,16 @@ Public Class RptToDoList
             RepSys.AddText(DnX2, DnX2 + 500, CurY, strOper.Substring(TextRowVer), "L", "5")
         Loop
 
-        RepSys.AddLine(LnX1, LnX1, CurY + nY1, CurY + nY1 + intStiepnis, "1")
-        RepSys.AddLine(LnX2, LnX2, CurY + nY1, CurY + nY1 + intStiepnis, "1")
-        RepSys.AddLine(LnX3, LnX3, CurY + nY1, CurY + nY1 + intStiepnis, "1")
-        RepSys.AddLine(LnX4, LnX4, CurY + nY1, CurY + nY1 + intStiepnis, "1")
-        RepSys.AddLine(LnX5, LnX5, CurY + nY1, CurY + nY1 + intStiepnis, "1")
-        RepSys.AddLine(LnX6, LnX6, CurY + nY1, CurY + nY1 + intStiepnis, "1")
+        RepSys.AddLine(LnX1, LnX1, CurY + nY1, CurY + nY1 + nBottomPadding, "1")
+        RepSys.AddLine(LnX2, LnX2, CurY + nY1, CurY + nY1 + nBottomPadding, "1")
+        RepSys.AddLine(LnX3, LnX3, CurY + nY1, CurY + nY1 + nBottomPadding, "1")
+        RepSys.AddLine(LnX4, LnX4, CurY + nY1, CurY + nY1 + nBottomPadding, "1")
+        RepSys.AddLine(LnX5, LnX5, CurY + nY1, CurY + nY1 + nBottomPadding, "1")
+        RepSys.AddLine(LnX6, LnX6, CurY + nY1, CurY + nY1 + nBottomPadding, "1")
 
-        RepSys.AddLine(LnX1, LnX7, CurY + nY1 + intStiepnis, CurY + nY1 + intStiepnis, "1")
+        RepSys.AddLine(LnX1, LnX7, CurY + nY1 + nBottomPadding, CurY + nY1 + nBottomPadding, "1")
 
-        CurY = CurY + nY1 + intStiepnis
+        CurY = CurY + nY1 + nBottomPadding
     End Sub
 
 
