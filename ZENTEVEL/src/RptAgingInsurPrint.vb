@@ -146,29 +146,29 @@ Public Class RptAgingInsurPrint
 
       ' This suffix is appended to every nonzero balance cell in the row to mark secondary,
       ' tertiary or independent coverage. Any other Ownes value gets no suffix.
-      Dim ass As String = ""
+      Dim sCoverageSuffix As String = ""
       Select Case Insur.Patients(i).Ownes
-        Case CN_SECONDARY_2 : ass = " (S)"
-        Case CN_TERTIARY_6 : ass = " (T)"
-        Case CN_INDEPENDENT_7 : ass = " (I)"
+        Case CN_SECONDARY_2 : sCoverageSuffix = " (S)"
+        Case CN_TERTIARY_6 : sCoverageSuffix = " (T)"
+        Case CN_INDEPENDENT_7 : sCoverageSuffix = " (I)"
       End Select
 
       ' Zero balances are left blank and add nothing to the totals. Cells use the default
       ' ToString, while totals use "F" formatting.
       If Insur.Patients(i).Bal1Days <> 0 Then
-        RepSys.AddText(DnX5, LnX6 - 5, CurY + 2, Insur.Patients(i).Bal1Days.ToString + ass, "R", "5")
+        RepSys.AddText(DnX5, LnX6 - 5, CurY + 2, Insur.Patients(i).Bal1Days.ToString + sCoverageSuffix, "R", "5")
         bal1 += Insur.Patients(i).Bal1Days
       End If
       If Insur.Patients(i).Bal30Days <> 0 Then
-        RepSys.AddText(DnX6, LnX7 - 5, CurY + 2, Insur.Patients(i).Bal30Days.ToString + ass, "R", "5")
+        RepSys.AddText(DnX6, LnX7 - 5, CurY + 2, Insur.Patients(i).Bal30Days.ToString + sCoverageSuffix, "R", "5")
         bal30 += Insur.Patients(i).Bal30Days
       End If
       If Insur.Patients(i).Bal60Days <> 0 Then
-        RepSys.AddText(DnX7, LnX8 - 5, CurY + 2, Insur.Patients(i).Bal60Days.ToString + ass, "R", "5")
+        RepSys.AddText(DnX7, LnX8 - 5, CurY + 2, Insur.Patients(i).Bal60Days.ToString + sCoverageSuffix, "R", "5")
         bal60 += Insur.Patients(i).Bal60Days
       End If
       If Insur.Patients(i).Bal90Days <> 0 Then
-        RepSys.AddText(DnX8, LnX9 - 5, CurY + 2, Insur.Patients(i).Bal90Days.ToString + ass, "R", "5")
+        RepSys.AddText(DnX8, LnX9 - 5, CurY + 2, Insur.Patients(i).Bal90Days.ToString + sCoverageSuffix, "R", "5")
         bal90 += Insur.Patients(i).Bal90Days
       End If
       CurY += H
