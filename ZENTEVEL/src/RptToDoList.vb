@@ -298,7 +298,7 @@ Public Class RptToDoList
 
         ' IIf converts HIGH and DONE to Boolean, and both branches are evaluated, so DATEDONE is
         ' formatted even when DONE is false.
-        RepSys.AddText(DnX1, DnX1 + 70, CurY, Main.GetDateAsString224(rwTodo("DATE")).ToString, "L", "5")
+        RepSys.AddText(DnX1, DnX1 + 70, CurY, Main.GetDateAsString224(rwTodo("DATE")), "L", "5")
         RepSys.AddText(DnX3, DnX3 + 50, CurY, IIf(rwTodo("HIGH"), "High", "Low").ToString, "L", "5")
         RepSys.AddText(DnX4 - 2, DnX4 + 60, CurY, IIf(rwTodo("DONE"), "Done", "Not Done").ToString, "L", "5")
         RepSys.AddText(DnX5, DnX5 + 80, CurY, IIf(rwTodo("DONE"), Main.GetDateAsString224(rwTodo("DATEDONE")), "").ToString, "L", "5")
