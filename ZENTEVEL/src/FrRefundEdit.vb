@@ -111,7 +111,7 @@ Public Class FrRefundEdit
 
         ' This date is treated as unset and replaced with today.
         If CDate(rwCoPay("DATEREFUND")) = #12/30/1899# Then
-            rwCoPay("DATEREFUND") = CDate(Date.Today)
+            rwCoPay("DATEREFUND") = Date.Today
         End If
 
         TxDate.Value = CDate(rwCoPay("DATEREFUND"))
