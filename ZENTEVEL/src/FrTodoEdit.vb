@@ -667,7 +667,7 @@ Public Class FrTodoEdit
         ' Monthly 15 selects index 14, which holds "15". The range guard keeps an unset 0 or an
         ' out-of-range value from throwing on SelectedIndex.
         If rwTodoList.Monthly >= 1 AndAlso rwTodoList.Monthly <= CmMonth.Items.Count Then
-            CmMonth.SelectedIndex = CInt(rwTodoList.Monthly) - 1
+            CmMonth.SelectedIndex = rwTodoList.Monthly - 1
         End If
 
         ChDone.Checked = rwTodoList.TaskDone
