@@ -169,7 +169,7 @@ Public Class FrReportsSetup
         Dim i As Integer = CmSavedSettings.Value
         ' Values of 0 or below (the Default entry) are ignored.
         If i > 0 Then
-            r = MsgBox("Delete Report: " & s & " ?", CType(CStl(292), MsgBoxStyle), "Delete Settings")
+            r = MsgBox("Delete Report: " & s & " ?", CStl(292), "Delete Settings")
             If r = C_MB_YES Then
                 Main.DM.RepSet.DeleteRowById(i)
                 LoadCmSavedSettings()
