@@ -45,7 +45,7 @@ Public Class FrPatGroupEdit
                 rwGroup = DM.DiagGroup.GetRowById(CurID)
             Case 6
                 rwGroup = DM.ProcGroup.GetRowById(CurID)
-            Case 9
+            Case GroupKind.ProcPush
                 rwGroup = DM.ProcPush.GetRowById(CurID)
                 ' A push group's description is rebuilt from its procedure codes on save, so it is
                 ' not typed in.
@@ -85,7 +85,7 @@ Public Class FrPatGroupEdit
         If Trim$(TxCode.Text) = "" Then TxCode.Focus() : Exit Sub
         rwGroup("ID") = CurID
         rwGroup("CODE") = TxCode.Text
-        If GroupType = 9 Then
+        If GroupType = GroupKind.ProcPush Then
             ' NAME becomes the trimmed codes joined by ", ", e.g. "A1" and "B2" give "A1, B2". No
             ' codes gives "", and a Nothing result leaves NAME unchanged.
             Dim dv_tmp As DataView = DM.GetData("select CODE from PROCCODE WHERE ID IN(SELECT IDPROCCODE FROM PROCGRPITEMS WHERE IDPROCGRP=" & CurID.ToString & ")")
@@ -116,7 +116,7 @@ Public Class FrPatGroupEdit
                 CurID = DM.DiagGroup.SaveRowById(rwGroup, CurID)
             Case 6
                 CurID = DM.ProcGroup.SaveRowById(rwGroup, CurID)
-            Case 9
+            Case GroupKind.ProcPush
                 CurID = DM.ProcPush.SaveRowById(rwGroup, CurID)
         End Select
         DialogResult = DialogResult.OK

@@ -145,7 +145,7 @@ Public Class FrProcPush
         Dim FrEditGroup As FrPatGroupEdit
 
         intRet = CmPushGroups.Value
-        FrEditGroup = New FrPatGroupEdit(intRet, 9)
+        FrEditGroup = New FrPatGroupEdit(intRet, GroupKind.ProcPush)
         If FrEditGroup.ShowDialog() = DialogResult.OK Then
             CmPushGroups.ReloadData()
             CmPushGroups.Value = intRet

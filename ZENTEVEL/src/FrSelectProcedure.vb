@@ -46,7 +46,7 @@ Public Class FrSelectProcedure
     ''' </summary>
     Private Function LoadData() As Boolean
         'load data from db
-        If GroupType = 9 And Mode = C_ADD Then CurruntProcNum = DM.GetData("select * from PROCCODE WHERE ID IN(SELECT IDPROCCODE FROM PROCGRPITEMS WHERE IDPROCGRP=" & _
+        If GroupType = GroupKind.ProcPush And Mode = C_ADD Then CurruntProcNum = DM.GetData("select * from PROCCODE WHERE ID IN(SELECT IDPROCCODE FROM PROCGRPITEMS WHERE IDPROCGRP=" & _
                     IdGroup.ToString & ")").Count
         If Mode = C_ADD Then
             dvProcedures = DM.GetData("select * from PROCCODE WHERE ID NOT IN(SELECT IDPROCCODE FROM PROCGRPITEMS WHERE IDPROCGRP=" & _
@@ -115,7 +115,7 @@ Public Class FrSelectProcedure
     End Sub
     Private Sub SetControls()
         Dim LabHeight As Integer
-        If GroupType = 9 And Mode = C_ADD Then
+        If GroupType = GroupKind.ProcPush And Mode = C_ADD Then
             Label1.Visible = True
             If CurruntProcNum <> 0 Then
                 ' With 5 already in the group only one is left. When the group is empty the
@@ -150,7 +150,7 @@ Public Class FrSelectProcedure
             MessageBox.Show("Please select Procedure.", C_MED, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
-        If GroupType = 9 And Mode = C_ADD Then
+        If GroupType = GroupKind.ProcPush And Mode = C_ADD Then
             ' For group type 9 the group may hold at most 6 procedures in total, so with 4 already
             ' in it at most 2 more may be ticked.
             If c > (6 - CurruntProcNum) Then
