@@ -231,7 +231,7 @@ Public Class FrPaynAdjustment
         For Each r In dvClaims.Table.Rows
             r("_ISLASTSERV") = False
             ' 1/1/1900 is treated as no date and shown as an empty date mask.
-            If CDate(r("SERVFROM")) = #1/1/1900# Then
+            If CDate(r("SERVFROM")) = EMPTYDATE Then
                 r("_DOS") = "  /  /    "
             Else
                 r("_DOS") = CDate(r("SERVFROM")).ToString("MM/dd/yyyy")

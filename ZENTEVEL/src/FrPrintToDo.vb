@@ -58,7 +58,7 @@ Public Class FrPrintToDo
         Else
             TxDate.Enabled = False
             ' 1/1/1900 marks "no day date". BtOk refuses a day report while this value is present.
-            TxDate.Value = #1/1/1900#
+            TxDate.Value = EMPTYDATE
         End If
         If RbWeek.Checked Then
             CmWeek.Enabled = True
@@ -75,7 +75,7 @@ Public Class FrPrintToDo
         Params.IsDay = RbDay.Checked
         Params.IsWeek = RbWeek.Checked
         Params.DayDate = TxDate.Value
-        If Params.IsDay And (Params.DayDate = #1/1/1900#) Then
+        If Params.IsDay And (Params.DayDate = EMPTYDATE) Then
             TxDate.Focus()
             Exit Sub
         End If

@@ -124,8 +124,8 @@ Public Class FrRecall
 
         Else
             ' 1/1/1900 marks an empty date. Find does nothing until both recall dates are entered.
-            If TxFrom.Value = #1/1/1900# Then TxFrom.Focus() : Exit Sub
-            If TxTo.Value = #1/1/1900# Then TxTo.Focus() : Exit Sub
+            If TxFrom.Value = EMPTYDATE Then TxFrom.Focus() : Exit Sub
+            If TxTo.Value = EMPTYDATE Then TxTo.Focus() : Exit Sub
         End If
 
         Cursor = Cursors.WaitCursor
@@ -274,8 +274,8 @@ Public Class FrRecall
         RbRecall.Checked = False
         ' The recall range starts empty and the screen opens in last-visit mode, so the first
         ' search uses only the saved month and year.
-        TxFrom.Value = #1/1/1900#
-        TxTo.Value = #1/1/1900#
+        TxFrom.Value = EMPTYDATE
+        TxTo.Value = EMPTYDATE
         FindPatients()
 
         IsLoaded = True
