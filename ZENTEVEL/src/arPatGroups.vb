@@ -19,7 +19,7 @@ Public Class arPatGroups
     ' With zero or one group there is nothing to order.
     If Count < 2 Then Exit Sub
 
-    Dim Asd As arPatGroups.drPatGroup
+    Dim drSwap As arPatGroups.drPatGroup
     Dim i As Integer
     Dim Swapped As Boolean = True
 
@@ -33,10 +33,10 @@ Public Class arPatGroups
         ' Codes are compared as strings under the file's Option Compare setting, so "10" sorts
         ' before "9".
         If Me(i).Code > Me(i + 1).Code Then
-          Asd = Me(i)
+          drSwap = Me(i)
           Me(i) = Me(i + 1)
-          Me(i + 1) = Asd
-          Asd = Nothing
+          Me(i + 1) = drSwap
+          drSwap = Nothing
           Swapped = True
           Exit For
         End If

@@ -107,7 +107,7 @@ Public Class arPatients
 
     If Count < 2 Then Exit Sub
 
-    Dim Asd As arPatients.drPatient
+    Dim drSwap As arPatients.drPatient
     Dim i As Integer
     Dim Swapped As Boolean = True
 
@@ -120,10 +120,10 @@ Public Class arPatients
       For i = 0 To Count - 2
         ' Names are joined without a separator, so Li, Zoe compares as "LiZoe".
         If Me(i).LastName.Trim & Me(i).FirstName.Trim > Me(i + 1).LastName.Trim & Me(i + 1).FirstName.Trim Then
-          Asd = Me(i)
+          drSwap = Me(i)
           Me(i) = Me(i + 1)
-          Me(i + 1) = Asd
-          Asd = Nothing
+          Me(i + 1) = drSwap
+          drSwap = Nothing
           Swapped = True
           Exit For
         End If
