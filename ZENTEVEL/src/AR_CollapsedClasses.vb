@@ -112,16 +112,16 @@ Public Class arClaims
         Dim Claim As drClaim
 
         Dim I As Integer
-        Dim retValue As Boolean = True
-        While retValue
-            retValue = False
+        Dim Swapped As Boolean = True
+        While Swapped
+            Swapped = False
             For I = 0 To Count - 2
                 If Item(I).PatientFullName > Item(I + 1).PatientFullName Then
                     Claim = Item(I)
                     Item(I) = Item(I + 1)
                     Item(I + 1) = Claim
                     Claim = Nothing
-                    retValue = True
+                    Swapped = True
                     Exit For
                 End If
             Next I
@@ -252,16 +252,16 @@ Public Class arAPClaims
         Dim Ins As arPayers.drPayer
 
         Dim I As Integer
-        Dim retValue As Boolean = True
-        While retValue
-            retValue = False
+        Dim Swapped As Boolean = True
+        While Swapped
+            Swapped = False
             For I = 0 To InsTypes.Count - 2
                 If InsTypes(I).TypeName > InsTypes(I + 1).TypeName Then
                     Ins = InsTypes(I)
                     InsTypes(I) = InsTypes(I + 1)
                     InsTypes(I + 1) = Ins
                     Ins = Nothing
-                    retValue = True
+                    Swapped = True
                     Exit For
                 End If
             Next I
