@@ -290,10 +290,10 @@ Public Class arAPClaims
             InsTypes.AddPayer(Ins.Id, Ins.IdType, Ins.Code, Ins.Name, Ins.FullName)
             nIndex = InsTypes.Count - 1
         End If
-        InsTypes(nIndex).Paid_01_29 = InsTypes(nIndex).Paid_01_29 + CType(Ins.Paid_01_29, Decimal)
-        InsTypes(nIndex).Paid_30_59 = InsTypes(nIndex).Paid_30_59 + CType(Ins.Paid_30_59, Decimal)
-        InsTypes(nIndex).Paid_60_89 = InsTypes(nIndex).Paid_60_89 + CType(Ins.Paid_60_89, Decimal)
-        InsTypes(nIndex).Paid_90_XX = InsTypes(nIndex).Paid_90_XX + CType(Ins.Paid_90_XX, Decimal)
+        InsTypes(nIndex).Paid_01_29 = InsTypes(nIndex).Paid_01_29 + Ins.Paid_01_29
+        InsTypes(nIndex).Paid_30_59 = InsTypes(nIndex).Paid_30_59 + Ins.Paid_30_59
+        InsTypes(nIndex).Paid_60_89 = InsTypes(nIndex).Paid_60_89 + Ins.Paid_60_89
+        InsTypes(nIndex).Paid_90_XX = InsTypes(nIndex).Paid_90_XX + Ins.Paid_90_XX
 
     End Sub
 
