@@ -101,16 +101,16 @@ Public Class arFacs
         If Count() < 2 Then Exit Sub
         Dim tmpItem As drFac
         Dim i As Integer
-        Dim IsSorted As Boolean = True
-        While IsSorted
-            IsSorted = False
+        Dim Swapped As Boolean = True
+        While Swapped
+            Swapped = False
             For i = 0 To Count() - 2
                 If Item(i).Code > Item(i + 1).Code Then
                     tmpItem = Item(i)
                     Item(i) = Item(i + 1)
                     Item(i + 1) = tmpItem
                     tmpItem = Nothing
-                    IsSorted = True
+                    Swapped = True
                     Exit For
                 End If
             Next i

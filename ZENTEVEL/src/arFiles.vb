@@ -101,16 +101,16 @@ Public Class arFiles
         If Count() < 2 Then Exit Sub
         Dim tmpItem As drFile
         Dim i As Integer
-        Dim IsSorted As Boolean = True
-        While IsSorted
-            IsSorted = False
+        Dim Swapped As Boolean = True
+        While Swapped
+            Swapped = False
             For i = 0 To Count() - 2
                 If Item(i).Name > Item(i + 1).Name Then
                     tmpItem = Item(i)
                     Item(i) = Item(i + 1)
                     Item(i + 1) = tmpItem
                     tmpItem = Nothing
-                    IsSorted = True
+                    Swapped = True
                     Exit For
                 End If
             Next i

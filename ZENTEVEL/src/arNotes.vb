@@ -98,16 +98,16 @@ Public Class arNotes
         If Count() < 2 Then Exit Sub
         Dim X As drNote
         Dim i As Integer
-        Dim IsSorted As Boolean = True
-        While IsSorted
-            IsSorted = False
+        Dim Swapped As Boolean = True
+        While Swapped
+            Swapped = False
             For i = 0 To Count() - 2
                 If Item(i).Code > Item(i + 1).Code Then
                     X = Item(i)
                     Item(i) = Item(i + 1)
                     Item(i + 1) = X
                     X = Nothing
-                    IsSorted = True
+                    Swapped = True
                     Exit For
                 End If
             Next i
