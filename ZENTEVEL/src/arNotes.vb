@@ -96,17 +96,17 @@ Public Class arNotes
     ''' </summary>
     Public Sub Sort()
         If Count() < 2 Then Exit Sub
-        Dim X As drNote
+        Dim tmpItem As drNote
         Dim i As Integer
         Dim Swapped As Boolean = True
         While Swapped
             Swapped = False
             For i = 0 To Count() - 2
                 If Item(i).Code > Item(i + 1).Code Then
-                    X = Item(i)
+                    tmpItem = Item(i)
                     Item(i) = Item(i + 1)
-                    Item(i + 1) = X
-                    X = Nothing
+                    Item(i + 1) = tmpItem
+                    tmpItem = Nothing
                     Swapped = True
                     Exit For
                 End If
