@@ -202,11 +202,9 @@ Public Class arFacilities
         Public Claims As arClaims
 
         Public Function GetFullTitle() As String
-            Dim sTitle As String
             ' Joins with a single space even when Name is empty, so Code "C1" alone gives "C1
             ' ".
-            sTitle = Me.Code.Trim & " " & Me.Name.Trim
-            Return sTitle
+            Return Me.Code.Trim & " " & Me.Name.Trim
         End Function
 
     End Class
