@@ -116,7 +116,7 @@ Public Class arProviders
     ''' changed.
     ''' </summary>
     Public Sub Sort()
-        Dim cMin As drProvider
+        Dim drSwap As drProvider
         Dim i As Integer
 
         If Me.Count < 2 Then Return
@@ -127,12 +127,12 @@ Public Class arProviders
             bContinue = False
             For i = 0 To Me.Count - 2
                 If Me.Item(i).FullName > Me.Item(i + 1).FullName Then
-                    cMin = Me.Item(i)
+                    drSwap = Me.Item(i)
                     ' Setting an item through Item raises an ItemChanged event for that index,
                     ' once for each swap.
                     Me.Item(i) = Item(i + 1)
-                    Me.Item(i + 1) = cMin
-                    cMin = Nothing
+                    Me.Item(i + 1) = drSwap
+                    drSwap = Nothing
                     bContinue = True
                     Exit For
                 End If

@@ -105,7 +105,7 @@ Public Class arUbCodes
     ''' grids is not changed.
     ''' </summary>
     Public Sub Sort()
-        Dim cMin As drUBCode
+        Dim drSwap As drUBCode
         Dim i As Integer
 
         If Me.Count < 2 Then Return
@@ -116,10 +116,10 @@ Public Class arUbCodes
             bContinue = False
             For i = 0 To Me.Count - 2
                 If Me.Item(i).Code > Me.Item(i + 1).Code Then
-                    cMin = Me.Item(i)
+                    drSwap = Me.Item(i)
                     Me.Item(i) = Item(i + 1)
-                    Me.Item(i + 1) = cMin
-                    cMin = Nothing
+                    Me.Item(i + 1) = drSwap
+                    drSwap = Nothing
                     bContinue = True
                     Exit For
                 End If
