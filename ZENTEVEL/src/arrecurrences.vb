@@ -208,7 +208,7 @@ Public Class arRecurrences : Inherits CollectionBase
         Dim d As Date = r.RangeFr
         Dim nNextStartWeek As Date
         Dim iCell, iWeek, AllowedWeek As Integer
-        Dim bHasFirstSunday As Boolean = False
+        Dim bHasBooked As Boolean = False
         Dim bIsWorkDay, bCanSave As Boolean
         Dim i As Integer
         SavedSchedules = 0
@@ -249,10 +249,10 @@ Public Class arRecurrences : Inherits CollectionBase
                 End If
                 If r.IsWeekly Then
                     nNextStartWeek = d.AddDays(1)       ' formally
-                    ' bHasFirstSunday turns true at the first booking, so weeks are skipped only
+                    ' bHasBooked turns true at the first booking, so weeks are skipped only
                     ' after something is booked. If GetWeekNumber gives the next Sunday iWeek + 1,
                     ' Recur 1 skips nothing and Recur 2 jumps one extra week.
-                    If bHasFirstSunday AndAlso nNextStartWeek.DayOfWeek = DayOfWeek.Sunday Then
+                    If bHasBooked AndAlso nNextStartWeek.DayOfWeek = DayOfWeek.Sunday Then
                         ' this works for Sunday only, since ach week has 1 sunday
                         While GetWeekNumber(nNextStartWeek) < iWeek + r.Recur
                             nNextStartWeek = nNextStartWeek.AddDays(7)
@@ -270,7 +270,7 @@ Public Class arRecurrences : Inherits CollectionBase
                 End If
                 If r.IsWeekly Then
                     nNextStartWeek = d.AddDays(1)       ' formally
-                    If bHasFirstSunday AndAlso nNextStartWeek.DayOfWeek = DayOfWeek.Sunday Then
+                    If bHasBooked AndAlso nNextStartWeek.DayOfWeek = DayOfWeek.Sunday Then
                         ' this works for Sunday only, since ach week has 1 sunday
                         While GetWeekNumber(nNextStartWeek) < iWeek + r.Recur
                             nNextStartWeek = nNextStartWeek.AddDays(7)
@@ -288,7 +288,7 @@ Public Class arRecurrences : Inherits CollectionBase
                 End If
                 If r.IsWeekly Then
                     nNextStartWeek = d.AddDays(1)       ' formally
-                    If bHasFirstSunday AndAlso nNextStartWeek.DayOfWeek = DayOfWeek.Sunday Then
+                    If bHasBooked AndAlso nNextStartWeek.DayOfWeek = DayOfWeek.Sunday Then
                         ' this works for Sunday only, since ach week has 1 sunday
                         While GetWeekNumber(nNextStartWeek) < iWeek + r.Recur
                             nNextStartWeek = nNextStartWeek.AddDays(7)
@@ -326,7 +326,7 @@ Public Class arRecurrences : Inherits CollectionBase
                     If bIsWorkDay Then
                         ' This flag also means at least one slot was booked, which suppresses the
                         ' not-found message.
-                        bHasFirstSunday = True
+                        bHasBooked = True
                         _Save(ProvDay, r, d)
                         SavedSchedules += 1
                     End If
@@ -351,7 +351,7 @@ Public Class arRecurrences : Inherits CollectionBase
         Loop
 
         ' Also shown when the user cancels at the first booked slot, because nothing was booked.
-        If Not bHasFirstSunday Then MsgBox("Free time slot not found!", MsgBoxStyle.Exclamation, C_ZENTEVEL)
+        If Not bHasBooked Then MsgBox("Free time slot not found!", MsgBoxStyle.Exclamation, C_ZENTEVEL)
 
     End Sub
 
