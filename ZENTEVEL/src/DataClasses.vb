@@ -196,9 +196,7 @@ Public Class spCmbProcCode
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim vDv As DataView
-        vDv = DM.ProcCode.GetDataView
-        Return vDv
+        Return DM.ProcCode.GetDataView
     End Function
 
 #End Region
@@ -269,10 +267,7 @@ Public Class spCmbProcGroup
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim vDv As DataView
-        vDv = DM.ProcGroup.GetDataView
-
-        Return vDv
+        Return DM.ProcGroup.GetDataView
     End Function
 
     Sub ProcGroupChanged(ByVal type As ProcGroups.DataChangeType, ByVal rowid As Integer)
@@ -372,9 +367,7 @@ Public Class spCmbProcPush
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim vDv As DataView
-        vDv = DM.ProcPush.GetDataView
-        Return vDv
+        Return DM.ProcPush.GetDataView
     End Function
 
     Sub ProcPushChanged(ByVal type As ProcPush.DataChangeType, ByVal rowid As Integer)
@@ -533,10 +526,7 @@ Public Class spCmbProvider2
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim vDv As DataView
-        vDv = DM.GetData("select ID,CODE,alltrim(LASTNAME)+', '+alltrim(FIRSTNAME) as FULLNAME,PROVIDER from PHYS where PROVIDER and ID" + SC.GetUserFilterIn + " order by CODE")
-
-        Return vDv
+        Return DM.GetData("select ID,CODE,alltrim(LASTNAME)+', '+alltrim(FIRSTNAME) as FULLNAME,PROVIDER from PHYS where PROVIDER and ID" + SC.GetUserFilterIn + " order by CODE")
     End Function
 
     ''' <summary>
@@ -640,10 +630,7 @@ Public Class spCmbProvider3
     ''' [CODE].
     ''' </summary>
     Protected Overrides Function LoadData() As DataView
-        Dim vDv As DataView
-        vDv = DM.GetData("select ID,CODE, alltrim(LASTNAME)+ ', ' + alltrim(FIRSTNAME) as FULLNAME, PROVIDER from PHYS where PROVIDER and ID" + SC.GetUserFilterIn)
-
-        Return vDv
+        Return DM.GetData("select ID,CODE, alltrim(LASTNAME)+ ', ' + alltrim(FIRSTNAME) as FULLNAME, PROVIDER from PHYS where PROVIDER and ID" + SC.GetUserFilterIn)
     End Function
 #End Region
 End Class
@@ -713,9 +700,7 @@ Public Class spCmbProvNPI
 
     End Sub
     Protected Overrides Function LoadData() As DataView
-        Dim vDv As DataView
-        vDv = DM.ProvNPI.GetDataView
-        Return vDv
+        Return DM.ProvNPI.GetDataView
     End Function
 #End Region
 End Class
@@ -760,8 +745,7 @@ Public Class spCmbReferring
     Protected Overrides Function LoadData() As DataView
         ' padr pads the trimmed "LASTNAME, FIRSTNAME" to a fixed 60 characters, so every NAME
         ' value has the same length.
-        Dim vDv As DataView = DM.GetData("select ID, CODE, padr(alltrim(LASTNAME)+', '+alltrim(FIRSTNAME),60) as NAME from PHYS where PROVREF order by CODE")
-        Return vDv
+        Return DM.GetData("select ID, CODE, padr(alltrim(LASTNAME)+', '+alltrim(FIRSTNAME),60) as NAME from PHYS where PROVREF order by CODE")
     End Function
 
     ''' <summary>
@@ -880,9 +864,7 @@ Public Class spCmbReleation
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim vDv As DataView
-        vDv = DM.PatIns.GetDataView
-        Return vDv
+        Return DM.PatIns.GetDataView
     End Function
 #End Region
 End Class
@@ -949,9 +931,7 @@ Public Class spCmbServPl
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim vDv As DataView
-        vDv = DM.ServPl.GetDataView
-        Return vDv
+        Return DM.ServPl.GetDataView
     End Function
 
 #End Region
@@ -1019,9 +999,7 @@ Public Class spCmbServTp
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim vDv As DataView
-        vDv = DM.ServTp.GetDataView
-        Return vDv
+        Return DM.ServTp.GetDataView
     End Function
 #End Region
 End Class
@@ -1088,9 +1066,7 @@ Public Class spCmbStates
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim vDv As DataView
-        vDv = DM.States.GetDataView
-        Return vDv
+        Return DM.States.GetDataView
     End Function
 #End Region
 End Class
@@ -1153,10 +1129,7 @@ Public Class spCmbUBCodes
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim vDv As DataView
-        vDv = DM.UBCodes.GetDataView
-
-        Return vDv
+        Return DM.UBCodes.GetDataView
     End Function
 
 #End Region
@@ -1217,9 +1190,7 @@ Public Class spCmbUBRevs
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim vDv As DataView
-        vDv = DM.UBRevs.GetDataView
-        Return vDv
+        Return DM.UBRevs.GetDataView
     End Function
 #End Region
 End Class
