@@ -104,24 +104,24 @@ Public Class spCmbPriorAut
     ''' The result is always 0.
     ''' </summary>
     Protected Overrides Function OnEditItemSelected() As Int32
-        Dim vFrom As FrPriorAut
+        Dim vFrm As FrPriorAut
         ' The name is read afresh each time, so the form gets the patient's current name.
         GetPatientFullName()
-        vFrom = New FrPriorAut(IdPatient, PatientFullName)
+        vFrm = New FrPriorAut(IdPatient, PatientFullName)
 
-        RF.RunModal(vFrom)
+        RF.RunModal(vFrm)
 
         ' The reload has to come before Value is set, so the newly added ID is already among the
         ' rows when it is selected.
         ReLoadData()
 
-        If vFrom.IsAddedNewPriorForPatient AndAlso vFrom.IdAddedNewPriorForPatient > 0 Then
-            Value = vFrom.IdAddedNewPriorForPatient
+        If vFrm.IsAddedNewPriorForPatient AndAlso vFrm.IdAddedNewPriorForPatient > 0 Then
+            Value = vFrm.IdAddedNewPriorForPatient
         End If
 
         ' The form is disposed only after its IsAddedNewPriorForPatient and
         ' IdAddedNewPriorForPatient results have been read.
-        vFrom.Dispose()
+        vFrm.Dispose()
         Return 0
 
     End Function
