@@ -6,7 +6,7 @@
 Public Class rwDayAdj
     Public Id As Integer
     Public IdProv As Integer
-    Public DayDate As DateTime = New DateTime(599264352000000000)
+    Public DayDate As DateTime = #12/30/1899#
     Public WorkingMinutesPerDay As Integer = 0
     Public BreakMinutesPerDay As Integer = 0
     Public IsNew As Boolean = False

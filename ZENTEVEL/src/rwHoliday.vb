@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class rwHoliday
     Public Id As Integer = 0
-    Public HolDate As DateTime = New DateTime(599264352000000000)
+    Public HolDate As DateTime = #12/30/1899#
     Public HolDay As Integer = 0
     Public Name As String = ""
     Public NameOrig As String = ""

@@ -3,7 +3,7 @@
 ''' hours.
 ''' </summary>
 Public Class rwProvTTOneDay
-    Public DayDate As DateTime = New DateTime(599264352000000000)
+    Public DayDate As DateTime = #12/30/1899#
 
     Public WorkingMinutesPerDay As Integer = 0
     Public IsDayOff As Boolean = False
