@@ -9,12 +9,12 @@ Public Class FrClaimsUB04Edit6Tran
 
     Private Dp As ZENTEVEL.dp6ServLines
 
-    Private ProcDollars1 As Decimal = CDec(0)
-    Private ProcDollars2 As Decimal = CDec(0)
-    Private ProcDollars3 As Decimal = CDec(0)
-    Private ProcDollars4 As Decimal = CDec(0)
-    Private ProcDollars5 As Decimal = CDec(0)
-    Private ProcDollars6 As Decimal = CDec(0)
+    Private ProcDollars1 As Decimal = 0
+    Private ProcDollars2 As Decimal = 0
+    Private ProcDollars3 As Decimal = 0
+    Private ProcDollars4 As Decimal = 0
+    Private ProcDollars5 As Decimal = 0
+    Private ProcDollars6 As Decimal = 0
 
     Private ProcIsDollars1 As Boolean = False
     Private ProcIsDollars2 As Boolean = False
@@ -528,15 +528,15 @@ Public Class FrClaimsUB04Edit6Tran
 
         Dim nBalance As Decimal
 
-        nBalance = CDec(0)
+        nBalance = 0
 
         ' All six lines are summed, including lines disabled by MaxTrans.
-        nBalance = CDec(nBalance + TxDollars1.Value)
-        nBalance = CDec(nBalance + TxDollars2.Value)
-        nBalance = CDec(nBalance + TxDollars3.Value)
-        nBalance = CDec(nBalance + TxDollars4.Value)
-        nBalance = CDec(nBalance + TxDollars5.Value)
-        nBalance = CDec(nBalance + TxDollars6.Value)
+        nBalance = nBalance + TxDollars1.Value
+        nBalance = nBalance + TxDollars2.Value
+        nBalance = nBalance + TxDollars3.Value
+        nBalance = nBalance + TxDollars4.Value
+        nBalance = nBalance + TxDollars5.Value
+        nBalance = nBalance + TxDollars6.Value
 
         ' The total goes to Text, not Value, as formatted currency. For example, 120.5 and 1234 on
         ' two lines give "$1,354.50".

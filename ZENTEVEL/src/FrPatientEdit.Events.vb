@@ -366,7 +366,7 @@ Partial Public Class FrPatientEdit
         Private Sub BtPrint1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtRptSuperBill.Click
             If IsInstalledPrinters() Then
                 WaitShow()
-                Dim FrNewReport As New FrSuperBill(CInt(IdPatient), False)
+                Dim FrNewReport As New FrSuperBill(IdPatient, False)
                 RF.Run(FrNewReport)
             End If
         End Sub
@@ -399,11 +399,11 @@ Partial Public Class FrPatientEdit
                 End If
 
                 If LsIsClaimUB04 Then
-                    Dim FrClaim As New FrClaimUB04Edit(0, CInt(IdPatient))
+                    Dim FrClaim As New FrClaimUB04Edit(0, IdPatient)
                     RF.Run(FrClaim)
                     FrClaim = Nothing
                 Else
-                    Dim FrClaim As New FrClaimEdit(0, CInt(IdPatient))
+                    Dim FrClaim As New FrClaimEdit(0, IdPatient)
                     RF.Run(FrClaim)
                     FrClaim = Nothing
                 End If
@@ -435,11 +435,11 @@ Partial Public Class FrPatientEdit
                     Return
                 End If
                 If LsIsClaimUB04 Then
-                    Dim FrClaim As New FrClaimUB04Edit(0, CInt(IdPatient))
+                    Dim FrClaim As New FrClaimUB04Edit(0, IdPatient)
                     RF.Run(FrClaim)
                     FrClaim = Nothing
                 Else
-                    Dim FrClaim As New FrClaimEdit(0, CInt(IdPatient))
+                    Dim FrClaim As New FrClaimEdit(0, IdPatient)
                     RF.Run(FrClaim)
                     FrClaim = Nothing
                 End If
@@ -454,7 +454,7 @@ Partial Public Class FrPatientEdit
             ' Payments belong to a saved patient, so nothing opens without an id.
             If IdPatient < 1 Then Return
             WaitShow()
-            Dim FrNewReport As New FrPatPaynAdj(CInt(IdPatient))
+            Dim FrNewReport As New FrPatPaynAdj(IdPatient)
             RF.Run(FrNewReport)
             FrNewReport = Nothing
         End Sub
@@ -463,7 +463,7 @@ Partial Public Class FrPatientEdit
             If IdPatient < 1 Then Return
             WaitShow()
             SavePatientDefauls()
-            Dim FrNewReport As New FrClaims(CInt(IdPatient), DM.Patient.GetFullName(rwPatient1), False)
+            Dim FrNewReport As New FrClaims(IdPatient, DM.Patient.GetFullName(rwPatient1), False)
             RF.Run(FrNewReport)
             FrNewReport = Nothing
         End Sub
@@ -471,7 +471,7 @@ Partial Public Class FrPatientEdit
         Private Sub BtTransactions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtTransactions.Click
             If IdPatient < 1 Then Return
             WaitShow()
-            Dim OFrClaimsTransac As New FrTransactionsClaims(CInt(IdPatient), rwPatient1)
+            Dim OFrClaimsTransac As New FrTransactionsClaims(IdPatient, rwPatient1)
             RF.Run(OFrClaimsTransac)
         End Sub
 
@@ -812,7 +812,7 @@ Partial Public Class FrPatientEdit
 
             ' The new document gets its id from PK before the insert.
             iId = PK.GetNewId()
-            DM.PatDocs.Insert(iId, CInt(IdPatient), 0, 0, FrGetDocFile1.TxType.Text.Trim, FrGetDocFile1.TxFile.Text.Trim)
+            DM.PatDocs.Insert(iId, IdPatient, 0, 0, FrGetDocFile1.TxType.Text.Trim, FrGetDocFile1.TxFile.Text.Trim)
             ReLoadDocs()
             FrGetDocFile1.Dispose()
             FrGetDocFile1 = Nothing
@@ -862,7 +862,7 @@ Partial Public Class FrPatientEdit
             ' With the partner setting the notes go to the partner application instead of the
             ' notes screen.
             If SI.IsPart Then
-                Dim OPartNotes = New PartNotes(CInt(IdPatient))
+                Dim OPartNotes = New PartNotes(IdPatient)
                 If OPartNotes.Save Then
                     If OPartNotes.RunPartnerApp() Then
                         ' nothing
@@ -871,7 +871,7 @@ Partial Public Class FrPatientEdit
                 OPartNotes = Nothing
             Else
                 WaitShow()
-                Dim FrNotes As New FrNotes(CInt(IdPatient), DM.Patient.GetFullName(rwPatient1))
+                Dim FrNotes As New FrNotes(IdPatient, DM.Patient.GetFullName(rwPatient1))
                 RF.Run(FrNotes)
                 FrNotes = Nothing
             End If
