@@ -133,7 +133,7 @@ Partial Public Class FrPatientEdit
             rwPatient2 = DM.Patient.GetRowById2(IdPatient)
         End If
 
-        Me.GetPatData()
+        Me.ShowPatientBalances()
 
         tbClosedClaims = Nothing
         tbClosedClaims = New DataTable("CLOSEDCLAIMS")

@@ -587,7 +587,7 @@ Partial Public Class FrPatientEdit
 		If Not ROW Is Nothing Then Return True Else Return False
 	End Function
 
-	Private Function GetPatData() As Decimal	' розрахунок суми боргу	
+	Private Function ShowPatientBalances() As Decimal	' розрахунок суми боргу	
 		Dim amt As Decimal
 
 		Dim tc, pa, bal, du As Decimal
