@@ -107,7 +107,7 @@ Partial Public Class FrPatientEdit
 			' from the grid, and they decide whether a replacement insurance of the same type must
 			' be added first.
 			If ROW("_ACTIVE").ToString.Trim.Equals("NO") And (Not InsType.Equals("Independent") Or Not InsType.Equals("Tertiary")) Then '-------------------
-				Dim j, jj, jjj As Integer
+				Dim nActiveSecondary, nActiveTertiary, nActivePrimary As Integer
 				Dim insuTypeOutside, sActive As String
 				'проверяем  чтобы страхование должно быть одним активным 
 				For I = 0 To cnt - 1
@@ -115,16 +115,16 @@ Partial Public Class FrPatientEdit
 					sActive = GrInsurance.Item(I, 5).ToString.Trim
 
 					If insuTypeOutside.Equals("Secondary") And sActive.Equals("YES") Then
-						j += 1
+						nActiveSecondary += 1
 					ElseIf insuTypeOutside.Equals("Tertiary") And sActive.Equals("YES") Then
-						jj += 1
+						nActiveTertiary += 1
 					ElseIf insuTypeOutside.Equals("Primary") And sActive.Equals("YES") Then
-						jjj += 1
+						nActivePrimary += 1
 					End If
 				Next I
 
 				' проверка делется чтобы тертириальное страхование могло быть активным (YES) только если есть  - серуарное 
-				If jj > 0 And InsType.Equals("Secondary") And j < 1 Then
+				If nActiveTertiary > 0 And InsType.Equals("Secondary") And nActiveSecondary < 1 Then
 					MsgBox("You Must create an active " & InsType & " Insurance", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Main.C_MED)
 					ROW("_ACTIVE") = "YES"
 					Me.AddInsurance(True, InsType)
@@ -135,7 +135,7 @@ Partial Public Class FrPatientEdit
 					End If
 
 					' проверка делется чтобы серуарное страхование могло быть активным (YES) только если есть  - первичное
-				ElseIf j > 0 And InsType.Equals("Primary") And jjj < 1 Then
+				ElseIf nActiveSecondary > 0 And InsType.Equals("Primary") And nActivePrimary < 1 Then
 					MsgBox("You Must create an active " & InsType & " Insurance", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Main.C_MED)
 					ROW("_ACTIVE") = "YES"
 					Me.AddInsurance(True, InsType)
