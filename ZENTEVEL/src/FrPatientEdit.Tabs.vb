@@ -19,13 +19,13 @@ Partial Public Class FrPatientEdit
 				Main.WaitShow()
 
 				If ISub04 Then
-					Dim bf As New FrClaimUB04Edit(idcl)
-					Main.RF.Run(bf)
-					bf = Nothing
+					Dim frUB04Claim As New FrClaimUB04Edit(idcl)
+					Main.RF.Run(frUB04Claim)
+					frUB04Claim = Nothing
 				Else
-					Dim bfg As New FrClaimEdit(idcl)
-					Main.RF.Run(bfg)
-					bfg = Nothing
+					Dim frClaim As New FrClaimEdit(idcl)
+					Main.RF.Run(frClaim)
+					frClaim = Nothing
 				End If
 
 				' This is set whether or not the claim editor saved anything.
