@@ -17,7 +17,7 @@ Partial Public Class FrClaimEdit
         CmReferring.ReloadData()
         CmSupervising.ReloadData()
         ' Taken after CmProvider is reloaded, so it reflects the provider selected after loading.
-        IsRendAsProv = CmProvider.Value
+        IdProviderOnLoad = CmProvider.Value
 
         CmCondition.Items.Clear()
         CmCondition.Items.Add("")

@@ -120,7 +120,7 @@ Partial Public Class FrClaimEdit
         rwClaims("BOX19") = TxBox19.Text
         rwClaims("ISXRAYS") = ChXRays.Checked
 
-        If CmProvider.Value = IsRendAsProv Then
+        If CmProvider.Value = IdProviderOnLoad Then
             rwClaims("ISRENASPRO") = True
         Else
             rwClaims("ISRENASPRO") = False

@@ -105,7 +105,7 @@ Partial Public Class FrClaimEdit
     Friend WithEvents BsLabel13 As BsLabel
     Friend WithEvents TxBox19 As bsTextbox
     Friend WithEvents BsLabel14 As BsLabel
-    Private IsRendAsProv As Integer
+    Private IdProviderOnLoad As Integer
     Friend WithEvents DataGridTableStyle20 As System.Windows.Forms.DataGridTableStyle
     Friend WithEvents BsLabel1 As BsLabel
     Friend WithEvents ChXRays As System.Windows.Forms.CheckBox
