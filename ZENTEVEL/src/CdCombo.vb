@@ -51,8 +51,7 @@ Public Class spCmbDiagGroup
     ''' Requires Main.DM to be set.
     ''' </summary>
     Protected Overrides Function LoadData() As DataView
-        Dim dat As DataView = Main.DM.DiagGroup.GetDataView
-        Return dat
+        Return Main.DM.DiagGroup.GetDataView
     End Function
 
     ''' <summary>
@@ -239,8 +238,7 @@ Public Class spCmbEmploymentStatus
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim dat As DataView = Main.DM.EmplStat.GetDataView
-        Return dat
+        Return Main.DM.EmplStat.GetDataView
     End Function
 
 
@@ -290,8 +288,7 @@ Public Class spCmbFacility
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim dat As DataView = Main.DM.Facility.GetDataView
-        Return dat
+        Return Main.DM.Facility.GetDataView
     End Function
 
 
@@ -375,8 +372,7 @@ Public Class spCmbFacility2
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim dat As DataView = Main.DM.Facility.GetDataView
-        Return dat
+        Return Main.DM.Facility.GetDataView
     End Function
 
 
@@ -453,7 +449,7 @@ Public Class spCmbFeeRates
         ' A blank or all-space label falls back to the slot number; a RATE3 of "  " shows as "3".
         If name.Length = 0 Then name = "1"
         dr = dt.NewRow
-        dr.Item("ID") = CInt(1)
+        dr.Item("ID") = 1
         dr.Item("ORDER") = "1"
         dr.Item("NAME") = name
         dt.Rows.Add(dr)
@@ -461,7 +457,7 @@ Public Class spCmbFeeRates
         name = CStr(dvs.Table.Rows(0).Item("RATE2")).Trim
         If name.Length = 0 Then name = "2"
         dr = dt.NewRow
-        dr.Item("ID") = CInt(2)
+        dr.Item("ID") = 2
         dr.Item("ORDER") = "2"
         dr.Item("NAME") = name
         dt.Rows.Add(dr)
@@ -469,7 +465,7 @@ Public Class spCmbFeeRates
         name = CStr(dvs.Table.Rows(0).Item("RATE3")).Trim
         If name.Length = 0 Then name = "3"
         dr = dt.NewRow
-        dr.Item("ID") = CInt(3)
+        dr.Item("ID") = 3
         dr.Item("ORDER") = "3"
         dr.Item("NAME") = name
         dt.Rows.Add(dr)
@@ -477,7 +473,7 @@ Public Class spCmbFeeRates
         name = CStr(dvs.Table.Rows(0).Item("RATE4")).Trim
         If name.Length = 0 Then name = "4"
         dr = dt.NewRow
-        dr.Item("ID") = CInt(4)
+        dr.Item("ID") = 4
         dr.Item("ORDER") = "4"
         dr.Item("NAME") = name
         dt.Rows.Add(dr)
@@ -485,7 +481,7 @@ Public Class spCmbFeeRates
         name = CStr(dvs.Table.Rows(0).Item("RATE5")).Trim
         If name.Length = 0 Then name = "5"
         dr = dt.NewRow
-        dr.Item("ID") = CInt(5)
+        dr.Item("ID") = 5
         dr.Item("ORDER") = "5"
         dr.Item("NAME") = name
         dt.Rows.Add(dr)
@@ -606,8 +602,7 @@ Public Class spCmbInsType
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim dat As DataView = Main.DM.InsType.GetDataView
-        Return dat
+        Return Main.DM.InsType.GetDataView
     End Function
 
 
@@ -646,8 +641,7 @@ Public Class spCmbInsurance
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim dat As DataView = Main.DM.Insur.GetDataView
-        Return dat
+        Return Main.DM.Insur.GetDataView
     End Function
 
 
@@ -794,8 +788,7 @@ Public Class spCmbInsurance2
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim dat As DataView = Main.DM.Insur.GetDataView
-        Return dat
+        Return Main.DM.Insur.GetDataView
     End Function
 
     <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden), System.ComponentModel.Browsable(True)> Public Shadows ReadOnly Property DropDownStyle() As ComboBoxStyle
