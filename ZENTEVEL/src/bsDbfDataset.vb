@@ -95,8 +95,7 @@ Public Class bsDbfDataset
     Return True
   End Function
   Public Function GetRowsCount() As Integer
-    Dim nCount As Integer = DM.GetDataCount("select count(ID) from " & TableName)
-    Return nCount
+    Return DM.GetDataCount("select count(ID) from " & TableName)
   End Function
   Public Function FillFieldByID(ByVal ColForFill As String, _
             ByVal ColDictValue As String, _
@@ -261,8 +260,7 @@ Public Class bsDbfDataset
     If rw Is Nothing Then
       Return ""
     Else
-      Dim sName As String = CStr(rw.Item("CODE")).Trim & " " & CStr(rw.Item("NAME")).Trim
-      Return sName
+      Return CStr(rw.Item("CODE")).Trim & " " & CStr(rw.Item("NAME")).Trim
     End If
   End Function
   Public Function GetFullNameById(ByVal Id As Integer) As String
@@ -309,8 +307,7 @@ Public Class bsDbfDataset
     If rw Is Nothing Then
       Return ""
     Else
-      Dim sName As String = CStr(rw.Item("NAME"))
-      Return sName
+      Return CStr(rw.Item("NAME"))
     End If
   End Function
 
