@@ -37,20 +37,17 @@ Public Class bsDbfDatasetMedicare
 	End Function
 
 	Public Function GetRowsCount() As Integer
-		Dim i As Integer = DM.GetDataCount("select count(ID) from MEDICARE")
-		Return i
+		Return DM.GetDataCount("select count(ID) from MEDICARE")
 	End Function
 
 	'Retrieve dataview
 	Public Function GetDataView() As DataView
 		' Rows come back sorted by CODE.
-		Dim dv As DataView = DM.GetData("select * from MEDICARE order by CODE")
-		Return dv
+		Return DM.GetData("select * from MEDICARE order by CODE")
 	End Function
 
 	'Retrieve datarow by id
 	Public Function GetRowById(ByVal CurId As Integer) As DataRow
-		Dim row As DataRow = Nothing
-		Return row
+		Return Nothing
 	End Function
 End Class
