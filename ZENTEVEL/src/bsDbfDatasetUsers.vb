@@ -122,8 +122,7 @@ Public Class bsDbfDatasetUsers
         Return ResRw
     End Function
     Public Function GetUsers() As arUsers
-        Dim users As arUsers = New arUsers
-        Return users
+        Return New arUsers
     End Function
 
     Public Overloads Function GetDataView() As DataView
