@@ -179,8 +179,7 @@ Imports System.ComponentModel
             ss = DM.Patient.GetFullName(dr).ToUpper.Trim
             If String.Compare(ss, 0, sFullName, 0, sFullName.Length, True) = 0 Then
                 TempPAN = dr("PAN")
-                Dim n As Integer = CInt(dr("ID"))
-                Return n
+                Return CInt(dr("ID"))
             End If
         Next i
         Return -1
