@@ -439,7 +439,7 @@ Public Class bsMultilineDataGrid
 			If Alignment = HorizontalAlignment.Right Then
 				' For example, with bounds.Right at 200 and a measured width of 50, the text
 				' starts at x = 149.
-				Dim textWidth As Integer = Main.GetStringLengthForPrint(CType(label, String), Me.DataGridTableStyle.DataGrid.Font)
+				Dim textWidth As Integer = Main.GetStringLengthForPrint(label, Me.DataGridTableStyle.DataGrid.Font)
 				text_x = bounds.Right - textWidth - 1
 			Else
 				text_x = (bounds.X) + 1
@@ -450,14 +450,14 @@ Public Class bsMultilineDataGrid
 			If bFirstRow Then
 				If Me.DataGridTableStyle.DataGrid.CurrentRowIndex = rowNum Then
 					Using oSelForeBrush As New SolidBrush(Me.DataGridTableStyle.SelectionForeColor)
-						g.DrawString(CType(label, String), Me.DataGridTableStyle.DataGrid.Font, oSelForeBrush, text_x, bounds.Y + 2)
+						g.DrawString(label, Me.DataGridTableStyle.DataGrid.Font, oSelForeBrush, text_x, bounds.Y + 2)
 					End Using
 				Else
-					g.DrawString(CType(label, String), Me.DataGridTableStyle.DataGrid.Font, foreBrush, text_x, bounds.Y + 2)
+					g.DrawString(label, Me.DataGridTableStyle.DataGrid.Font, foreBrush, text_x, bounds.Y + 2)
 				End If
 			Else
 				If Me.DataGridTableStyle.DataGrid.IsSelected(rowNum) Then
-					g.DrawString(CType(label, String), Me.DataGridTableStyle.DataGrid.Font, Brushes.Gray, text_x, bounds.Y + 2)
+					g.DrawString(label, Me.DataGridTableStyle.DataGrid.Font, Brushes.Gray, text_x, bounds.Y + 2)
 
 					' Left and right edges are drawn only in the first and last visible columns.
 					' Together with the bottom edge on the last row, they outline the selected
@@ -477,7 +477,7 @@ Public Class bsMultilineDataGrid
 	                    g.DrawLine(PN.PnDataGridTableStyleSelectionBackColor, bounds.Left, bounds.Bottom - 2, bounds.Right, bounds.Bottom - 2)
 					End If
 				Else
-					g.DrawString(CType(label, String), Me.DataGridTableStyle.DataGrid.Font, Brushes.Gray, text_x, bounds.Y + 2)
+					g.DrawString(label, Me.DataGridTableStyle.DataGrid.Font, Brushes.Gray, text_x, bounds.Y + 2)
 				End If
 			End If
 			
