@@ -349,11 +349,11 @@ Partial Public Class TodoListWindow
     End Sub
 
     ''' <summary>
-    ''' This handles MouseUp despite its name. Only a release inside this fixed rectangle in form
+    ''' Only a release inside this fixed rectangle in form
     ''' client coordinates commits the date. RePos places the calendar from the window's
     ''' bottom-right corner, so any layout change must move this rectangle with it.
     ''' </summary>
-    Private Sub oCalendar_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles oCalendar.MouseUp
+    Private Sub oCalendar_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles oCalendar.MouseUp
         Dim Point As New System.Drawing.Point
         Dim X, Y As Integer
 
