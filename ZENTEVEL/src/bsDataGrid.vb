@@ -1255,7 +1255,7 @@ Imports System.ComponentModel
 		Dim nImageOffset As Integer = 0	
 			
 		Dim lDesc As Boolean = False
-		Dim lSoontColumn As Boolean = False
+		Dim lSortColumn As Boolean = False
 		If TypeOf DataSource Is DataView Then
 			Dim dv As DataView = CType(DataSource, DataView)
 			
@@ -1272,7 +1272,7 @@ Imports System.ComponentModel
 						' ends at that column's right edge.
 						nImageOffset += oColStyle.Width
 						If oColStyle.MappingName.ToUpper() = cSort Then
-							lSoontColumn = True
+							lSortColumn = True
 							Exit For
 						End If
 					Next
@@ -1285,7 +1285,7 @@ Imports System.ComponentModel
 							.GridColumnStyles
 						nImageOffset += oColStyle.Width
 						If oColStyle.MappingName.ToUpper() = cSort Then
-							lSoontColumn = True
+							lSortColumn = True
 							Exit For
 						End If
 					Next
@@ -1294,7 +1294,7 @@ Imports System.ComponentModel
 		End If
 
 
-		If lSoontColumn Then
+		If lSortColumn Then
 			' The arrow is drawn 15 pixels left of that edge and 4 pixels from the top.
 			nImageOffset -= 15
 			If lDesc Then
