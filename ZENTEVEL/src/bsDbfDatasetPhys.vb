@@ -126,7 +126,7 @@ Public Class bsDbfDatasetPhys
         Dim rw As DataRow
         Dim SCOL As String
 
-        Dim notelong As Integer
+        Dim nIdType As Integer
         Select Case nType
             Case IDType.ID24k : SCOL = "CODE24K"
             Case IDType.ID31 : SCOL = "CODE31"
@@ -140,9 +140,9 @@ Public Class bsDbfDatasetPhys
 
         For Each rw In dv1.Table.Rows
 
-            notelong = rw("IDTYPE")
-            If notelong <> nInsIdType Then Continue For
-            Select Case (notelong)
+            nIdType = rw("IDTYPE")
+            If nIdType <> nInsIdType Then Continue For
+            Select Case (nIdType)
                 Case 2
                     Return "1G"
                 Case 3
