@@ -857,7 +857,6 @@ Public Class spCmbInsurance33Ref
     Protected Overrides Function LoadData() As DataView
         Dim dt As New DataTable
         Dim dr As DataRow
-        Dim dat As DataView
         Dim arIdTypes As arInsIdTypes
 
         dt.Columns.Add("ID")
@@ -879,8 +878,7 @@ Public Class spCmbInsurance33Ref
             dt.Rows.Add(dr)
         Next
 
-        dat = New DataView(dt)
-        Return dat
+        Return New DataView(dt)
     End Function
 
 End Class
