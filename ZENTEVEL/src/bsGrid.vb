@@ -407,10 +407,8 @@ Public Class bsGrid
     End Function
 
     Public Function GetSelectedId() As Integer
-        Dim nId As Integer
         ' Reads the id from cell 0. DBNull or non-numeric content throws.
-        nId = CInt(Rows(CurrentCell.RowIndex).Cells(0).Value)
-        Return nId
+        Return CInt(Rows(CurrentCell.RowIndex).Cells(0).Value)
     End Function
 
     Public Sub SetSortColumn(ByVal nColumn As Integer)
