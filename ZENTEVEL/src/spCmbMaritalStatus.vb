@@ -33,9 +33,7 @@ Public Class spCmbMaritalStatus
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim dv As DataView
-        dv = DM.Marital.GetDataView()
-        Return dv
+        Return DM.Marital.GetDataView()
     End Function
 
     ''' <summary>
