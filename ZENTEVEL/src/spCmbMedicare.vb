@@ -38,9 +38,7 @@ Public Class spCmbMedicare
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim dv As DataView
-        dv = DM.Medicare.GetDataView()
-        Return dv
+        Return DM.Medicare.GetDataView()
     End Function
 
     ''' <summary>
