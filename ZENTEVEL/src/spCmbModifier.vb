@@ -37,9 +37,7 @@ Public Class spCmbModifier
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim dv As DataView
-        dv = DM.Modifier.GetDataView()
-        Return dv
+        Return DM.Modifier.GetDataView()
     End Function
 
     Public Sub ModifierChanged(ByVal type As bsDbfDataset.DataChangeType, ByVal rowid As Integer)
