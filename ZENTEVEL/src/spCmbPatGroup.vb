@@ -38,10 +38,8 @@ Public Class spCmbPatGroup
     End Sub
     
     Protected Overrides Function LoadData() As DataView
-        Dim dv As DataView
 
-        dv = DM.PatGroup.GetDataView()
-        Return dv
+        Return DM.PatGroup.GetDataView()
     End Function
 
 
