@@ -35,10 +35,8 @@ Public Class spCmbPayNBillType3
     End Sub
 
     Protected Overrides Function LoadData() As DataView
-        Dim dv As DataView
         ' Reads DM directly, so DM must be set before any data load.
-        dv = DM.GetData("select ID, NAME from PAYTYPE order by NAME")
-        Return dv
+        Return DM.GetData("select ID, NAME from PAYTYPE order by NAME")
     End Function
 
     Public Sub PayTypeChanged(ByVal type As bsDbfDataset.DataChangeType, ByVal rowid As Integer)
