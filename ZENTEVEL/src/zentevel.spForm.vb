@@ -209,9 +209,7 @@ Public Class spCmbAdmissionTypes : Inherits bsCombo
         AllowAddItem = True : AllowAllProviders = False : AllowDefaultItem = False : AllowEmptyValue = True
     End Sub
     Protected Overrides Function LoadData() As DataView
-        Dim oView As DataView
-        oView = DM.AdmTypes.GetDataView()
-        Return oView
+        Return DM.AdmTypes.GetDataView()
     End Function
     ''' <summary>
     ''' Opens the add dialog. On OK it reloads the list and returns the new id so that it can be
@@ -265,9 +263,7 @@ Public Class spCmbAdmissionHR : Inherits bsCombo
         AllowAddItem = False : AllowAllProviders = False : AllowDefaultItem = False : AllowEmptyValue = True
     End Sub
     Protected Overrides Function LoadData() As DataView
-        Dim oView As DataView
-        oView = DM.AdmHR.GetDataView()
-        Return oView
+        Return DM.AdmHR.GetDataView()
     End Function
     <System.ComponentModel.Browsable(True), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public Shadows ReadOnly Property DropDownStyle() As ComboBoxStyle
@@ -395,9 +391,7 @@ Public Class spCmbClaimsConditions : Inherits bsCombo
         AllowAddItem = False : AllowAllProviders = False : AllowDefaultItem = False : AllowEmptyValue = True
     End Sub
     Protected Overrides Function LoadData() As DataView
-        Dim oView As DataView
-        oView = DM.Clacon.GetDataView()
-        Return oView
+        Return DM.Clacon.GetDataView()
     End Function
     <System.ComponentModel.Browsable(True), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public Shadows ReadOnly Property DropDownStyle() As ComboBoxStyle
