@@ -27,7 +27,7 @@ Public Class TodoList
         If US.LsTodoListShow Then
             Show()
         Else
-            CheckHighTasksPresent()
+            CheckTasksPresent()
         End If
     End Sub
     Public Sub ShowHide()
@@ -97,7 +97,7 @@ Public Class TodoList
 #End Region
 
 #Region " Functions "
-    Public Sub CheckHighTasksPresent()
+    Public Sub CheckTasksPresent()
         Dim bRest As Boolean = False
         Dim dv As DataView = DM.GetData("select * from TODOLIST where (!DONE) and ( ( DATE <= " & DtoC(TodoDate) & " and LASTDATE > " & DtoC(TodoDate) & ") OR ( DATE <= " & DtoC(TodoDate) & " and NOT ISENDAFTER ) ) ")
         If dv.Count < 1 Then
