@@ -608,7 +608,7 @@ Public Class PrintRptCMS1500
             If data.cDiag5 <> "" Then
                 ' The label and guide for diagnosis 5 are drawn only when a fifth code exists, so
                 ' a claim with four codes shows nothing extra.
-                Me.MyParent.DrawStr(637, 145, "5. |______ . ________", FN.FnMsSansSerif6)
+                Me.MyParent.DrawStr(637, 145, "5. |______ . ________", FN.FnMsSansSerif675)
                 DotPos = InStr(data.cDiag5, ".")
                 If DotPos > 0 Then
                     Me.MyParent.DrawField(155, 625, 189, 645, ContentAlignment.BottomRight, data.cDiag5.Substring(0, DotPos - 1))
@@ -619,7 +619,7 @@ Public Class PrintRptCMS1500
             End If
 
             If data.cDiag6 <> "" Then
-                Me.MyParent.DrawStr(670, 145, "6. |______ . ________", FN.FnMsSansSerif6)
+                Me.MyParent.DrawStr(670, 145, "6. |______ . ________", FN.FnMsSansSerif675)
                 DotPos = InStr(data.cDiag6, ".")
                 If DotPos > 0 Then
                     Me.MyParent.DrawField(155, 657, 189, 677, ContentAlignment.BottomRight, data.cDiag6.Substring(0, DotPos - 1))
@@ -1517,7 +1517,7 @@ Public Class PrintRptCMS1500
             End If
 
             If data.cDiag5 <> "" Then
-                Me.MyParent.DrawStr(637, 145, "5. |______ . ________", FN.FnMsSansSerif6)
+                Me.MyParent.DrawStr(637, 145, "5. |______ . ________", FN.FnMsSansSerif675)
                 DotPos = InStr(data.cDiag5, ".")
                 If DotPos > 0 Then
                     Me.MyParent.DrawField(155, 625, 189, 645, ContentAlignment.BottomRight, data.cDiag5.Substring(0, DotPos - 1))
@@ -1528,7 +1528,7 @@ Public Class PrintRptCMS1500
             End If
 
             If data.cDiag6 <> "" Then
-                Me.MyParent.DrawStr(670, 145, "6. |______ . ________", FN.FnMsSansSerif6)
+                Me.MyParent.DrawStr(670, 145, "6. |______ . ________", FN.FnMsSansSerif675)
                 DotPos = InStr(data.cDiag6, ".")
                 If DotPos > 0 Then
                     Me.MyParent.DrawField(155, 657, 189, 677, ContentAlignment.BottomRight, data.cDiag6.Substring(0, DotPos - 1))

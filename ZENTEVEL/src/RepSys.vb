@@ -103,7 +103,7 @@ Public Class RepSys
         ' Font type 8, font type D and pens 4 to 6 are not set here. Call SetFont or SetPen before
         ' using them.
         SetFont("6", Main.FN.FnWingdings14Bold)
-        SetFont("7", Main.FN.FnMsSansSerif6)
+        SetFont("7", Main.FN.FnMsSansSerif675)
         SetFont("9", Main.FN.FnMsTrebuchet10Bold_UnderLine)
 
         SetPen("1", Main.PN.PnGray)

@@ -23,7 +23,7 @@ Public Class bsFonts
     Public FnCourier10, FnCourier10Bold As Font
     Public FnCourier12, FnCourier12Bold As Font
     Public FnCourier16Bold As Font
-    Public FnMsSansSerif6 As Font
+    Public FnMsSansSerif675 As Font
     Public FnMsSansSerif825 As Font
     Public FnMsSansSerif825Bold As Font
     Public FnTahoma825 As Font
@@ -62,8 +62,7 @@ Public Class bsFonts
         FnCourier12Bold = GetNewFont("Courier New", 12, FontStyle.Bold)
         FnCourier16Bold = GetNewFont("Courier New", 16, FontStyle.Bold)
 
-        ' The size is 6.75 points, whatever the field name says.
-        FnMsSansSerif6 = GetNewFont("Ms Sans Serif", 6.75!, FontStyle.Regular)
+        FnMsSansSerif675 = GetNewFont("Ms Sans Serif", 6.75!, FontStyle.Regular)
         FnMsSansSerif825 = GetNewFont("Ms Sans Serif", 8.25!, FontStyle.Regular)
         FnMsSansSerif825Bold = GetNewFont("Ms Sans Serif", 8.25!, FontStyle.Bold)
 
@@ -188,9 +187,9 @@ Public Class bsFonts
                 FnCourier16Bold = Nothing
             End If
 
-            If Not FnMsSansSerif6 Is Nothing Then
-                FnMsSansSerif6.Dispose()
-                FnMsSansSerif6 = Nothing
+            If Not FnMsSansSerif675 Is Nothing Then
+                FnMsSansSerif675.Dispose()
+                FnMsSansSerif675 = Nothing
             End If
             If Not FnMsSansSerif825 Is Nothing Then
                 FnMsSansSerif825.Dispose()
