@@ -113,12 +113,12 @@ Friend Module ClaimsFixture
 End Module
 
 ''' <summary>
-''' Issue 7: CMS-1500 and UB-04 claims, their service lines and transactions (jobs 10, 11, 13).
+''' CMS-1500 and UB-04 claims, their service lines and transactions.
 ''' </summary>
 <Collection("ZENTEVEL program")> _
 Public Class ClaimsTests
 
-    ' Job 10: a CMS-1500 claim for a saved patient with two service lines and two diagnoses;
+    ' A CMS-1500 claim for a saved patient with two service lines and two diagnoses;
     ' the form adds the total, the saved claim carries it as its balance, line by line.
     <Fact>
     Public Sub ClaimTotalsAndBalanceFromTwoLines()
@@ -166,7 +166,7 @@ Public Class ClaimsTests
         frEdit.Dispose()
     End Sub
 
-    ' Job 10: a claim with no service line is refused with the form's own message.
+    ' A claim with no service line is refused with the form's own message.
     <Fact>
     Public Sub ClaimWithoutServiceLineIsRefused()
         ClaimsFixture.Init()
@@ -184,7 +184,7 @@ Public Class ClaimsTests
         Assert.Equal(nBefore, ClaimIds().Count)
     End Sub
 
-    ' Job 11: UB-04 stays behind the licence (demo mode has no UB-04); its form, called
+    ' UB-04 stays behind the licence (demo mode has no UB-04); its form, called
     ' directly, saves a claim with a revenue line priced from the HCPCS code.
     <Fact>
     Public Sub UB04ClaimBehindTheLicence()
@@ -233,7 +233,7 @@ Public Class ClaimsTests
         Assert.Equal(IdUBCode, CInt(dvLines(0)("IDUBCODE")))
     End Sub
 
-    ' Job 13: Transactions lists the patient's claims with their lines' dates, and a claim's
+    ' Transactions lists the patient's claims with their lines' dates, and a claim's
     ' transactions (here the bill the 1500 form records).
     <Fact>
     Public Sub TransactionsListTheClaim()
@@ -259,7 +259,7 @@ Public Class ClaimsTests
         Assert.True(CBool(DM.Claims.GetRowById2(IdClaim)("ISPRIBILL")))
     End Sub
 
-    ' Job 13: Transactions lists a claim whose rendering provider was deleted in Set-up (that
+    ' Transactions lists a claim whose rendering provider was deleted in Set-up (that
     ' delete asks only whether patients use the provider), the provider's name left blank.
     <Fact>
     Public Sub TransactionsListAClaimOfADeletedProvider()
@@ -280,7 +280,7 @@ Public Class ClaimsTests
         End Try
     End Sub
 
-    ' Job 13 (issue 29): a payment saved without details, edited and saved while the user's
+    ' A payment saved without details, edited and saved while the user's
     ' details option is on, keeps its amount.
     <Fact>
     Public Sub TransactionEditKeepsTheAmount()
@@ -300,7 +300,7 @@ Public Class ClaimsTests
         Assert.Equal(30D, CDec(rw("AMOUNT")))
     End Sub
 
-    ' Job 10: the patient's open claims list deletes a claim, with its lines, after the question.
+    ' The patient's open claims list deletes a claim, with its lines, after the question.
     <Fact>
     Public Sub ClaimsListDeletesAClaim()
         ClaimsFixture.Init()
@@ -323,7 +323,7 @@ Public Class ClaimsTests
         Assert.Equal(0, DM.GetData("select ID from TRANSACT where IDCLAIMS=" & IdClaim.ToString).Count)
     End Sub
 
-    ' Job 10: the Claims browse after a delete of its last row (the row the grid had selected):
+    ' The Claims browse after a delete of its last row (the row the grid had selected):
     ' a click on another row selects it.
     <Fact>
     Public Sub ClaimsBrowseTakesAClickAfterADelete()
@@ -344,7 +344,7 @@ Public Class ClaimsTests
         fr.Close()
     End Sub
 
-    ' Jobs 10 and 14: the claim form's Print, HCFA 1500 Report, Preview: the preview opens in the main
+    ' The claim form's Print, HCFA 1500 Report, Preview: the preview opens in the main
     ' window beside the claim form, which takes input again, and the preview's Print prints.
     <Fact>
     Public Sub ClaimFormPrintPreviewsThe1500()
@@ -384,7 +384,7 @@ Public Class ClaimsTests
         fr.Close()
     End Sub
 
-    ' Job 10: a saved claim's service line, Edit on the claim form: the line's editor opens with
+    ' A saved claim's service line, Edit on the claim form: the line's editor opens with
     ' its diagnosis, and the units typed there are saved with the claim.
     <Fact>
     Public Sub ClaimServiceLineIsEdited()
@@ -411,7 +411,7 @@ Public Class ClaimsTests
         Assert.Equal(IdDiag1, CInt(dvLines(0)("IDDIAGNOS")))
     End Sub
 
-    ' Job 10: a new claim's Add, two lines dated two days back and today, Save in the lines form: the
+    ' A new claim's Add, two lines dated two days back and today, Save in the lines form: the
     ' lines are taken with no message for the empty lines 3 to 6; a date more than 32 days back in
     ' line 2's box, which the user leaves, is still refused.
     <Fact>
@@ -456,7 +456,7 @@ Public Class ClaimsTests
         Assert.Equal(2, DM.GetData("select ID from TRANSACT where IDCLAIMS=" & aIds(aIds.Count - 1).ToString).Count)
     End Sub
 
-    ' Job 10: Add on a claim that has a line: the new lines take that line's type of service, not
+    ' Add on a claim that has a line: the new lines take that line's type of service, not
     ' the provider's default.
     <Fact>
     Public Sub AddedLinesTakeTheFirstLinesTypeOfService()
@@ -479,7 +479,7 @@ Public Class ClaimsTests
         Assert.Equal(IdServTp, IdShown)
     End Sub
 
-    ' Job 10: the claim's Print with both reports checked, for an insurance the patient has no
+    ' The claim's Print with both reports checked, for an insurance the patient has no
     ' details of: the HCFA form is skipped, and the statement is still shown.
     <Fact>
     Public Sub ClaimPrintShowsTheStatementWithoutInsuranceDetails()

@@ -194,7 +194,7 @@ Public Class ControlsTests
         End Using
     End Sub
 
-    ' Job 15: the fee schedule's rate box (Set Up > Fee Schedules > Add, anaesthesia minutes on
+    ' The fee schedule's rate box (Set Up > Fee Schedules > Add, anaesthesia minutes on
     ' as Main sets them in demo mode), its amount selected: BackSpace, then "90.00" stores 90.00.
     <Fact>
     Public Sub RateTypedAfterABackspaceIsStored()

@@ -53,7 +53,7 @@ Public Class CreditCardTests
         Return sMessage
     End Function
 
-    ' Job 12 (credit cards): a card payment through the stand-in comes back declined and posts nothing.
+    ' A card payment through the stand-in comes back declined and posts nothing.
     <Fact>
     Public Sub CardPaymentDeclinedPostsNothing()
         StartFixture.Init()

@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Issue 3 (part 4): reindex, backup and restore of the data folder through the program's own
+''' Reindex, backup and restore of the data folder through the program's own
 ''' classes (FrReindex, ReIndex, DbfIndexer, DbfFixer, FrBackup, FrRestore and the CABARC stand-in),
 ''' on the start fixture's data folder. The DBF files are read here byte by byte, as the program's
 ''' own code reads them (record count at 4, header length at 8, record length at 10, CDX flag at 28).
@@ -102,7 +102,7 @@ Public Class DataTests
 
 #End Region
 
-    ' Job: reindex keeps every row, rebuilds the CDX and writes a right header.
+    ' Reindex keeps every row, rebuilds the CDX and writes a right header.
     <Fact>
     Public Sub PatientFoundAfterReindexWithCdxAndHeaderRight()
         Dim nId As Integer = AddPatient("REINDEXED")
@@ -130,7 +130,7 @@ Public Class DataTests
         Assert.False(File.Exists(DbfDataPath & "PATIENT1.BAK"))
     End Sub
 
-    ' Job: back up, delete the patient, restore the archive and find the patient back.
+    ' Back up, delete the patient, restore the archive and find the patient back.
     <Fact>
     Public Sub PatientBackAfterBackupDeleteRestore()
         Dim sArchives As String = Path.Combine(ExePath, "TESTARC")
@@ -172,7 +172,7 @@ Public Class DataTests
         Assert.True(File.Exists(DbfDataPath & "PATIENT1.CDX"))
     End Sub
 
-    ' Issue 29: an archive that holds no tables is refused before any data file is deleted.
+    ' An archive that holds no tables is refused before any data file is deleted.
     <Fact>
     Public Sub DataKeptWhenArchiveHoldsNoTables()
         Dim sArchives As String = Path.Combine(ExePath, "TESTARC2")
@@ -241,7 +241,7 @@ Public Class DataTests
         Assert.False(New DbfFixer().FixTable("NOSUCHTABLE", DbfDataPath))
     End Sub
 
-    ' Issue 29: a partial record at the end (an append cut short) is not counted as a record.
+    ' A partial record at the end (an append cut short) is not counted as a record.
     <Fact>
     Public Sub DbfFixerLeavesOutAPartialRecordAtTheEnd()
         AddPatient("FIXCUT")
@@ -257,7 +257,7 @@ Public Class DataTests
         File.WriteAllBytes(sFile, b)
     End Sub
 
-    ' Issue 21: a fee with cents, saved after one of whole dollars, reads back with its cents
+    ' A fee with cents, saved after one of whole dollars, reads back with its cents
     ' once the table is loaded again (the next start; CloseConnection releases the tables).
     <Fact>
     Public Sub CentsKeptAfterWholeNumbers()

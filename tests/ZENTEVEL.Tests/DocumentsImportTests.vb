@@ -1,5 +1,5 @@
 ''' <summary>
-''' Issue 13: Document Creator through Word (its stand-in, stubs/Word), Import (FrConverter,
+''' Document Creator through Word (its stand-in, stubs/Word), Import (FrConverter,
 ''' ZENTEVELConvert, ConvertCSV, ConvertXML), and the System windows Network, Partners and the
 ''' data-in-use list. Document Creator and Import sit behind licence switches that demo mode leaves
 ''' off: their own windows and classes are called directly, as the menu would once licensed.
@@ -48,7 +48,7 @@ Public Class DocumentsImportTests
         oField.DropDown.Value = aNames.IndexOf(sName) + 1
     End Sub
 
-    ' Job 23: a template with two patient fields; a letter for a saved patient holds the patient's
+    ' A template with two patient fields; a letter for a saved patient holds the patient's
     ' values in its saved document, and the patient's documents record it.
     <Fact>
     Public Sub DocumentCreatorWritesALetterForASavedPatient()
@@ -118,7 +118,7 @@ Public Class DocumentsImportTests
         Assert.True(File.Exists(CStr(dvDocs(0)("SAVEDPATH")).Trim))
     End Sub
 
-    ' Issue 20: a document printed as the patient's Documents page prints it (WordManager.PrintDoc
+    ' A document printed as the patient's Documents page prints it (WordManager.PrintDoc
     ' on the print dialog's printer, cups-pdf) shows its text in the printed PDF.
     <Fact>
     Public Sub PrintedDocumentShowsItsText()
@@ -166,7 +166,7 @@ Public Class DocumentsImportTests
         fr.Close()
     End Sub
 
-    ' Job 24: a CSV file of two patients in the converter's format (its first line names the
+    ' A CSV file of two patients in the converter's format (its first line names the
     ' columns ConvertCSV reads) is imported and the patients are found in PATIENT1 and PATIENT2.
     <Fact>
     Public Sub ImportReadsTwoPatientsFromACsvFile()
@@ -191,7 +191,7 @@ Public Class DocumentsImportTests
         Assert.NotNull(DM.GetInsRowByType(CInt(rw1("ID")), "Primary"))
     End Sub
 
-    ' Job 24: a file in another format is refused with the converter's message and adds no patient.
+    ' A file in another format is refused with the converter's message and adds no patient.
     <Fact>
     Public Sub ImportRefusesAFileInAnotherFormat()
         Dim nBefore As Integer = DM.GetData("select ID from PATIENT1").Count
@@ -206,7 +206,7 @@ Public Class DocumentsImportTests
         Assert.Equal(nBefore, DM.GetData("select ID from PATIENT1").Count)
     End Sub
 
-    ' Issue 29: Partners keeps a file path with an apostrophe as typed.
+    ' Partners keeps a file path with an apostrophe as typed.
     <Fact>
     Public Sub PartnersKeepsAPathWithAnApostrophe()
         SI.PartFile = Folder & "EXPPARTNER.TXT"
@@ -217,7 +217,7 @@ Public Class DocumentsImportTests
         Assert.Equal(Folder & "O'NEILL.TXT", New SysInfo().PartFile)
     End Sub
 
-    ' Issue 29: the claims list of a letter (FrDocsClaims) is refreshed after the patient's last
+    ' The claims list of a letter (FrDocsClaims) is refreshed after the patient's last
     ' service line is gone.
     <Fact>
     Public Sub LetterClaimsListRefreshesWithNoServiceLeft()
@@ -232,7 +232,7 @@ Public Class DocumentsImportTests
         fr.Close()
     End Sub
 
-    ' Job 7: Partners keeps its options; Network opens on the data folder; a provider's data in use
+    ' Partners keeps its options; Network opens on the data folder; a provider's data in use
     ' lists its patient.
     <Fact>
     Public Sub PartnersNetworkAndDataInUse()
@@ -259,8 +259,8 @@ Public Class DocumentsImportTests
         frU.Close()
     End Sub
 
-    ' Issue 20 (item 3): Edit keeps Document Creator's folder as it exists, so the next Document
-    ' Creator lists its templates again. Issue 24: a name in lower case is listed too.
+    ' Edit keeps Document Creator's folder as it exists, so the next Document
+    ' Creator lists its templates again. A name in lower case is listed too.
     <Fact>
     Public Sub DocumentCreatorListsTemplatesAfterEdit()
         US.LsPathFileWordTemplates = Folder
@@ -276,8 +276,8 @@ Public Class DocumentsImportTests
         frDocs.Dispose()
     End Sub
 
-    ' Issue 20 (item 3): a notes template added in Select Template (Notes' Add) is listed there, and
-    ' the note made from it opens with the template's name and text. Issue 24: the name "plan"
+    ' A notes template added in Select Template (Notes' Add) is listed there, and
+    ' the note made from it opens with the template's name and text. The name "plan"
     ' is saved as "plan.txt", which is listed.
     <Fact>
     Public Sub NoteFromANotesTemplate()

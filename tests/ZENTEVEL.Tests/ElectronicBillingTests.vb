@@ -169,7 +169,7 @@ Friend Module EBFixture
 End Module
 
 ''' <summary>
-''' Issue 12: electronic billing (job 14's Electronic Billing [7]): select claims, write the claim
+''' Electronic billing (Electronic Billing [7]): select claims, write the claim
 ''' file for a clearinghouse or Medicare, reprocess, import electronic payments.
 ''' </summary>
 <Collection("ZENTEVEL program")> _

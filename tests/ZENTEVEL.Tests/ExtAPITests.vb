@@ -55,7 +55,7 @@ Public Class ExtAPIData
 End Class
 
 ''' <summary>
-''' Issue 14: the API that outside programs call (IExtAPI), implemented by ZENTEVELExtAPI.
+''' The API that outside programs call (IExtAPI), implemented by ZENTEVELExtAPI.
 ''' </summary>
 <Collection("ZENTEVEL program")> _
 Public Class ExtAPITests
@@ -92,7 +92,7 @@ Public Class ExtAPITests
         Assert.True(Api.CheckPatient(Patient), Api.ErrorMessage)
     End Sub
 
-    ' Issue 31: a grid of an outside program, bound to a patient list, commits a changed row
+    ' A grid of an outside program, bound to a patient list, commits a changed row
     ' (EndEdit); a cancel (Esc) after that, with no edit begun, keeps what was committed.
     <Fact> _
     Public Sub CancelAfterACommittedEditKeepsThePatient()

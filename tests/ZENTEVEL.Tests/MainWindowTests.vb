@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Issue 5 (jobs 4, 7, 8) and issue 4: every entry of the main window's menus opens its screen,
+''' Every entry of the main window's menus opens its screen,
 ''' and a browse grid with no rows takes the focus and closes under mono.
 ''' </summary>
 <Collection("ZENTEVEL program")>
@@ -55,7 +55,7 @@ Public Class MainWindowTests
         Next
     End Sub
 
-    ' Jobs 4, 7, 8: each menu entry the demo user sees (with the System menu a user given the
+    ' Each menu entry the demo user sees (with the System menu a user given the
     ' super right sees) opens its screen without a fault; Exit [8] closes the main window last.
     <Fact>
     Public Sub EveryMenuEntryOpensItsScreen()
@@ -137,7 +137,7 @@ Public Class MainWindowTests
         TD = New TodoList
     End Sub
 
-    ' Issue 4: a browse with an empty list takes the focus (FrCoPay's Shown) and a key, and closes.
+    ' A browse with an empty list takes the focus (FrCoPay's Shown) and a key, and closes.
     <Fact>
     Public Sub EmptyBrowseTakesFocus()
         Dim fr As New FrCoPay(-1, "", "", "")
@@ -155,7 +155,7 @@ Public Class MainWindowTests
         Assert.True(Faults.Count = 0, String.Join(nl, Faults))
     End Sub
 
-    ' Issue 19: Security > Users > Add > Save stores the user with its providers (USERDATA).
+    ' Security > Users > Add > Save stores the user with its providers (USERDATA).
     ' Its Users list draws the first row's ticks and shows the saved user.
     <Fact>
     Public Sub UserSavesWithProviders()
@@ -183,7 +183,7 @@ Public Class MainWindowTests
         fu.Close()
     End Sub
 
-    ' Issue 29: Security > Users, Edit: a login changed to one another user has is refused, and
+    ' Security > Users, Edit: a login changed to one another user has is refused, and
     ' the user keeps its own.
     <Fact>
     Public Sub UserEditRefusesATakenLogin()
@@ -200,7 +200,7 @@ Public Class MainWindowTests
         fe.Close()
     End Sub
 
-    ' Issue 19: in demo mode the tutorial panel is seen in front of the MDI area.
+    ' In demo mode the tutorial panel is seen in front of the MDI area.
     <Fact>
     Public Sub DemoTutorialSeen()
         If oFrMain IsNot Nothing Then oFrMain.Close() : oFrMain.Dispose()

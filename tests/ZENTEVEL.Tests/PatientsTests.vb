@@ -40,7 +40,7 @@ Friend Class ModalAnswer
 End Class
 
 ''' <summary>
-''' Issue 6 (job 9): patients through the program's own windows and classes, on the start
+''' Patients through the program's own windows and classes, on the start
 ''' fixture's data folder (StartFixture: the globals Main makes and a new data folder).
 ''' </summary>
 <Collection("ZENTEVEL program")>
@@ -277,7 +277,7 @@ Public Class PatientsTests
         Assert.NotNull(DM.GetInsRowByType(IdKeep, "Primary"))
     End Sub
 
-    ' Issue 29: Enter in Patients Data with no patient listed opens nothing and throws nothing.
+    ' Enter in Patients Data with no patient listed opens nothing and throws nothing.
     <Fact>
     Public Sub EnterInAnEmptyListOpensNothing()
         Dim fr As New FrPatient

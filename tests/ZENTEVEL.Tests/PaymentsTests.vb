@@ -130,8 +130,8 @@ Friend NotInheritable Class PaymentsFixture
 End Class
 
 ''' <summary>
-''' Issue 8: payments, adjustments, refunds, co-pays and checks on claims (job 12), statements
-''' and labels (job 14), through the program's own windows; and the balance rules they rest on.
+''' Payments, adjustments, refunds, co-pays and checks on claims, statements
+''' and labels, through the program's own windows; and the balance rules they rest on.
 ''' </summary>
 <Collection("ZENTEVEL program")>
 Public Class PaymentsTests
@@ -185,7 +185,7 @@ Public Class PaymentsTests
         Assert.False(fr.BtSave.Enabled)
     End Sub
 
-    ' Job 12: on a saved claim a primary payment and an adjustment lower the claim's balance by
+    ' On a saved claim a primary payment and an adjustment lower the claim's balance by
     ' both; the claim, patient and window show it, and the claim's paid/adjusted flags are set.
     <Fact>
     Public Sub PrimaryPaymentAndAdjustmentLowerTheBalance()
@@ -217,7 +217,7 @@ Public Class PaymentsTests
         Assert.False(CBool(rwClaim("PAID")))
     End Sub
 
-    ' Job 12: a refund on the claim is kept negative and puts its amount back on the balance.
+    ' A refund on the claim is kept negative and puts its amount back on the balance.
     <Fact>
     Public Sub RefundRaisesTheBalance()
         Dim IdPatient As Integer = NewPatient("Refundone")
@@ -236,7 +236,7 @@ Public Class PaymentsTests
         Assert.Equal(-10D, CDec(dv(1)("AMOUNT")))
     End Sub
 
-    ' Job 12: a patient's payment on a claim not billed to the patient, kept with Save in the
+    ' A patient's payment on a claim not billed to the patient, kept with Save in the
     ' form's question, is written to the audit trail as every other save is.
     <Fact>
     Public Sub NotBilledPaymentIsAudited()
@@ -252,7 +252,7 @@ Public Class PaymentsTests
         Assert.Equal(1, DM.GetData("select ID from AUDITTRAIL where IDPATIENT=" & IdPatient.ToString).Count)
     End Sub
 
-    ' Job 12: a payment with no amount is refused with the form's own message and posts nothing.
+    ' A payment with no amount is refused with the form's own message and posts nothing.
     <Fact>
     Public Sub PaymentWithNoAmountIsRefused()
         Dim IdPatient As Integer = NewPatient("Emptyamount")
@@ -277,7 +277,7 @@ Public Class PaymentsTests
         Assert.Equal(30D, ClaimBalanceOf(IdClaim))
     End Sub
 
-    ' Job 12: a co-pay taken from the patient's credit lowers the claim and uses up the credit.
+    ' A co-pay taken from the patient's credit lowers the claim and uses up the credit.
     <Fact>
     Public Sub CoPayFromCreditLowersClaimAndCredit()
         Dim IdPatient As Integer = NewPatient("Copayone")
@@ -308,7 +308,7 @@ Public Class PaymentsTests
         Assert.True(CBool(DM.Claims.GetRowById2(IdClaim)("ISPATPAID")))
     End Sub
 
-    ' Job 12: the patient's credit is refunded from the Credit screen; its balance drops by the
+    ' The patient's credit is refunded from the Credit screen; its balance drops by the
     ' refund.
     <Fact>
     Public Sub CreditRefundLowersTheCredit()
@@ -333,7 +333,7 @@ Public Class PaymentsTests
         Assert.Equal("R-15", CStr(rw("CHECKNO")).Trim)
     End Sub
 
-    ' Issue 29: a credit that was partly used keeps what is left of it when it is edited and
+    ' A credit that was partly used keeps what is left of it when it is edited and
     ' saved (the edit used to set BALANCE back to the whole AMOUNT).
     <Fact>
     Public Sub EditingAUsedCreditKeepsItsBalance()
@@ -351,7 +351,7 @@ Public Class PaymentsTests
         Assert.Equal(IdPatient, CInt(rw("IDPATIENT")))
     End Sub
 
-    ' Job 12: a check entered in Checks pays a claim; the check's balance keeps what is left.
+    ' A check entered in Checks pays a claim; the check's balance keeps what is left.
     <Fact>
     Public Sub CheckPaysAClaim()
         Dim IdPatient As Integer = NewPatient("Checkpay")
@@ -393,7 +393,7 @@ Public Class PaymentsTests
         Assert.Equal(CInt(rwCheck("ID")), DM.Checks.GetIdCheckByIdPaynAdj(CInt(dv(0)("ID"))))
     End Sub
 
-    ' Job 14: Statements [84]: the patient's claim is added to the list, checked and printed to
+    ' Statements [84]: the patient's claim is added to the list, checked and printed to
     ' the preview; the statement shows on a page.
     <Fact>
     Public Sub StatementPrintsToPreview()
@@ -444,7 +444,7 @@ Public Class PaymentsTests
         Assert.Equal(0, PaynAdjRows(IdClaim).Count)
     End Sub
 
-    ' Job 14: Labels [25]: patient labels for the chosen patient, to the preview.
+    ' Labels [25]: patient labels for the chosen patient, to the preview.
     <Fact>
     Public Sub PatientLabelsPrintToPreview()
         Dim IdPatient As Integer = NewPatient("Labelone")
@@ -557,7 +557,7 @@ Public Class PaymentsTests
         Assert.Equal(50D, PatientBalance(IdPatient))
     End Sub
 
-    ' Job 12: a patient's payment prints its receipt (Receipt on the payments window) and the
+    ' A patient's payment prints its receipt (Receipt on the payments window) and the
     ' Credit screen prints the credits' receipt, each to the preview.
     <Fact>
     Public Sub ReceiptsPrintToPreview()
@@ -594,7 +594,7 @@ Public Class PaymentsTests
         frCredit.Close()
     End Sub
 
-    ' Job 12, from the claim form's Payments: an adjustment entered on the saved claim lowers its
+    ' From the claim form's Payments: an adjustment entered on the saved claim lowers its
     ' balance; deleting it there puts the balance back.
     <Fact>
     Public Sub ClaimPaymentsWindowAddsAndDeletes()

@@ -392,8 +392,8 @@ Public MustInherit Class ReportsFixture
 End Class
 
 ''' <summary>
-''' Issue 11: the Reports menu's reports compute from the saved data and print to the preview
-''' and the printer (jobs 18 to 21), each run from its menu entry (Menu.RunMenu) as a user runs it.
+''' The Reports menu's reports compute from the saved data and print to the preview
+''' and the printer, each run from its menu entry (Menu.RunMenu) as a user runs it.
 ''' </summary>
 <Collection("ZENTEVEL program")>
 Public Class ReportsTests
@@ -769,7 +769,7 @@ Public Class ReportsTests
         AssertShows(RunMenu(Of Form)(1022, Sub(f) TickAndOK(f, "ID", IdPatient1, IdPatient2)), "Ashby, Alice", "Brook, Ben", "04/07/1980", "(312)555-0105", "(312)555-0103")
     End Sub
 
-    ' [25] Labels (issue 31), patients with Print guarantor: each label has the guarantor's city,
+    ' [25] Labels, patients with Print guarantor: each label has the guarantor's city,
     ' state and zip, not the patient's state: Gray has none, her guarantor has one; Gale has one,
     ' her guarantor none. The patients are their own (no provider, insurance or claim), so the
     ' other reports keep their data.
@@ -906,7 +906,7 @@ Public Class ReportsTests
         Next
     End Sub
 
-    ' Statement (issue 25): Alice's Due line (the day's sum, in the SUMDUE column the statement selects
+    ' Statement: Alice's Due line (the day's sum, in the SUMDUE column the statement selects
     ' as 0) and her payments print with their two decimals, as the amounts' fields keep them.
     <Fact>
     Public Sub StatementPrintsCents()
@@ -948,7 +948,7 @@ Public Class ReportsTests
         AssertShows(oRun, "Electronic Payment", "Report Insurance", "Ashby, Alice", "R0002", "40.00", "25.00", "15.00", "140.00")
     End Sub
 
-    ' Electronic payments (issue 31): an 835 file paying seven claims in full runs onto a second
+    ' Electronic payments: an 835 file paying seven claims in full runs onto a second
     ' page; every table header, on either page, has its claim's service line right under it.
     <Fact>
     Public Sub ElectronicPaymentsPageBreak()
@@ -984,7 +984,7 @@ Public Class ReportsTests
         Next
     End Sub
 
-    ' [21] HCFA 1500 (issue 20): the ticked claims' forms printed (Print, the print dialog's OK),
+    ' [21] HCFA 1500: the ticked claims' forms printed (Print, the print dialog's OK),
     ' each page with its claim's data from the form's top (the insurance) to its foot (box 31).
     <Fact>
     Public Sub Form1500Prints()
@@ -1019,7 +1019,7 @@ Public Class ReportsTests
                          Sub(f) If TypeOf f Is FrRpt1500 Then PrintAndClose(CType(f, FrRpt1500).BtPrint, CType(f, FrRpt1500).BtClose) Else OnPrintDialog(f))
     End Function
 
-    ' UB-04 (issue 20; licence: off in demo mode, so the UB-04 view the menu's lookup hands the 1500
+    ' UB-04 (licence: off in demo mode, so the UB-04 view the menu's lookup hands the 1500
     ' form's class once licensed is given to it directly): a UB-04 claim's form printed with its data.
     <Fact>
     Public Sub FormUB04Prints()
@@ -1033,7 +1033,7 @@ Public Class ReportsTests
         AssertInked(PrintedPages(sFile), New Rectangle(12, 2, 200, 20), New Rectangle(19, 88, 150, 18), New Rectangle(452, 288, 300, 18), New Rectangle(8, 688, 200, 18))
     End Sub
 
-    ' Issue 29: Print with the print dialog cancelled prints nothing, so the claim stays unprocessed.
+    ' Print with the print dialog cancelled prints nothing, so the claim stays unprocessed.
     <Fact>
     Public Sub FormCancelledPrintLeavesClaim()
         Dim IdClaim As Integer = AddRow(New bsDbfDataset("CLAIMS"), "IDPATIENT", IdPatient2, "ISUB04", True, "IDRENDPROV", IdProvider, "IDINSUR", IdInsur, "DOS", New Date(2024, 6, 3), "TOTALCHARG", 300D, "ANESFROM", "  :  ", "ANESTO", "  :  ")
@@ -1048,7 +1048,7 @@ Public Class ReportsTests
         End Try
     End Sub
 
-    ' UB-04 (issue 29): a UB-04 claim of seven service lines prints both its pages (the second
+    ' UB-04: a UB-04 claim of seven service lines prints both its pages (the second
     ' holds line 7). Its patient is one of its own, so the other reports' patients keep their data.
     <Fact>
     Public Sub FormUB04PrintsTwoPages()
@@ -1072,7 +1072,7 @@ Public Class ReportsTests
         Assert.Equal(2, PrintedPages(sFile).Count)
     End Sub
 
-    ' [80] Reports Setup, Print Calibration Page (issue 20): the 1500 form's page, printed from its
+    ' [80] Reports Setup, Print Calibration Page: the 1500 form's page, printed from its
     ' preview, has its texts on its rulers.
     <Fact>
     Public Sub CalibrationPagePrints()

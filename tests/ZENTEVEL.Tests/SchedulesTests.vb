@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Issue 10, schedules: options, provider time table, holidays, booking / moving / deleting
+''' Schedules: options, provider time table, holidays, booking / moving / deleting
 ''' appointments seen by day, week and provider, and the two schedule reports, through the
 ''' program's own classes and forms on the data replacement.
 ''' </summary>
@@ -156,7 +156,7 @@ Public Class SchedulesTests
         ft.Close()
     End Sub
 
-    ' Issue 19: the schedules' dialogs and Repeat Procedures show their fields: the frame lies
+    ' The schedules' dialogs and Repeat Procedures show their fields: the frame lies
     ' behind every other control.
     <Fact>
     Public Sub DialogFrameBehindFields()
@@ -190,7 +190,7 @@ Public Class SchedulesTests
         Assert.Contains("holiday", SH.CheckBooking(oDay, 600, 615, 0))
     End Sub
 
-    ' Issue 29: Holidays, a name entered, then the same month a year on and another name: each
+    ' Holidays, a name entered, then the same month a year on and another name: each
     ' is kept on its own date.
     <Fact>
     Public Sub HolidaysOfTheSameMonthInTwoYears()
@@ -313,7 +313,7 @@ Public Class SchedulesTests
         Assert.True(r2.TotalWorkMinutes > 0)
     End Sub
 
-    ' Issue 19: an appointment before the provider's hours (booked before they changed) leaves the
+    ' An appointment before the provider's hours (booked before they changed) leaves the
     ' week print's rows in place: an 11:00 appointment prints on the 11:00 row.
     <Fact>
     Public Sub WeekPrintKeepsRows()

@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports System.Reflection
 
 ''' <summary>
-''' Issue 9 (jobs 15 and 16): the set-up tables through the program's own screens, on the start
+''' The set-up tables through the program's own screens, on the start
 ''' fixture's data folder. Each screen is opened as its menu item opens it (RunMenu; the UB-04
 ''' screens, behind the licence, by their forms directly), two records are added, one edited, the
 ''' other deleted, and the screen is opened again after a restart of the data connection; a record
@@ -334,7 +334,7 @@ Public Class SetupTablesTests
         WorkScreen(Function() OpenScreen(75), FillCodeName("TxName"), "99213", "99214", Nothing)
     End Sub
 
-    ' Issue 29: a description of more than 250 characters, cut inside a word where it is stored in
+    ' A description of more than 250 characters, cut inside a word where it is stored in
     ' two parts, reads back as it was typed.
     <Fact>
     Public Sub ProcedureLongDescription()

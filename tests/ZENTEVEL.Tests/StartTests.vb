@@ -104,7 +104,7 @@ End Class
 <Collection("ZENTEVEL program")>
 Public Class StartTests
 
-    ' Job 1: first start on an empty data folder creates the data files and the first user.
+    ' First start on an empty data folder creates the data files and the first user.
     <Fact>
     Public Sub FirstStartCreatesData()
         StartFixture.Init()
@@ -115,7 +115,7 @@ Public Class StartTests
         Assert.Equal(pcVersion, SI.DataVersion)
     End Sub
 
-    ' Job 2: no key file gives demo mode through FrPurchase; a wrong serial is refused.
+    ' No key file gives demo mode through FrPurchase; a wrong serial is refused.
     <Fact>
     Public Sub LicenceDemoAndWrongSerial()
         StartFixture.Init()
@@ -139,7 +139,7 @@ Public Class StartTests
         frP.Dispose()
     End Sub
 
-    ' Job 3: demo/demo logs in, a wrong password is refused, a new user logs in after a restart.
+    ' Demo/demo logs in, a wrong password is refused, a new user logs in after a restart.
     <Fact>
     Public Sub LoginAndUsers()
         StartFixture.Init()
@@ -163,7 +163,7 @@ Public Class StartTests
         frL.Dispose()
     End Sub
 
-    ' Job 4: the main window opens for a logged user; settings are saved on exit.
+    ' The main window opens for a logged user; settings are saved on exit.
     <Fact>
     Public Sub MainWindowOpens()
         StartFixture.Init()
@@ -177,7 +177,7 @@ Public Class StartTests
         Assert.True(DM.GetData("select * from USERSET where IDUSER=" & IdUser.ToString).Count > 0)
     End Sub
 
-    ' Job 5: reindex rebuilds the tables and their CDX files and keeps every row.
+    ' Reindex rebuilds the tables and their CDX files and keeps every row.
     <Fact>
     Public Sub ReindexKeepsRows()
         StartFixture.Init()
@@ -192,7 +192,7 @@ Public Class StartTests
         Assert.Equal(nId, IdUser)
     End Sub
 
-    ' Job 7: Information saves the practice's name to SYSINFO.
+    ' Information saves the practice's name to SYSINFO.
     <Fact>
     Public Sub InformationSaves()
         StartFixture.Init()
@@ -204,7 +204,7 @@ Public Class StartTests
         Assert.Equal("Test Practice", SI.Company)
     End Sub
 
-    ' Job 8: the to-do list's calendar, a day picked and taken by Enter: the list shows the
+    ' The to-do list's calendar, a day picked and taken by Enter: the list shows the
     ' tasks of that day.
     <Fact>
     Public Sub TodoCalendarEnterShowsTheDaysTasks()
@@ -226,7 +226,7 @@ Public Class StartTests
         End Try
     End Sub
 
-    ' Job 8: the to-do list's next-day arrow, then its calendar opened and taken with Ok: the
+    ' The to-do list's next-day arrow, then its calendar opened and taken with Ok: the
     ' list stays on the arrow's day.
     <Fact>
     Public Sub TodoCalendarOkKeepsTheArrowsDay()
@@ -275,7 +275,7 @@ Public Class StartTests
         Return fr.LsTasks.Items.Cast(Of TodoListRow).Select(Function(r) r.Id).ToList
     End Function
 
-    ' Job 8: a new to-do task is stored for the user.
+    ' A new to-do task is stored for the user.
     <Fact>
     Public Sub TodoTaskSaved()
         StartFixture.Init()
