@@ -219,7 +219,7 @@ Public Class DataTests
 
     ' Rule under reindex: DbfFixer makes the record count at byte 4 what the file holds.
     <Fact>
-    Public Sub DbfFixerMendsWrongRecordCount()
+    Public Sub DbfFixerFixesAWrongRecordCount()
         AddPatient("FIXONE")
         AddPatient("FIXTWO")
         Dim sFile As String = DbfDataPath & "PATIENT1.DBF"
