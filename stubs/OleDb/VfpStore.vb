@@ -177,8 +177,7 @@ Namespace OleDb
         Private Shared Function FieldOf(ByVal decl As String) As DbfField
             Dim m As Match = Regex.Match(If(decl, ""), "^X(?:TEXT|NUM|FLOA|DOUB|INT)(\w)(?:\((\d+)(?:,(\d+))?\))?", RegexOptions.IgnoreCase)
             If Not m.Success Then Return Nothing
-            Dim f As New DbfField("X", m.Groups(1).Value(0), If(m.Groups(2).Success, CInt(m.Groups(2).Value), 10), If(m.Groups(3).Success, CInt(m.Groups(3).Value), 0))
-            Return f
+            Return New DbfField("X", m.Groups(1).Value(0), If(m.Groups(2).Success, CInt(m.Groups(2).Value), 10), If(m.Groups(3).Success, CInt(m.Groups(3).Value), 0))
         End Function
 
         ''' <summary>A DBF value as SQLite keeps it.</summary>
