@@ -55,7 +55,7 @@ Public Class Security
         cUser = CStr(rwUser("LOGINID")).Trim
         RefreshUsers()
 
-        US.SetMacAdderss(GetMacAddress())
+        US.SetMacAddress(GetMacAddress())
         If IsFileExist(DbfDataPath & "LOGIN.DBF") Then
             DM.Login.DeleteRowById(IdUser)
             Dim rwLogin As DataRow = DM.Login.GetRowAddById(0)

@@ -65,7 +65,7 @@ Public Class UserSet
         IdUser = lnIdUser
     End Sub
     
-    Public Sub SetMacAdderss(ByVal lnMacAddress As String)
+    Public Sub SetMacAddress(ByVal lnMacAddress As String)
         ' Stored trimmed, so surrounding spaces never reach a comparison.
         MACaddress = Trim(lnMacAddress)
     End Sub
