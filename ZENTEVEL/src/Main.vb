@@ -775,7 +775,7 @@ Module Main
         If Not FN Is Nothing Then FN.Dispose()
     End Sub
 
-    Friend Function GetData1(ByVal Str1 As String, ByVal Str2 As String) As Integer
+    Friend Function GetLengthSum(ByVal Str1 As String, ByVal Str2 As String) As Integer
         Return Str1.Length + Str2.Length
     End Function
 
