@@ -314,7 +314,7 @@ Module Main
     Friend IdAddedClaim As Integer
 
     Friend IsRunFromExtAPI As Boolean = False
-    Friend ExpAPIRunMode As ExtAPI.ZENTEVEL.IExtAPI.RunMode
+    Friend ExtAPIRunMode As ExtAPI.ZENTEVEL.IExtAPI.RunMode
     Friend Is15MinIncToDo As Boolean
     Private IsShowWaitLog As Boolean = False
 

@@ -270,7 +270,7 @@ Public Class ZENTEVELExtAPI
                 Return SetError(blErrorCodes.UnknownModule)
         End Select
 
-        ExpAPIRunMode = nRunMode
+        ExtAPIRunMode = nRunMode
         m_LaunchModule = nModule
         oFrMain = New FrMain
         AddHandler oFrMain.Shown, AddressOf FrMain_Shown
@@ -282,7 +282,7 @@ Public Class ZENTEVELExtAPI
 
     Private Sub FrMain_Shown(ByVal sender As Object, ByVal e As EventArgs)
         If m_LaunchModule <> IExtAPI.ModuleCode.None Then oFrMain.RunFormExtAPI(m_LaunchModule)
-        If ExpAPIRunMode = IExtAPI.RunMode.Modal Then oFrMain.Close()
+        If ExtAPIRunMode = IExtAPI.RunMode.Modal Then oFrMain.Close()
     End Sub
 #End Region
 
