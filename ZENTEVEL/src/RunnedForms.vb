@@ -142,7 +142,7 @@ Public Class RunnedForms
     ' A form started from the external API is shown as an MDI child in mode 1, and otherwise as a
     ' centered modal dialog.
     If IsRunFromExtAPI Then 'api
-      If ExtAPIRunMode = 1 Then 'as normal win
+      If ExtAPIRunMode = IExtAPI.RunMode.MDI Then 'as normal win
         oForm.Tag = Rf.Add(oForm)
         oFrMain.AddOwnedForm(oForm)
         oForm.MdiParent = oFrMain
