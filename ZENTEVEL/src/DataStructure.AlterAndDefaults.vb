@@ -181,7 +181,6 @@ Partial Public Class DataStructure
                             Case "C" : DefaultValue = Chr(34) + Chr(34)
                             Case "L" : DefaultValue = ".F."
 
-                                'bug 302
                             Case "D" : DefaultValue = "{}"
 
                             Case "M" : DefaultValue = Chr(34) + Chr(34)
@@ -489,7 +488,7 @@ Partial Public Class DataStructure
                 dvClaConn.Table.Clear()
                 dvClaConn.Dispose()
                 dvClaConn = Nothing
-                'end of bug 629 - fix removing duplicated records
+                'end of removing duplicated records
 
             Case "SERVPL"
                 dvPatStatuses = DM.GetData("select ID from SERVPL")
@@ -610,7 +609,7 @@ Partial Public Class DataStructure
                 ' never changed here.
                 If dvUsers.Table.Rows.Count = 0 Then
 
-                    'bug 507 - change the default login from DEM0/demo to DEMO/DEMO
+                    'change the default login from DEM0/demo to DEMO/DEMO
                     'otherwise DEMO is a duplicate record and is overwritten in case DEM0/demo doesn't exist
 
                     'DEMO/DEMO is required for demo user for any new deployment
