@@ -1027,33 +1027,33 @@ Partial Public Class EB_Clearinghouse
                 ' whose fields point to positions 3, none and 1 gives 3, 999999999, 1. That sorts
                 ' to 1, 3, 999999999, 999999999, 999999999, 999999999 and is sent as 1, 3, 0, 0,
                 ' 0, 0.
-                Dim bTrouvetout As Boolean = True
-                While bTrouvetout
-                    bTrouvetout = False
+                Dim bSwapped As Boolean = True
+                While bSwapped
+                    bSwapped = False
 
                     If (Idx1 > Idx2) Then
                         Main.swap(Idx1, Idx2)
-                        bTrouvetout = True
+                        bSwapped = True
                     End If
 
                     If (Idx2 > Idx3) Then
                         Main.swap(Idx2, Idx3)
-                        bTrouvetout = True
+                        bSwapped = True
                     End If
 
                     If (Idx3 > Idx4) Then
                         Main.swap(Idx3, Idx4)
-                        bTrouvetout = True
+                        bSwapped = True
                     End If
 
                     If Idx4 > Idx5 Then
                         Main.swap(Idx4, Idx5)
-                        bTrouvetout = True
+                        bSwapped = True
                     End If
 
                     If Idx5 > Idx6 Then
                         Main.swap(Idx5, Idx6)
-                        bTrouvetout = True
+                        bSwapped = True
                     End If
                 End While
 
