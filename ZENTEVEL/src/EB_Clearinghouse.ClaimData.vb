@@ -329,21 +329,21 @@ Partial Public Class EB_Clearinghouse
             If typeIndex = SECONDARY Then
                 oSecondaryInsuredDemographics_DMG = New Section_DMG(MyParent, "oSecondaryInsuredDemographics_DMG")
 
-                Dim sSay As String
+                Dim sSex As String
                 ' With ASSAME set, the birthday and sex come from the patient, not from the
                 ' insurer row.
                 If CBool(rwSecInsur("ASSAME")) Then
                     oSecondaryInsuredDemographics_DMG.dBirthday = CDate(rwPatient2("DOB"))
-                    sSay = CStr(rwPatient2("SEX")).Trim
+                    sSex = CStr(rwPatient2("SEX")).Trim
 
                 Else
                     oSecondaryInsuredDemographics_DMG.dBirthday = CDate(rwSecInsur("DOB"))
-                    sSay = CStr(rwSecInsur("SEX")).Trim
+                    sSex = CStr(rwSecInsur("SEX")).Trim
                 End If
                 ' Any value other than "M" or "F", including blank, is sent as "U".
-                If sSay = "M" Then
+                If sSex = "M" Then
                     oSecondaryInsuredDemographics_DMG.cSex = "M"
-                ElseIf sSay = "F" Then
+                ElseIf sSex = "F" Then
                     oSecondaryInsuredDemographics_DMG.cSex = "F"
                 Else
                     oSecondaryInsuredDemographics_DMG.cSex = "U"
