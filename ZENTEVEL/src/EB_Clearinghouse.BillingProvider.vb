@@ -170,14 +170,14 @@ Partial Public Class EB_Clearinghouse
                 ' Each dictionary value must be an ArrayList of integers; DirectCast throws for
                 ' any other type. The values are copied into an Integer array for
                 ' InsuredData.Load.
-                Dim deiv As ArrayList = DirectCast(oPatients.Item(ndPt), ArrayList)
-                Dim deivint(deiv.Count - 1) As Integer
-                For nIdx As Integer = 0 To deiv.Count - 1
-                    deivint(nIdx) = CInt(deiv(nIdx))
+                Dim alIdClaims As ArrayList = DirectCast(oPatients.Item(ndPt), ArrayList)
+                Dim aIdClaims(alIdClaims.Count - 1) As Integer
+                For nIdx As Integer = 0 To alIdClaims.Count - 1
+                    aIdClaims(nIdx) = CInt(alIdClaims(nIdx))
                 Next
                 ' Each subscriber block is tied to the billing provider through the HL's cID. The
                 ' HL is created earlier in Load, so this loop must stay after it.
-                aInsuredData(nCount).Load(ndPt, deivint, typeIndex, oBillingProviderSys_HL.cID)
+                aInsuredData(nCount).Load(ndPt, aIdClaims, typeIndex, oBillingProviderSys_HL.cID)
                 nCount += 1
             Next
         End Sub
