@@ -55,9 +55,9 @@ Partial Public Class ConvertCSV
             oParser.TextFieldType = FileIO.FieldType.Delimited
             oParser.HasFieldsEnclosedInQuotes = True
             Select Case True
-                Case IsDelimiterPalka : oParser.SetDelimiters("|")
+                Case IsDelimiterPipe : oParser.SetDelimiters("|")
                 Case IsDelimiterTab : oParser.SetDelimiters(vbTab)
-                Case IsDelimiterTochZap : oParser.SetDelimiters(";")
+                Case IsDelimiterSemicolon : oParser.SetDelimiters(";")
                 Case Else : oParser.SetDelimiters(",")
             End Select
             Dim aNames() As String = oParser.ReadFields()

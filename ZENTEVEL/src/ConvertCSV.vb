@@ -12,10 +12,10 @@ Partial Public Class ConvertCSV
     Public dvProvs As DataView
     Public IsConvertPatients As Boolean = True
     Public IsConvertInsurances As Boolean = False
-    Public IsDelimiterPalka As Boolean = False
+    Public IsDelimiterPipe As Boolean = False
     Public IsDelimiterTab As Boolean = False
-    Public IsDelimiterZapat As Boolean = True
-    Public IsDelimiterTochZap As Boolean = False
+    Public IsDelimiterComma As Boolean = True
+    Public IsDelimiterSemicolon As Boolean = False
     ''' <summary>
     ''' A single running counter supplies the IDs for new patients, service lines, authorizations,
     ''' diagnosis, procedure and modifier codes. Those tables therefore draw from one sequence. It
