@@ -754,12 +754,10 @@ Public Class EP_Clearinghouse
   ''' characters left throws.
   ''' </summary>
   Private Function GetCode(ByVal Str1 As String, ByVal sChar As String, ByVal nCount As Integer, ByVal nLen As Integer) As String
-    Dim s As String = ""
     For i As Integer = 1 To nCount
       Str1 = Str1.Substring(Str1.IndexOf(sChar) + 1)
     Next
-    s = Str1.Substring(0, nLen)
-    Return s
+    Return Str1.Substring(0, nLen)
   End Function
 
   Private Sub DecodeOneLine(ByVal rwData1 As DataRowView)
