@@ -1170,13 +1170,10 @@ Partial Public Class ConvertCSV
     ''' Any value that fails to parse, including empty or Nothing, yields 0.
     ''' </summary>
     Private Function GetDecimal(ByVal sValue As String) As Decimal
-        Dim dValue As Decimal
         Try
-            dValue = Decimal.Parse(sValue)
-            Return dValue
+            Return Decimal.Parse(sValue)
         Catch ex As Exception
-            dValue = 0
-            Return dValue
+            Return 0
         End Try
     End Function
 
