@@ -482,7 +482,7 @@ Partial Public Class EB_Clearinghouse
         ''' LICENSE, and switches to 1C with PROVUPIN only when the secondary insurance type is the
         ''' Medicare type.
         ''' </summary>
-        Public Sub GetSecInsId2(ByVal lRefferingSecondaryIdentification_REF1G As Section_REF, ByVal rwRefProv As DataRow, ByVal rwSecondaryInsuranceData As DataRow)
+        Public Sub SetSecInsId2(ByVal lRefferingSecondaryIdentification_REF1G As Section_REF, ByVal rwRefProv As DataRow, ByVal rwSecondaryInsuranceData As DataRow)
             lRefferingSecondaryIdentification_REF1G.nType = REF_Type.Commercial_1G
             lRefferingSecondaryIdentification_REF1G.cCode = CStr(rwRefProv("LICENSE")).Trim
 
