@@ -39,7 +39,7 @@ Partial Public Class EB_Medicare
         Dim k As Integer = 0
         Dim row As DataRow
         Dim tip As TransactionType = TransactionType.Original
-        Dim isAborted As Boolean = False
+        Dim isSent As Boolean = False
 
         Main.WaitShow()
         Dim IsCausedReprocess As Boolean = False
@@ -402,7 +402,7 @@ Partial Public Class EB_Medicare
             ' Receives the whole view of the selected carrier, not the IDs array collected above.
             e1500Form.CreateReport1500Form(ClaimsMedicares.ItemSelected.dvClaims, typeIndex, IsRecordTransaction, True)
             ' Makes step 3 mark the claims on the printed forms as processed.
-            isAborted = True
+            isSent = True
         End If
 
         '2. Generate electronic billing file
@@ -433,10 +433,10 @@ Partial Public Class EB_Medicare
                 If Not stream Is Nothing Then
                     Main.WaitShow()
                     ' Export's result decides whether the claims get marked processed below.
-                    isAborted = Export(IDs, stream, tip)
+                    isSent = Export(IDs, stream, tip)
                     stream.Close()
                     Main.WaitDelete()
-                    If Main.IsUser AndAlso isAborted Then MsgBox("Claims were successfully exported to" & Chr(13) & FileName, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, C_MED)
+                    If Main.IsUser AndAlso isSent Then MsgBox("Claims were successfully exported to" & Chr(13) & FileName, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, C_MED)
                     If ShowDebug = True Then
                         Try : Process.Start("notepad.exe", FileName) : Catch : End Try
                         Exit While
@@ -450,10 +450,10 @@ Partial Public Class EB_Medicare
         End If
         '3. Mark claims as processed.
         Main.WaitShow()
-        ' isAborted decides whether claims are marked. It is True after printing 1500 forms, or
+        ' isSent decides whether claims are marked. It is True after printing 1500 forms, or
         ' holds whatever Export returned. Cancelling the save dialog leaves it False, so nothing
         ' is marked.
-        If isAborted Then MarkClaimsAsProcessed()
+        If isSent Then MarkClaimsAsProcessed()
         Main.WaitDelete()
     End Sub
 
