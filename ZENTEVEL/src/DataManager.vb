@@ -530,12 +530,12 @@ Partial Friend Class DataManager
     Friend Function LoadalDiagnos(ByVal oFrWaitLoading As FrWaitLoading, ByVal nSelCount As Integer) As Boolean
         Dim nIndex As Integer, v As DataView
         Dim rwv As DataRowView, nCount As Integer
-        Dim bb As Boolean = True, nTotalCount As Integer, nProgress As Integer
+        Dim IsShowProgress As Boolean = True, nTotalCount As Integer, nProgress As Integer
         ' The previous list is dropped before loading. If the view cannot be read, AlDiagnos stays
         ' empty and False is returned.
         AlDiagnos = Nothing
         AlDiagnos = New ArrayList()
-        If oFrWaitLoading Is Nothing Then bb = False
+        If oFrWaitLoading Is Nothing Then IsShowProgress = False
         '//--
         v = Main.DM.Diagnos.GetDataView()
         If v Is Nothing Then Return False
@@ -550,7 +550,7 @@ Partial Friend Class DataManager
         ' ReloadDiagnosis is cleared even if the loop below throws part way through.
         Main.DM.ReloadDiagnosis = False
         '//---
-        If bb Then
+        If IsShowProgress Then
             ' Progress advances one step every nTotalCount + 1 rows, which gives about 50 steps
             ' from the bar's current value. For example, 10,000 rows gives nTotalCount = 200, so a
             ' step comes every 201 rows, about 49 steps.
@@ -568,7 +568,7 @@ Partial Friend Class DataManager
             AlDiagnos.Add(New AlRwUniData(CType(rwv("ID"), Integer), CType(rwv("SCUTCODE"), String), CType(rwv("NAME"), String), CType(rwv("CSTATUS"), String)))
             rwv = Nothing
             nCount = nCount + 1
-            If bb Then
+            If IsShowProgress Then
                 If nCount > nTotalCount Then
                     nCount = 0
                     nProgress = nProgress + 1
