@@ -713,7 +713,7 @@ Partial Public Class DataStructure
         Dim FullFileName As String
         Dim j As Integer
         Dim Msg As String
-        Dim TableName As String = table.ToString.Trim.ToUpper
+        Dim TableName As String = table.Trim.ToUpper
         Dim n_table As Integer = -1
 
         ' Names are matched trimmed and in upper case. The table must be listed, or n_table stays
