@@ -339,7 +339,7 @@ Public Class EP_Clearinghouse
         ' SetGeneralValues leaves PNBTYPE2 untouched when the payer is not among the patient's
         ' insurances, and this test relies on the new row holding 0 then. Claims earlier in the
         ' loop are already saved when this returns.
-        If CInt(rowPAY("PNBTYPE2")) = 0 Then
+        If CInt(rowPAY("PNBTYPE2")) = CN_NULL_0 Then
           MsgBox("The payer (Insurance):" & CStr(CType(ParamsTable(ROW_INSUR), DataRow)("NAME")) & Chr(32) & "does not belong to the patient: " & DM.Patient.GetFullName(oClaims(iClm).IdPat), MsgBoxStyle.Exclamation, "Electronic Payment")
           Return False
         End If
