@@ -38,7 +38,7 @@ Partial Public Class EB_Medicare
         Dim j, i As Integer
         Dim k As Integer = 0
         Dim row As DataRow
-        Dim tip As TransactionType = TransactionType.Original
+        Dim tt As TransactionType = TransactionType.Original
         Dim isSent As Boolean = False
 
         Main.WaitShow()
@@ -200,7 +200,7 @@ Partial Public Class EB_Medicare
                 dlgClaimsData.ShowDialog()
                 ' Anything exported from the reprocess or closed-claims screens is sent as
                 ' Resubmitted; only screen 1 keeps Original.
-                tip = TransactionType.Resubmitted
+                tt = TransactionType.Resubmitted
                 Select Case dlgClaimsData.DialogResult
                     Case Windows.Forms.DialogResult.Cancel
                         lCycle = False
@@ -307,7 +307,7 @@ Partial Public Class EB_Medicare
                 Dim dlgClaimsData As New FrEBReProcess("Electronic Billing: Select Claims for Reprocess", ClaimsMedicares, IsShowClaimsClosed, typeIndex)
                 dlgClaimsData.ChRecordTransaction.Checked = IsRecordTransaction
                 dlgClaimsData.ShowDialog()
-                tip = TransactionType.Resubmitted
+                tt = TransactionType.Resubmitted
                 Select Case dlgClaimsData.DialogResult
                     Case Windows.Forms.DialogResult.Cancel
                         lCycle = False
@@ -433,7 +433,7 @@ Partial Public Class EB_Medicare
                 If Not stream Is Nothing Then
                     Main.WaitShow()
                     ' Export's result decides whether the claims get marked processed below.
-                    isSent = Export(IDs, stream, tip)
+                    isSent = Export(IDs, stream, tt)
                     stream.Close()
                     Main.WaitDelete()
                     If Main.IsUser AndAlso isSent Then MsgBox("Claims were successfully exported to" & Chr(13) & FileName, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, C_MED)
