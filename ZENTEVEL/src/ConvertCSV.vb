@@ -70,7 +70,7 @@ Partial Public Class ConvertCSV
             Me.IsPatientNew = False
             Return True
         End If
-        Dim dtToday As DateTime = #1/1/1900#
+        Dim dtToday As DateTime = EMPTYDATE
 
         s = "insert into PATIENT1 " & _
             "(ID,FIRSTNAME,LASTNAME,MIDDLENAME,PAN,_DOB,_PROVIDER,_COPAYPRI,NLOCK,_CODEPROV) " & _
@@ -212,11 +212,11 @@ Partial Public Class ConvertCSV
         cmdIns.Parameters.Add("@CHARGES1", OleDbType.Numeric).Value = 0
         cmdIns.Parameters.Add("@CHARGES2", OleDbType.Numeric).Value = 0
         ' 1/1/1900 stands in for an empty date throughout these inserts.
-        cmdIns.Parameters.Add("@CURRILLNES", OleDbType.Date).Value = #1/1/1900#
+        cmdIns.Parameters.Add("@CURRILLNES", OleDbType.Date).Value = EMPTYDATE
         cmdIns.Parameters.Add("@EPROCESSED", OleDbType.Boolean).Value = False
-        cmdIns.Parameters.Add("@FIRSTDATE", OleDbType.Date).Value = #1/1/1900#
-        cmdIns.Parameters.Add("@HOSPFROM", OleDbType.Date).Value = #1/1/1900#
-        cmdIns.Parameters.Add("@HOSPTO", OleDbType.Date).Value = #1/1/1900#
+        cmdIns.Parameters.Add("@FIRSTDATE", OleDbType.Date).Value = EMPTYDATE
+        cmdIns.Parameters.Add("@HOSPFROM", OleDbType.Date).Value = EMPTYDATE
+        cmdIns.Parameters.Add("@HOSPTO", OleDbType.Date).Value = EMPTYDATE
         cmdIns.Parameters.Add("@ID", OleDbType.Integer).Value = oClaim.Id
         cmdIns.Parameters.Add("@IDCLACON", OleDbType.Integer).Value = 0
         cmdIns.Parameters.Add("@IDFACILITY", OleDbType.Integer).Value = oClaim.IdFacility
@@ -228,10 +228,10 @@ Partial Public Class ConvertCSV
         cmdIns.Parameters.Add("@OUTSIDELAB", OleDbType.Boolean).Value = False
         cmdIns.Parameters.Add("@PAID", OleDbType.Boolean).Value = False
         cmdIns.Parameters.Add("@PROCESSED", OleDbType.Boolean).Value = False
-        cmdIns.Parameters.Add("@UNFROM", OleDbType.Date).Value = #1/1/1900#
-        cmdIns.Parameters.Add("@UNTO", OleDbType.Date).Value = #1/1/1900#
-        cmdIns.Parameters.Add("@FILEDATE", OleDbType.Date).Value = #1/1/1900#
-        cmdIns.Parameters.Add("@LASTSEEN", OleDbType.Date).Value = #1/1/1900#
+        cmdIns.Parameters.Add("@UNFROM", OleDbType.Date).Value = EMPTYDATE
+        cmdIns.Parameters.Add("@UNTO", OleDbType.Date).Value = EMPTYDATE
+        cmdIns.Parameters.Add("@FILEDATE", OleDbType.Date).Value = EMPTYDATE
+        cmdIns.Parameters.Add("@LASTSEEN", OleDbType.Date).Value = EMPTYDATE
         cmdIns.Parameters.Add("@ANESFROM", OleDbType.VarChar).Value = ""
         cmdIns.Parameters.Add("@ANESTO", OleDbType.VarChar).Value = ""
         cmdIns.Parameters.Add("@MININUNITS", OleDbType.Numeric).Value = 0
@@ -255,17 +255,17 @@ Partial Public Class ConvertCSV
         cmdIns.Parameters.Add("@ISLAWBILL", OleDbType.Boolean).Value = False
         cmdIns.Parameters.Add("@ISPATREASS", OleDbType.Boolean).Value = False
         cmdIns.Parameters.Add("@IDPRIORAUT", OleDbType.Integer).Value = oClaim.IdPriorAut
-        cmdIns.Parameters.Add("@LOCDATE", OleDbType.Date).Value = #1/1/1900#
+        cmdIns.Parameters.Add("@LOCDATE", OleDbType.Date).Value = EMPTYDATE
         cmdIns.Parameters.Add("@IDADMHR", OleDbType.Integer).Value = 0
         cmdIns.Parameters.Add("@IDADMTYPE", OleDbType.Integer).Value = 0
         cmdIns.Parameters.Add("@ISUB04", OleDbType.Boolean).Value = False
         cmdIns.Parameters.Add("@IDBILLTYPE", OleDbType.Integer).Value = 0
         cmdIns.Parameters.Add("@TOTMINUTES", OleDbType.Numeric).Value = 0
-        cmdIns.Parameters.Add("@DATEPROC", OleDbType.Date).Value = #1/1/1900#
+        cmdIns.Parameters.Add("@DATEPROC", OleDbType.Date).Value = EMPTYDATE
         cmdIns.Parameters.Add("@IDORDPROV", OleDbType.Integer).Value = 0
         cmdIns.Parameters.Add("@isrenaspro", OleDbType.Boolean).Value = False
         cmdIns.Parameters.Add("@IdInsur", OleDbType.Integer).Value = Me.IdInsur
-        cmdIns.Parameters.Add("@acuteman", OleDbType.Date).Value = #1/1/1900#
+        cmdIns.Parameters.Add("@acuteman", OleDbType.Date).Value = EMPTYDATE
         cmdIns.Parameters.Add("@isterbill", OleDbType.Boolean).Value = False
         cmdIns.Parameters.Add("@isindbill", OleDbType.Boolean).Value = False
         cmdIns.Parameters.Add("@isterpaid", OleDbType.Boolean).Value = False
@@ -399,8 +399,8 @@ Partial Public Class ConvertCSV
         cmd.Parameters.Add("@IDNO", OleDb.OleDbType.VarChar).Value = Pat.InsurIdNo
         cmd.Parameters.Add("@GROUPNO", OleDb.OleDbType.VarChar).Value = ""
         cmd.Parameters.Add("@EMPLOYER", OleDb.OleDbType.VarChar).Value = ""
-        cmd.Parameters.Add("@STDATE", OleDb.OleDbType.Date).Value = #1/1/1900#
-        cmd.Parameters.Add("@EXPDATE", OleDb.OleDbType.Date).Value = #1/1/1900#
+        cmd.Parameters.Add("@STDATE", OleDb.OleDbType.Date).Value = EMPTYDATE
+        cmd.Parameters.Add("@EXPDATE", OleDb.OleDbType.Date).Value = EMPTYDATE
         cmd.Parameters.Add("@COPAYIND", OleDb.OleDbType.Boolean).Value = False
         cmd.Parameters.Add("@COPAYDOL", OleDb.OleDbType.Numeric).Value = 0
         cmd.Parameters.Add("@COPAYPER", OleDb.OleDbType.Numeric).Value = 0
@@ -414,7 +414,7 @@ Partial Public Class ConvertCSV
         cmd.Parameters.Add("@ZIPEXT", OleDb.OleDbType.VarChar).Value = ""
         cmd.Parameters.Add("@IDPATINS", OleDb.OleDbType.Integer).Value = 1094
         cmd.Parameters.Add("@ISSIGN", OleDb.OleDbType.Boolean).Value = False
-        cmd.Parameters.Add("@DOB", OleDb.OleDbType.Date).Value = #1/1/1900#
+        cmd.Parameters.Add("@DOB", OleDb.OleDbType.Date).Value = EMPTYDATE
         cmd.Parameters.Add("@SEX", OleDb.OleDbType.VarChar).Value = ""
 
         Try
@@ -546,8 +546,8 @@ Partial Public Class ConvertCSV
             cmdIns.Parameters.Add("@IDDIAGNOS2", OleDbType.Integer).Value = 0
             cmdIns.Parameters.Add("@IDDIAGNOS3", OleDbType.Integer).Value = 0
             cmdIns.Parameters.Add("@IDDIAGNOS4", OleDbType.Integer).Value = 0
-            cmdIns.Parameters.Add("@LASTSEEN", OleDbType.Date).Value = #1/1/1900#
-            cmdIns.Parameters.Add("@CURILL", OleDbType.Date).Value = #1/1/1900#
+            cmdIns.Parameters.Add("@LASTSEEN", OleDbType.Date).Value = EMPTYDATE
+            cmdIns.Parameters.Add("@CURILL", OleDbType.Date).Value = EMPTYDATE
             cmdIns.Parameters.Add("@IDCONDREL", OleDbType.Integer).Value = 0
             cmdIns.Parameters.Add("@IDSTATE", OleDbType.Integer).Value = 0
             cmdIns.Parameters.Add("@NOTBILL", OleDbType.Boolean).Value = False
@@ -557,11 +557,11 @@ Partial Public Class ConvertCSV
             cmdIns.Parameters.Add("@SITE4", OleDbType.VarChar).Value = ""
             cmdIns.Parameters.Add("@IDPRIORAUT", OleDbType.Integer).Value = Pat.IdPriorAut
             cmdIns.Parameters.Add("@BOX19", OleDbType.VarChar).Value = ""
-            cmdIns.Parameters.Add("@LOCDATE", OleDbType.Date).Value = #1/1/1900#
+            cmdIns.Parameters.Add("@LOCDATE", OleDbType.Date).Value = EMPTYDATE
             cmdIns.Parameters.Add("@IDDIAGNOS5", OleDbType.Integer).Value = 0
             cmdIns.Parameters.Add("@IDDIAGNOS6", OleDbType.Integer).Value = 0
             cmdIns.Parameters.Add("@CLIAID", OleDbType.VarChar).Value = ""
-            cmdIns.Parameters.Add("@LOCDATE", OleDbType.Date).Value = #1/1/1900#
+            cmdIns.Parameters.Add("@LOCDATE", OleDbType.Date).Value = EMPTYDATE
 
             Try
                 cmdIns.ExecuteNonQuery()

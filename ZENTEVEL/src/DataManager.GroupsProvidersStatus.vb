@@ -85,11 +85,11 @@ Partial Friend Class DataManager
                ' #1/1/1900# marks a visit date not yet set, so the first claim's date always
                ' replaces it. After that, the earliest first visit and the latest last visit
                ' across all claims are kept.
-               If (PatSummary.ItemLast.Summary.FirstVisit = #1/1/1900#) Or _
+               If (PatSummary.ItemLast.Summary.FirstVisit = EMPTYDATE) Or _
                    (PatSummary.ItemLast.Summary.FirstVisit > Summary.FirstVisit) Then
                    PatSummary.ItemLast.Summary.FirstVisit = Summary.FirstVisit
                End If
-               If (PatSummary.ItemLast.Summary.LastVisit = #1/1/1900#) Or _
+               If (PatSummary.ItemLast.Summary.LastVisit = EMPTYDATE) Or _
                    (PatSummary.ItemLast.Summary.LastVisit < Summary.LastVisit) Then
                    PatSummary.ItemLast.Summary.LastVisit = Summary.LastVisit
                End If

@@ -159,7 +159,7 @@ Partial Friend Class DataManager
     ''' The date of the patient's latest co-pay that still has credit.
     ''' </summary>
     Friend Function GetPatientCopayLastDate(ByVal IdPatient As Integer) As Date
-        Dim LastDate As Date = #1/1/1900#
+        Dim LastDate As Date = EMPTYDATE
         For Each rw As DataRow In PnaTable("select DATE from COPAY where IDPATIENT=? and BALANCE<>0", IdPatient).Rows
             If CDate(rw("DATE")) > LastDate Then LastDate = CDate(rw("DATE"))
         Next
@@ -178,7 +178,7 @@ Partial Friend Class DataManager
     ''' The date of the claim's latest payment (PNBTYPE 1, 5 or 9), or 1/1/1900 when it has none.
     ''' </summary>
     Friend Function GetClaimPaymentsDateLatest(ByVal IdClaim As Integer) As Date
-        Dim LastDate As Date = #1/1/1900#
+        Dim LastDate As Date = EMPTYDATE
         For Each rw As DataRow In PnaTable("select PNBDATE from PAYNADJ where IDCLAIMS=? and PNBTYPE in (1,5,9)", IdClaim).Rows
             If CDate(rw("PNBDATE")) > LastDate Then LastDate = CDate(rw("PNBDATE"))
         Next

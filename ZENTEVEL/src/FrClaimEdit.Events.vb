@@ -242,9 +242,9 @@ Partial Public Class FrClaimEdit
             PatDef.LastSeen = TxLastSeen.Value
             PatDef.AcuteMan = TxAcuteMan.Value
             LoadData()
-            TxCurIllnes.Value = #1/1/1900#
-            TxLastSeen.Value = #1/1/1900#
-            TxAcuteMan.Value = #1/1/1900#
+            TxCurIllnes.Value = EMPTYDATE
+            TxLastSeen.Value = EMPTYDATE
+            TxAcuteMan.Value = EMPTYDATE
             TxPAN.Focus()
         Else
             RF.RefreshData(RF.C_Claims, 0)
@@ -314,15 +314,15 @@ Partial Public Class FrClaimEdit
                 dp6.IdServTp = nTypeOfService
                 ' 1/1/1900 stands for an empty date. Hospital dates fill the first line's dates
                 ' when set. Otherwise the dates used on the last add are used.
-                If TxHospFrom.Value = #1/1/1900# Then
+                If TxHospFrom.Value = EMPTYDATE Then
                     dp6.ServFrom1 = LsDtClaimServ1
                 Else
                     dp6.ServFrom1 = TxHospFrom.Value
                 End If
 
                 ' With only a hospital start date, the line ends on that same day.
-                If TxHospTo.Value = #1/1/1900# Then
-                    If TxHospFrom.Value = #1/1/1900# Then
+                If TxHospTo.Value = EMPTYDATE Then
+                    If TxHospFrom.Value = EMPTYDATE Then
                         dp6.ServTo1 = LsDtClaimServ2
                     Else
                         dp6.ServTo1 = TxHospFrom.Value
@@ -621,7 +621,7 @@ Partial Public Class FrClaimEdit
         TxLocDate.Value = PatDef.LocDate
         TxAcuteMan.Value = PatDef.AcuteMan
         ' 1/1/1900 means no stored date, so the user's last current-illness date is used instead.
-        If PatDef.CurIllness = #1/1/1900# Then
+        If PatDef.CurIllness = EMPTYDATE Then
             TxCurIllnes.Value = US.LsClaimCurIllness
         Else
             TxCurIllnes.Value = PatDef.CurIllness

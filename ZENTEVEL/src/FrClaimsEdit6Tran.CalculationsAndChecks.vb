@@ -17,12 +17,12 @@ Partial Public Class FrClaimsEdit6Tran
 
         ' #1/1/1900# is the value an empty date box holds. Both the From and the To check add the
         ' same label.
-        If TxDateFrom1.Value = #1/1/1900# Then
+        If TxDateFrom1.Value = EMPTYDATE Then
             sAdd = "Date of Service"
             AddErrorField(sStrRet, sAdd)
         End If
 
-        If TxDateTo1.Value = #1/1/1900# Then
+        If TxDateTo1.Value = EMPTYDATE Then
             sAdd = "Date of Service"
             AddErrorField(sStrRet, sAdd)
         End If

@@ -794,7 +794,7 @@ Partial Public Class FrClaimsEdit6Tran
     End Sub
     Private Sub TxDateFrom1_GotFocus(ByVal sender As System.Object, _
                      ByVal e As System.EventArgs) Handles TxDateFrom1.GotFocus
-        If Me.TxDateFrom1.Value = #1/1/1900# Then _
+        If Me.TxDateFrom1.Value = EMPTYDATE Then _
            Me.TxDateFrom1.Value = Today()
     End Sub
     Private Sub TxDateFrom1_KeyPress(ByVal sender As System.Object, _

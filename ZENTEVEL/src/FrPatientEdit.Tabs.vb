@@ -462,12 +462,12 @@ Partial Public Class FrPatientEdit
 			If TypeOf (ROWS("PROC")) Is DBNull Then ROW("_PROC") = "" Else ROW("_PROC") = ROWS("PROC")
 
 			' A date of 1/1/1900 stands for no date and is shown blank.
-			If CType(ROWS("SERVFROM"), Date) = #1/1/1900# Then
+			If CType(ROWS("SERVFROM"), Date) = EMPTYDATE Then
 				ROW("_DATEFROM") = ""
 			Else
 				ROW("_DATEFROM") = CType(ROWS("SERVFROM"), Date).ToString("MM/dd/yyyy")
 			End If
-			If CType(ROWS("SERVTO"), Date) = #1/1/1900# Then
+			If CType(ROWS("SERVTO"), Date) = EMPTYDATE Then
 				ROW("_DATETO") = ""
 			Else
 				ROW("_DATETO") = CType(ROWS("SERVTO"), Date).ToString("MM/dd/yyyy")

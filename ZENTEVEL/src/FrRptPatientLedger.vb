@@ -67,13 +67,13 @@ Public Class FrRptPatientLedger : Inherits bsFormRf
     Private Sub BtPrintClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtOk.Click
 
         'Validate Dates
-        If TxFrom.Value <> #1/1/1900# And TxTo.Value = #1/1/1900# Then
+        If TxFrom.Value <> EMPTYDATE And TxTo.Value = EMPTYDATE Then
             ' Both dates or neither must be given. 1/1/1900 counts as no date, so the empty box
             ' gets focus and nothing prints.
             TxTo.Focus()
             Exit Sub
         End If
-        If TxFrom.Value = #1/1/1900# And TxTo.Value <> #1/1/1900# Then
+        If TxFrom.Value = EMPTYDATE And TxTo.Value <> EMPTYDATE Then
             TxFrom.Focus()
             Exit Sub
         End If
@@ -83,7 +83,7 @@ Public Class FrRptPatientLedger : Inherits bsFormRf
         Params.ReportFrom = TxFrom.Value
         Params.ReportTo = TxTo.Value
 
-        If Params.ReportFrom <> #1/1/1900# And Params.ReportTo <> #1/1/1900# Then Params.IsServDate = True Else Params.IsServDate = False
+        If Params.ReportFrom <> EMPTYDATE And Params.ReportTo <> EMPTYDATE Then Params.IsServDate = True Else Params.IsServDate = False
 
         ' Params are saved before the selection check, so the dates persist even when no patient
         ' is selected.
@@ -120,7 +120,7 @@ Public Class FrRptPatientLedger : Inherits bsFormRf
 
     Private Sub TxFrom_ValueChanged() Handles TxFrom.ValueChanged
         ' This fills an empty To date so the pair passes the both-or-neither check.
-        If TxTo.Value = #1/1/1900# Then TxTo.Value = TxFrom.Value
+        If TxTo.Value = EMPTYDATE Then TxTo.Value = TxFrom.Value
     End Sub
 
 #End Region

@@ -28,7 +28,7 @@ Public Class FrRptStatements
     Dim IsShowClaimsClosed As Boolean = False
     Dim IsPrinted As Boolean = False
     Dim IsMergeClaim As Boolean = True          'When true - data is grouped in blocks: four row of procedurs folowed by payments, adjustments etc.
-    Dim LastDate As Date = #1/1/1900#
+    Dim LastDate As Date = EMPTYDATE
 
     '----------------------------------------------------------------------------------------------------------
 #End Region
@@ -631,7 +631,7 @@ Public Class FrRptStatements
             If Not US.LsStatIsBlank Or US.LsStatIsDoSOnly Then
                 bl = True
                 IsMergeClaim = True
-                LastDate = #1/1/1900#
+                LastDate = EMPTYDATE
 
                 For i = 0 To nPr.arLines.Count - 1
                     lline = CType(nPr.arLines.Item(i), arRptStmLines.drRptStmLine)
@@ -650,7 +650,7 @@ Public Class FrRptStatements
 
                 Next
 
-                LastDate = #1/1/1900#
+                LastDate = EMPTYDATE
 
                 'Claim is paid by patient 
                 If IsMergeClaim Then
@@ -1453,7 +1453,7 @@ Public Class FrRptStatements
 
         If Not (l.Payer.Length = 0) Then
             ' A date of 1/1/1900 means "no date", so only the label and payer are printed.
-            If l.DateLine = #1/1/1900# Then
+            If l.DateLine = EMPTYDATE Then
                 ' The label is right-aligned and ends 100 left of the payer's start. Example: with
                 ' ll = 60, the label ends at 510, the date starts at 520, and the payer fills
                 ' 560–670.
@@ -1466,7 +1466,7 @@ Public Class FrRptStatements
             End If
         Else
             ' With no payer, ll stays 0, so the label ends at 575 and the date starts at 585.
-            If l.DateLine = #1/1/1900# Then
+            If l.DateLine = EMPTYDATE Then
                 Me.RepSys.addText(100, 670, lY, sType, "R", "2")    '535 - 420=115, then - 2 pattern spaces.
             Else
                 Me.RepSys.addText(100, 670 - ll - 20 - 70 - 5, lY, sType, "R", "2")

@@ -612,7 +612,7 @@ Public Class Reports
             If IsSumDue Then
                 ret.arLines.AddLine()
                 ret.arLines.ItemLast.IsDue = True
-                ret.arLines.ItemLast.DateLine = #1/1/1900#
+                ret.arLines.ItemLast.DateLine = EMPTYDATE
                 ret.arLines.ItemLast.Payer = ""
                 If IsReassigned Then
                     ret.arLines.ItemLast.Amount = PatientPortion
@@ -712,7 +712,7 @@ Public Class Reports
             If IsSumDue Then
                 ret.arLines.AddLine()
                 ret.arLines.ItemLast.IsDue = True
-                ret.arLines.ItemLast.DateLine = #1/1/1900#
+                ret.arLines.ItemLast.DateLine = EMPTYDATE
                 ret.arLines.ItemLast.Payer = ""
                 If IsReassigned Then
                     ret.arLines.ItemLast.Amount = PatientPortion

@@ -77,10 +77,10 @@ Public Class RptAging : Implements IDisposable
 		Dim DaysCount As Integer = 0
 
 		' #1/1/1900# means no start date yet; only later dates are counted from.
-		StartDateForCalc = #1/1/1900#
+		StartDateForCalc = EMPTYDATE
 		IsPaidByPrimary = False
 		n = -1
-		SecondaryInsurWasSwitchedDATE = #1/1/1900#
+		SecondaryInsurWasSwitchedDATE = EMPTYDATE
 		RetVal = False
 		IsPaymDoneByPatient = False
 
@@ -95,9 +95,9 @@ Public Class RptAging : Implements IDisposable
 				Select Case STxType
 					' Codes starting with 1 clear any start date found so far. The claim then
 					' ages 0 days unless a later "21" or "22" row sets it again.
-					Case "11" : IsPaymDoneByPatient = False : IsPaidByPrimary = False : StartDateForCalc = #1/1/1900# : n = 0
-					Case "12" : IsPaymDoneByPatient = False : IsPaidByPrimary = False : StartDateForCalc = #1/1/1900# : n = 0
-					Case "13" : IsPaymDoneByPatient = False : IsPaidByPrimary = False : StartDateForCalc = #1/1/1900# : n = 0
+					Case "11" : IsPaymDoneByPatient = False : IsPaidByPrimary = False : StartDateForCalc = EMPTYDATE : n = 0
+					Case "12" : IsPaymDoneByPatient = False : IsPaidByPrimary = False : StartDateForCalc = EMPTYDATE : n = 0
+					Case "13" : IsPaymDoneByPatient = False : IsPaidByPrimary = False : StartDateForCalc = EMPTYDATE : n = 0
 					Case "21"
 						IsPaymDoneByPatient = False
 						If IsPaidByPrimary = False Then
@@ -127,7 +127,7 @@ Public Class RptAging : Implements IDisposable
 			' n = 1 means every row was "23", so the age counts from the first of them.
 			If n = 1 Then IsPaidByPrimary = True : IsPaymDoneByPatient = False
 			If IsPaidByPrimary = True Then
-				If StartDateForCalc > #1/1/1900# Then
+				If StartDateForCalc > EMPTYDATE Then
 					DaysCount = Date.Today.Subtract(StartDateForCalc).Days
 					If DaysCount < 0 Then DaysCount = 0
 				Else

@@ -195,7 +195,7 @@ Public Class RptAgingPayments
                     dtPaidDate = DM.GetClaimPaymentsDateLatest(nIdClaim)
 
                     ' #1/1/1900# here is read as "no payment date found".
-                    If dtPaidDate = #1/1/1900# Then
+                    If dtPaidDate = EMPTYDATE Then
                         bSelected = False
                     Else
                         If dtPaidDate >= dtDateFrom Then
@@ -524,7 +524,7 @@ Public Class RptAgingPayments
         Dim dPayDate, dCheckDate As Date
         ' #1/1/1900# marks that no reference date has been chosen yet. Every Case below compares
         ' against it, so this value must stay in step with those checks.
-        dCheckDate = #1/1/1900#
+        dCheckDate = EMPTYDATE
 
 
         Dim cSum As Decimal
@@ -597,7 +597,7 @@ Public Class RptAgingPayments
                         ' first makes the date of service the reference. Rows with the same
                         ' PNBDATE are not ordered further, so the row order returned decides which
                         ' one sets the reference.
-                        If dCheckDate = #1/1/1900# Then
+                        If dCheckDate = EMPTYDATE Then
                             dCheckDate = dClaimDOS
                         End If
                         nDays = dPNBDate.Subtract(dCheckDate).Days
@@ -618,7 +618,7 @@ Public Class RptAgingPayments
                         End If
                         bIsBilledPri = True
                     Case CN_PAYMENT_SECONDARY_12
-                        If dCheckDate = #1/1/1900# Then
+                        If dCheckDate = EMPTYDATE Then
                             dCheckDate = dClaimDOS
                         End If
                         nDays = dPNBDate.Subtract(dCheckDate).Days
@@ -637,7 +637,7 @@ Public Class RptAgingPayments
                         bIsBilledSec = True
 
                     Case CN_PAYMENT_TERTIARY_16
-                        If dCheckDate = #1/1/1900# Then
+                        If dCheckDate = EMPTYDATE Then
                             dCheckDate = dClaimDOS
                         End If
                         nDays = dPNBDate.Subtract(dCheckDate).Days
@@ -656,7 +656,7 @@ Public Class RptAgingPayments
                         bIsBilledTer = True
 
                     Case CN_PAYMENT_INDEPENDENT_17
-                        If dCheckDate = #1/1/1900# Then
+                        If dCheckDate = EMPTYDATE Then
                             dCheckDate = dClaimDOS
                         End If
                         nDays = dPNBDate.Subtract(dCheckDate).Days
@@ -675,7 +675,7 @@ Public Class RptAgingPayments
                         bIsBilledInd = True
 
                     Case CN_PAYMENT_PATIENT_13
-                        If dCheckDate = #1/1/1900# Then
+                        If dCheckDate = EMPTYDATE Then
                             dCheckDate = dClaimDOS
                         End If
                         nDays = dPNBDate.Subtract(dCheckDate).Days
@@ -697,29 +697,29 @@ Public Class RptAgingPayments
                     ' still unset, and they mark the payer as billed, so a billed payer with no
                     ' payments still gets a row of zero amounts.
                     Case CN_BILLED_PRIMARY_21
-                        If dCheckDate = #1/1/1900# Then
+                        If dCheckDate = EMPTYDATE Then
                             dCheckDate = dPNBDate
                         End If
                         bIsBilledPri = True
                     Case CN_BILLED_SECONDARY_22
-                        If dCheckDate = #1/1/1900# Then
+                        If dCheckDate = EMPTYDATE Then
                             dCheckDate = dPNBDate
                         End If
                         bIsBilledSec = True
 
                     Case CN_BILLED_TERTIARY_26
-                        If dCheckDate = #1/1/1900# Then
+                        If dCheckDate = EMPTYDATE Then
                             dCheckDate = dPNBDate
                         End If
                         bIsBilledTer = True
                     Case CN_BILLED_INDEPENDENT_27
-                        If dCheckDate = #1/1/1900# Then
+                        If dCheckDate = EMPTYDATE Then
                             dCheckDate = dPNBDate
                         End If
                         bIsBilledInd = True
 
                     Case CN_BILLED_PATIENT_23
-                        If dCheckDate = #1/1/1900# Then
+                        If dCheckDate = EMPTYDATE Then
                             dCheckDate = dPNBDate
                         End If
                         bIsBilledPat = True

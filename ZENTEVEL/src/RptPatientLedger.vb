@@ -286,7 +286,7 @@ Public Class RptPatientLedger : Implements IDisposable
         Visits = 0.0
 
         'Get DOS for Visit computing
-        DOS = #1/1/1900#
+        DOS = EMPTYDATE
         DOS = DOS.AddDays(-1)
         ' Each change of SERVFROM counts one visit. This relies on dv3 being ordered by SERVFROM
         ' so that equal dates are adjacent. For example, services on 3/1, 3/1 and 3/5 give 2

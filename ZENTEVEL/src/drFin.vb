@@ -38,8 +38,8 @@ Public Class drFin
     Public DueCredit As Decimal = 0
 
     Public Visits As Integer = 0
-    Public FirstVisit As Date = #1/1/1900#
-    Public LastVisit As Date = #1/1/1900#
+    Public FirstVisit As Date = EMPTYDATE
+    Public LastVisit As Date = EMPTYDATE
 
     Public FloatingCredit As Decimal = 0
     Public CanceledCodes As Integer = 0
@@ -83,8 +83,8 @@ Public Class drFin
         Me.DueCredit = 0
 
         Me.Visits = 0
-        Me.FirstVisit = #1/1/1900#
-        Me.LastVisit = #1/1/1900#
+        Me.FirstVisit = EMPTYDATE
+        Me.LastVisit = EMPTYDATE
 
         Me.FloatingCredit = 0
         Me.CanceledCodes = 0

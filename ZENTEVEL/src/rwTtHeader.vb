@@ -2,7 +2,7 @@ Option Strict Off
 
 Public Class rwTtHeader
     Public IsFirstDay As Boolean = False
-    Public DayDate As Date = #1/1/1900#
+    Public DayDate As Date = EMPTYDATE
     Public sDay As String = ""
     Public sDaySpaceX As Integer = 0
     Public sDayWeek As String = ""
