@@ -757,7 +757,7 @@ Public Class FrRptStatements
                             If j = 0 Then
 
                                 ly2 = ly2 + 20
-                                '9.29 bug - if two proc in the same day then not print two dates above first line of every procedure with equal date.
+                                'If two proc in the same day then not print two dates above first line of every procedure with equal date.
                                 If lline.DateLine <> LastDate Then
                                     '----------------------------------------------------------------------------------------------------------------------
                                     '5/6/2011 
@@ -807,7 +807,7 @@ Public Class FrRptStatements
                                 End If
 
                                 If Not US.LsStatIsDoSOnly Then
-                                    'Bug #624 (old 401) - if Proc jump to different page then Amounts for Proc don't transfer. Instead they remain on Top of the sheet 
+                                    'Amounts for a Proc go with it when it jumps to a different page, instead of remaining on Top of the sheet
                                     Me.RepSys.AddText(600, 750, ly2, RemoveZero(lline.UnitsCharg.ToString.Trim), "R", "1")
                                 End If
 
