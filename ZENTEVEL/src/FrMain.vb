@@ -944,7 +944,7 @@ Partial Friend Class FrMain
                 ' BeginPaint and EndPaint bracket the drawing so the update region is validated
                 ' and WM_PAINT is not sent again for the same area.
                 BeginPaint(m.HWnd, ps)
-                Dim g As Graphics = Graphics.FromHdc(m.HWnd)
+                Dim g As Graphics = Graphics.FromHdc(ps.hdc)
 
                 Dim rect As Rectangle
                 Dim clpRect As RECT
