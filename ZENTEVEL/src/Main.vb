@@ -2655,7 +2655,7 @@ Module Main
 
             PrD = Nothing
 
-            If Not lcDefPrsetted Then lcDefPrinter = System.Drawing.Printing.PrinterSettings.InstalledPrinters.Item(n).Trim
+            If Not lcDefPrsetted Then lcDefPrinter = System.Drawing.Printing.PrinterSettings.InstalledPrinters.Item(0).Trim
 
             Dim TxMsg As String = "Cannot find printer """ & SI.DefPrinterName & """," & Chr(13) & _
                 C_MED & " will use default printer """ & lcDefPrinter & """." & Chr(13) & _
