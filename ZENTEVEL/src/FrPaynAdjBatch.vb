@@ -322,7 +322,8 @@ Public Class FrPaynAdjBatch
 		End If
 
 		' The limit is the sum of balances in the selected range, not any one claim's balance.
-		' With balances 10 and 90, an amount of 100 passes and each claim gets 50.
+		' With balances 10 and 90, an amount of 100 passes and each claim gets its balance, as
+		' SaveData shares the amount in proportion to the balances.
 		If TxAmount.Value > TotalBalance Then
 			MsgBox("Amount is too big!", MsgBoxStyle.OkOnly, C_ZENTEVEL)
 			TxAmount.Focus()
@@ -344,7 +345,7 @@ Public Class FrPaynAdjBatch
 		Dim IdCoPay As Integer
 
 		Dim Amount As Decimal
-		Dim CrEach As Decimal
+		Dim CrSum As Decimal
 		Dim CrAmo As Decimal
 
 		IdCoPay = 0
@@ -364,26 +365,24 @@ Public Class FrPaynAdjBatch
 		End If
 
 		Amount = TxAmount.Value
-		CrEach = 0
+		CrSum = 0
 		CrAmo = 0
 		FrDate = CmFrom.SelectedItem
 		ToDate = CmTo.SelectedItem
 		CntE = 0
 
 		' Only claims whose date of service falls inside the chosen range count. With no claims,
-		' CntE stays 0 and CrEach stays 0, but the second loop then writes nothing either.
+		' CntE stays 0 and the second loop writes nothing.
 		For Q = 0 To dvClaims.Count - 1
 			If CDate(dvClaims(Q)("DOS")) >= FrDate And CDate(dvClaims(Q)("DOS")) <= ToDate Then
 				CntE += 1
 			End If
 		Next
 
-		' The amount is split equally in whole cents, and the last row takes the remaining cents.
-		' For example, 100.00 over 3 claims gives 33.33, 33.33 and 33.34.
-		If CntE > 0 Then
-			CrEach = Math.Floor(Amount * 100 / CntE) / 100
-		End If
-
+		' Each claim gets the amount in proportion to its balance over TotalBalance (the balance of
+		' the same range) in whole cents, and the last row takes the remaining cents, so the rows
+		' add up to the amount. For example, 100.00 over balances 10 and 90 gives 10.00 and 90.00,
+		' and over three equal balances 33.33, 33.33 and 33.34.
 		Dim rowP As DataRowView
 		Dim row As DataRow
 
@@ -428,10 +427,11 @@ Public Class FrPaynAdjBatch
 				' Refunds are stored as negative amounts and also flagged in REFUND.
 				CntW += 1
 				If CntW = CntE Then
-					CrAmo = Amount - CrEach * (CntE - 1)
+					CrAmo = Amount - CrSum
 				Else
-					CrAmo = CrEach
+					CrAmo = Math.Floor(Amount * 100 * CDec(rowP("BALANCE")) / TotalBalance) / 100
 				End If
+				CrSum += CrAmo
 				If CmTransaction.Value = CN_REFUND_4 Then
 					row("AMOUNT") = -CrAmo
 				Else

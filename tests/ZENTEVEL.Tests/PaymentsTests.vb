@@ -515,8 +515,8 @@ Public Class PaymentsTests
         Assert.Equal(IdOther, CInt(dv(0)("CLAIMSID")))
     End Sub
 
-    ' Balance rule: a batch payment over the patient's open claims is split among them; each
-    ' claim's balance drops by its share.
+    ' Balance rule: a batch payment over the patient's open claims is split among them in
+    ' proportion to their balances; each claim's balance drops by its share.
     <Fact>
     Public Sub BatchPaymentSplitsOverClaims()
         Dim IdPatient As Integer = NewPatient("Batchone")
@@ -530,9 +530,28 @@ Public Class PaymentsTests
         fr.CmPMType.Value = CN_CHECK_2
         fr.TxAmount.Value = 50D
         fr.BtSave.PerformClick()
-        Assert.Equal(35D, ClaimBalanceOf(IdClaim1))
-        Assert.Equal(15D, ClaimBalanceOf(IdClaim2))
+        Assert.Equal(30D, ClaimBalanceOf(IdClaim1))
+        Assert.Equal(20D, ClaimBalanceOf(IdClaim2))
         Assert.Equal(50D, PatientBalance(IdPatient))
+    End Sub
+
+    ' Balance rule: with the amount the batch form fills in (the balance of the range) each
+    ' claim, small or large, is paid exactly its balance.
+    <Fact>
+    Public Sub BatchPaymentOfTheWholeBalancePaysEachClaim()
+        Dim IdPatient As Integer = NewPatient("Batchwhole")
+        Dim IdClaim1 As Integer = NewClaim(IdPatient, 10D)
+        Dim IdClaim2 As Integer = NewClaim(IdPatient, 90D)
+        Dim fr As New FrPaynAdjBatch(IdPatient)
+        fr.Show()
+        Assert.Equal(100D, fr.TxAmount.Value)
+        fr.CmPayer.Value = CN_PRIMARY_1
+        fr.CmTransaction.Value = CN_PAYMENT_1
+        fr.CmPMType.Value = CN_CHECK_2
+        fr.BtSave.PerformClick()
+        Assert.Equal(0D, ClaimBalanceOf(IdClaim1))
+        Assert.Equal(0D, ClaimBalanceOf(IdClaim2))
+        Assert.Equal(0D, PatientBalance(IdPatient))
     End Sub
 
     ' Balance rule: an amount that does not divide evenly among the claims is split in whole
