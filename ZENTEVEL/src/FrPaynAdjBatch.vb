@@ -403,10 +403,12 @@ Public Class FrPaynAdjBatch
 				row("IDCLAIMS") = IdClaim
 				row("IDPATIENT") = IdPatient
 
-				' The full copay amount is written on every row of the batch; it is not split.
+				' Every row names the copay, but only the first carries its amount, so the batch uses the
+				' credit once.
 				If CopaySet Then
 					row("IDCOPAY") = IdCoPay
 					row("COPAYAMO") = CopayAmo
+					CopayAmo = 0
 				Else
 					row("IDCOPAY") = 0
 					row("COPAYAMO") = 0

@@ -576,6 +576,26 @@ Public Class PaymentsTests
         Assert.Equal(50D, PatientBalance(IdPatient))
     End Sub
 
+    ' A co-pay from the patient's credit spread over a batch uses the credit once.
+    <Fact>
+    Public Sub BatchCoPayUsesTheCreditOnce()
+        Dim IdPatient As Integer = NewPatient("Batchcopay")
+        Dim IdClaim1 As Integer = NewClaim(IdPatient, 20D)
+        Dim IdClaim2 As Integer = NewClaim(IdPatient, 10D)
+        Dim IdCredit As Integer = NewCredit(IdPatient, 30D)
+        Dim fr As New FrPaynAdjBatch(IdPatient)
+        fr.Show()
+        fr.CmPayer.Value = CN_PATIENT_3
+        fr.CmTransaction.Value = CN_COPAY_5
+        fr.CmCoPay.Value = IdCredit
+        fr.CmPMType.Value = CN_CASH_1
+        fr.TxAmount.Value = 30D
+        fr.BtSave.PerformClick()
+        Assert.Equal(0D, ClaimBalanceOf(IdClaim1))
+        Assert.Equal(0D, ClaimBalanceOf(IdClaim2))
+        Assert.Equal(0D, CDec(DM.CoPay.GetRowById2(IdCredit)("BALANCE")))
+    End Sub
+
     ' A patient's payment prints its receipt (Receipt on the payments window) and the
     ' Credit screen prints the credits' receipt, each to the preview.
     <Fact>
