@@ -232,6 +232,7 @@ Public Class FrDocuments : Inherits ZENTEVEL.bsFormRf
             Main.US.LsPathFileWordTemplates = sRet
             Main.US.SaveSettings()
             Me.ReLoadData()
+            StartFileWatcher()
         End If
     End Sub
     '---------------------
@@ -242,6 +243,7 @@ Public Class FrDocuments : Inherits ZENTEVEL.bsFormRf
             Main.US.LsPathFileWordTemplates = TxTemplatesPath.Text.Trim
             Main.US.SaveSettings()
             Me.ReLoadData()
+            StartFileWatcher()
         End If
     End Sub
     '-----------------------

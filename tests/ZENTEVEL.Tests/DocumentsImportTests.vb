@@ -276,6 +276,30 @@ Public Class DocumentsImportTests
         frDocs.Dispose()
     End Sub
 
+    ' A templates folder typed into Document Creator's path box is watched: a template
+    ' saved there afterwards shows in the list.
+    <Fact>
+    Public Sub DocumentCreatorListsATemplateAddedToATypedFolder()
+        US.LsPathFileWordTemplates = Folder
+        Dim sOther As String = Path.Combine(StartFixture.DataDir, "DOCS2") & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(sOther)
+        File.Delete(sOther & "LATER.DOC")
+        Dim frDocs As New FrDocuments
+        frDocs.Show()
+        frDocs.TxTemplatesPath.Focus()
+        frDocs.TxTemplatesPath.Text = sOther
+        frDocs.GrTemplates.Focus()
+        Application.DoEvents()
+        File.WriteAllText(sOther & "LATER.DOC", "")
+        For i As Integer = 1 To 50
+            Application.DoEvents()
+            If CType(frDocs.GrTemplates.DataSource, DataView).Find("LATER") <> -1 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.NotEqual(-1, CType(frDocs.GrTemplates.DataSource, DataView).Find("LATER"))
+        frDocs.Dispose()
+    End Sub
+
     ' A notes template added in Select Template (Notes' Add) is listed there, and
     ' the note made from it opens with the template's name and text. The name "plan"
     ' is saved as "plan.txt", which is listed.
