@@ -13,6 +13,9 @@ Public Class FrLookUpReProcess
     Private typeIndex As Integer
 
     Public Sub New()
+        dvData1 = New DataView(New DataTable)
+        GridStyle1 = New bsDataGrid.bsBrowseInfo
+        GridStyle1.AddBoolColumn("_SELECT", "", 20)
         _New()
     End Sub
 

@@ -5,11 +5,7 @@ Public Class FrRoomEdit
 
     Public Sub New()
 
-        MyBase.New()
-
-        InitializeComponent()
-
-        FormNew()
+        Me.New(DM.Rooms.GetNewRoom)
 
     End Sub
 

@@ -4,8 +4,7 @@ Public Class FrUBCodeEdit
   Private UbCode As arUbCodes.drUBCode
 
   Public Sub New()
-    InitializeComponent()
-    FormNew()
+    Me.New(DM.UBCodes.GetNewUBCode)
   End Sub
 
   Public Sub New(ByVal Code As arUbCodes.drUBCode)
