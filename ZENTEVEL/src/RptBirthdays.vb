@@ -83,9 +83,8 @@ Public Class RptBirthdays
         Params.Pats = New arPatients
         WaitShow()
         ' Dates are compared as month*100+day, so 3/5 becomes 305 and the default range for March
-        ' is 301..331. The range must not wrap past the year end: with From after To, no row
-        ' matches.
-        Params.dvData = DM.GetData("select PATIENT2.ID, PATIENT2.DOB, PATIENT1.LASTNAME,PATIENT1.FIRSTNAME, PATIENT1.PAN, month(PATIENT2.DOB) as MONTHDOB, day(PATIENT2.DOB) as DAYDOB from PATIENT2,PATIENT1 where month(DOB)*100+day(DOB) >= " & (Params.FromMonth * 100 + Params.FromDay).ToString & " and month(DOB)*100+day(DOB) <= " & (Params.ToMonth * 100 + Params.ToDay).ToString & " and PATIENT2.ID=PATIENT1.ID order by MONTHDOB, DAYDOB, LASTNAME, FIRSTNAME")
+        ' is 301..331. With From after To the range wraps past the year end: 1220..1231 or 101..105.
+        Params.dvData = DM.GetData("select PATIENT2.ID, PATIENT2.DOB, PATIENT1.LASTNAME,PATIENT1.FIRSTNAME, PATIENT1.PAN, month(PATIENT2.DOB) as MONTHDOB, day(PATIENT2.DOB) as DAYDOB from PATIENT2,PATIENT1 where (month(DOB)*100+day(DOB) >= " & (Params.FromMonth * 100 + Params.FromDay).ToString & If(Params.FromMonth * 100 + Params.FromDay > Params.ToMonth * 100 + Params.ToDay, " or", " and") & " month(DOB)*100+day(DOB) <= " & (Params.ToMonth * 100 + Params.ToDay).ToString & ") and PATIENT2.ID=PATIENT1.ID order by MONTHDOB, DAYDOB, LASTNAME, FIRSTNAME")
 
         ' With no rows, RunReport stops here and no report is built.
         If Params.dvData Is Nothing Then Return False

@@ -529,6 +529,35 @@ Public Class ReportsTests
         AssertNoData(RunMenu(Of FrBirthdays)(1004, Sub(fr) RunDays(fr, "12/30", "12/31")), "No data found")
     End Sub
 
+    ' Birthdays across year end (12/20 to 01/05): the December and the January birthdays, not the
+    ' June one. The patients are their own, so the other reports keep their data.
+    <Fact>
+    Public Sub BirthdaysAcrossYearEnd()
+        Dim aIds As New List(Of Integer)
+        Dim aNames() As String = {"Decker", "Janson", "Junior"}
+        Try
+            For Each dDOB As Date In New Date() {New Date(1970, 12, 25), New Date(1971, 1, 3), New Date(1972, 6, 15)}
+                Dim rw1 As DataRow = New bsDbfDataset("PATIENT1").GetRowAddById(0)
+                Dim rw2 As DataRow = New bsDbfDataset("PATIENT2").GetRowAddById(0)
+                rw1("LASTNAME") = aNames(aIds.Count) : rw1("FIRSTNAME") = "Bo" : rw1("PAN") = "95" & aIds.Count.ToString : rw1("_DOB") = dDOB.ToString("MM/dd/yyyy")
+                rw2("DOB") = dDOB
+                Dim IdPatient As Integer = PK.GetNewId
+                rw1("ID") = IdPatient : rw2("ID") = IdPatient
+                DS.GetInsertCommand("PATIENT1", rw1, IdPatient, DM.GetConnection).ExecuteNonQuery()
+                DS.GetInsertCommand("PATIENT2", rw2, IdPatient, DM.GetConnection).ExecuteNonQuery()
+                aIds.Add(IdPatient)
+            Next
+            Dim oRun As ReportRun = RunMenu(Of FrBirthdays)(1004, Sub(fr) RunDays(fr, "12/20", "01/05"))
+            AssertShows(oRun, "Decker", "Janson", "12/25", "01/03")
+            Assert.False(oRun.Has("Junior"), String.Join(" | ", oRun.Texts))
+        Finally
+            For Each nId As Integer In aIds
+                DM.Execute("delete from PATIENT1 where ID=" & nId.ToString)
+                DM.Execute("delete from PATIENT2 where ID=" & nId.ToString)
+            Next
+        End Try
+    End Sub
+
     Private Shared Sub RunDays(ByVal fr As FrBirthdays, ByVal sFrom As String, ByVal sTo As String)
         fr.TxFrom.Value = sFrom : fr.TxTo.Value = sTo
         fr.BtOk.PerformClick()
