@@ -467,6 +467,8 @@ Public Class RepSys
                 loFont = Font7
             Case "8"
                 loFont = Font8
+            Case "9"
+                loFont = Font9
             Case "D"
                 loFont = FontDev
             Case Else

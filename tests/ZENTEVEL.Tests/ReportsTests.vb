@@ -902,6 +902,16 @@ Public Class ReportsTests
         End Try
     End Sub
 
+    ' A report's RepSys, as the reports make it, gives for font type 9 the font its texts of type
+    ' 9 are drawn in (the underlined bold one the Super Bill uses), not font 1.
+    <Fact>
+    Public Sub RepSysFontNine()
+        Dim oRepSys As New RepSys("Super Bill")
+        oRepSys.AddPage()
+        oRepSys.AddText(60, 200, 75, "Visit", "L", "9")
+        Assert.Same(CType(CType(oRepSys.Pages(0), RepSysPage).Texts(0), RepSysText).Font, oRepSys.GetFont("9"))
+    End Sub
+
     ' [1029] Prior Authorizations: the chosen authorizations with their patient and visits.
     <Fact>
     Public Sub PriorAuthorizations()
