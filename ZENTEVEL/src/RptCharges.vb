@@ -564,8 +564,8 @@ Public Class RptCharges : Implements IDisposable
       RepSys.AddText(205, 255, CurY + 2, "Dollars", "C", "4")
       CurY += 20
       For Idx As Int32 = 0 To (Params.Procedures.Count - 1)
-        ' The per-entity list filters on IsUsed and prints Units, while the all-entity summaries
-        ' use IsUsedSum and SumUnits.
+        ' The per-entity list filters on IsUsed and prints Units and EntityDollars, while the
+        ' all-entity summaries use IsUsedSum, SumUnits and SumDollars.
         If Params.Procedures(Idx).IsUsed Then
           If CurY > 950 Then
             CurPage += 1
@@ -578,7 +578,7 @@ Public Class RptCharges : Implements IDisposable
           RepSys.AddLine(200, 200, CurY, CurY + 20, "1")
           RepSys.AddText(55, 135, CurY + 2, Params.Procedures(Idx).Code, "L", "5")
           RepSys.AddText(145, 195, CurY + 2, Params.Procedures(Idx).Units, "R", "5")
-          RepSys.AddText(205, 255, CurY + 2, Params.Procedures(Idx).SumDollars, "R", "5")
+          RepSys.AddText(205, 255, CurY + 2, Params.Procedures(Idx).EntityDollars, "R", "5")
           CurY += 20
         End If
       Next Idx

@@ -56,11 +56,13 @@ Public Class RptChargesData
         Dim dgn1, dgn2, dgn3, dgn4 As String
         Dim id As Integer
 
-        ' Only Units and IsUsed are cleared here. IsUsedSum and SumUnits are never reset in this
-        ' class, so they keep adding up across calls, for example one call per provider.
+        ' Only Units, EntityDollars and IsUsed are cleared here. IsUsedSum, SumUnits and SumDollars
+        ' are never reset in this class, so they keep adding up across calls, for example one call
+        ' per provider.
         If oParams.IsProcedures Then
             For i = 0 To oParams.Procedures.Count - 1
                 oParams.Procedures(i).Units = 0
+                oParams.Procedures(i).EntityDollars = 0
                 oParams.Procedures(i).IsUsed = False
             Next
         End If
@@ -235,13 +237,15 @@ Public Class RptChargesData
                     ' Ids below C_ID_FIRST are not matched against the procedure list.
                     If id >= Main.C_ID_FIRST Then
                         ' The loop has no early exit, so every list entry with a matching Id gets
-                        ' the line's units.
+                        ' the line's units and its charge (UNITSCHARG).
                         For j = 0 To oParams.Procedures.Count - 1
                             If id = oParams.Procedures(j).Id Then
                                 oParams.Procedures(j).IsUsed = True
                                 oParams.Procedures(j).IsUsedSum = True
                                 oParams.Procedures(j).Units += CType(drv("UNITSDAYS"), Decimal)
                                 oParams.Procedures(j).SumUnits += CType(drv("UNITSDAYS"), Decimal)
+                                oParams.Procedures(j).EntityDollars += CType(drv("UNITSCHARG"), Decimal)
+                                oParams.Procedures(j).SumDollars += CType(drv("UNITSCHARG"), Decimal)
                             End If
                         Next
                     End If
@@ -401,11 +405,12 @@ Public Class RptChargesData
         Dim dgn1, dgn2, dgn3, dgn4 As String
         Dim id As Integer
 
-        ' Units and IsUsed are cleared per call. IsUsedSum and SumUnits keep adding up across
-        ' calls.
+        ' Units, EntityDollars and IsUsed are cleared per call. IsUsedSum, SumUnits and SumDollars
+        ' keep adding up across calls.
         If oParams.IsProcedures Then
             For i = 0 To oParams.Procedures.Count - 1
                 oParams.Procedures(i).Units = 0
+                oParams.Procedures(i).EntityDollars = 0
                 oParams.Procedures(i).IsUsed = False
             Next
         End If
@@ -550,7 +555,7 @@ Public Class RptChargesData
 
                     id = CType(drv("IDPROCCODE"), Integer)
                     ' Only ids from C_ID_FIRST up are matched. Every matching list entry gets
-                    ' UNITSDAYS.
+                    ' UNITSDAYS and UNITSCHARG.
                     If id >= Main.C_ID_FIRST Then
                         For j = 0 To oParams.Procedures.Count - 1
                             If id = oParams.Procedures(j).Id Then
@@ -558,6 +563,8 @@ Public Class RptChargesData
                                 oParams.Procedures(j).IsUsedSum = True
                                 oParams.Procedures(j).Units += CType(drv("UNITSDAYS"), Decimal)
                                 oParams.Procedures(j).SumUnits += CType(drv("UNITSDAYS"), Decimal)
+                                oParams.Procedures(j).EntityDollars += CType(drv("UNITSCHARG"), Decimal)
+                                oParams.Procedures(j).SumDollars += CType(drv("UNITSCHARG"), Decimal)
                             End If
                         Next
                     End If
@@ -691,11 +698,12 @@ Public Class RptChargesData
         Dim dgn1, dgn2, dgn3, dgn4 As String
         Dim id As Integer
 
-        ' Units and IsUsed are cleared per call. IsUsedSum and SumUnits keep adding up across
-        ' calls.
+        ' Units, EntityDollars and IsUsed are cleared per call. IsUsedSum, SumUnits and SumDollars
+        ' keep adding up across calls.
         If oParams.IsProcedures Then
             For i = 0 To oParams.Procedures.Count - 1
                 oParams.Procedures(i).Units = 0
+                oParams.Procedures(i).EntityDollars = 0
                 oParams.Procedures(i).IsUsed = False
             Next
         End If
@@ -838,7 +846,7 @@ Public Class RptChargesData
 
                     id = CType(drv("IDPROCCODE"), Integer)
                     ' Lines with ids below C_ID_FIRST do not touch the procedure list. Every
-                    ' matching entry gets UNITSDAYS.
+                    ' matching entry gets UNITSDAYS and UNITSCHARG.
                     If id >= Main.C_ID_FIRST Then
                         For j = 0 To oParams.Procedures.Count - 1
                             If id = oParams.Procedures(j).Id Then
@@ -846,6 +854,8 @@ Public Class RptChargesData
                                 oParams.Procedures(j).IsUsedSum = True
                                 oParams.Procedures(j).Units += CType(drv("UNITSDAYS"), Decimal)
                                 oParams.Procedures(j).SumUnits += CType(drv("UNITSDAYS"), Decimal)
+                                oParams.Procedures(j).EntityDollars += CType(drv("UNITSCHARG"), Decimal)
+                                oParams.Procedures(j).SumDollars += CType(drv("UNITSCHARG"), Decimal)
                             End If
                         Next
                     End If

@@ -173,7 +173,7 @@ Public Class arProcs
 #Region "drProc"
     ''' <summary>
     ''' One service row. The Old_ fields hold a snapshot that lets a grid cancel an edit. SumUnits,
-    ''' IsUsed, IsUsedSum and SumDollars are outside the snapshot.
+    ''' IsUsed, IsUsedSum, SumDollars and EntityDollars are outside the snapshot.
     ''' </summary>
     Public Class drProc
         Implements IEditableObject
@@ -209,6 +209,7 @@ Public Class arProcs
         Public IsUsedSum As Boolean
 
         Public SumDollars As Decimal
+        Public EntityDollars As Decimal
 
         ''' <summary>
         ''' Starts the text fields as empty strings rather than Nothing, so the string fields can be

@@ -578,6 +578,42 @@ Public Class ReportsTests
         Next
     End Sub
 
+    ' Charges by procedures for all providers: each provider's procedure list shows the dollars of
+    ' his own lines (Reed 100, Nobody 30), the summary the sum of them (September 2024, which no
+    ' other test uses).
+    <Fact>
+    Public Sub ChargesProceduresDollarsPerProvider()
+        Dim aClaims As New List(Of Integer)
+        Try
+            For Each nIdProv As Integer In New Integer() {IdProvider, IdProvEmpty}
+                Dim nDollars As Decimal = If(nIdProv = IdProvider, 100D, 30D)
+                aClaims.Add(AddRow(New bsDbfDataset("CLAIMS"), "IDPATIENT", IdPatient2, "IDRENDPROV", nIdProv, "DOS", New Date(2024, 9, 2), "TOTALCHARG", nDollars))
+                AddRow(New bsDbfDataset("TRANSACT"), "IDCLAIMS", aClaims.Last, "IDPATIENT", IdPatient2, "IDPROCCODE", IdProc1, "SERVFROM", New Date(2024, 9, 2), "SERVTO", New Date(2024, 9, 2), "UNITSCHARG", nDollars, "UNITSDAYS", 1D)
+            Next
+            Dim oRun As ReportRun = RunReport(Sub()
+                                                  Dim fr As New FrRptCharges
+                                                  RF.Run(fr)
+                                                  fr.RbProvider.PerformClick() : fr.RbDOS.PerformClick()
+                                                  fr.CmProvider.Value = C_ID_ALLPROVIDERS
+                                                  fr.TxFrom.Value = New Date(2024, 9, 1) : fr.TxTo.Value = New Date(2024, 9, 30)
+                                                  fr.ChProcedures.Checked = True
+                                                  fr.BtOK.PerformClick()
+                                              End Sub, Sub(f) TickAndOK(f, "ID", IdProc1))
+            AssertShows(oRun, "R0001")
+            ' Each procedure row: code, units, dollars; Nobody's page, Reed's, then the summary.
+            Dim aDollars As New List(Of String)
+            For i As Integer = 0 To oRun.Texts.Count - 3
+                If oRun.Texts(i).Trim = "R0001" Then aDollars.Add(oRun.Texts(i + 2))
+            Next
+            Assert.Equal(New String() {"30.00", "100.00", "130.00"}, aDollars)
+        Finally
+            For Each nId As Integer In aClaims
+                DM.Execute("delete from TRANSACT where IDCLAIMS=" & nId.ToString)
+                DM.Execute("delete from CLAIMS where ID=" & nId.ToString)
+            Next
+        End Try
+    End Sub
+
     ' [1006] Claims Status: the provider's claims in the range with their payments and balances.
     <Fact>
     Public Sub ClaimsStatus()
