@@ -149,9 +149,10 @@ Public Class RptClaimsStatusData
                Case Main.CN_DEDUCTIBLE_BILLED_6
                   Provider.Claims.ItemLast.Fin.PaidDeductible += CDec(RD("AMOUNT"))
                Case Main.CN_DOCUMENT_7
-               ' Document and reassign rows change no totals for providers. Patient-responsibility
-               ' rows change none either.
+               ' For providers, reassign rows add to Paid. Unlike payments, they do not set the
+               ' responsible insurer. Document and patient-responsibility rows change no totals.
                Case Main.CN_REASSIGN_8
+                  Provider.Claims.ItemLast.Fin.Paid += CDec(RD("AMOUNT"))
                Case Main.CN_DEDUCTIBLE_PAYMENT_9
                   Provider.Claims.ItemLast.Fin.Paid += CDec(RD("AMOUNT"))
                   If CInt(RD("PNBTYPE2")) <> Main.CN_PATIENT_3 Then

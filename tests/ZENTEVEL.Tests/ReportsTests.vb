@@ -629,6 +629,25 @@ Public Class ReportsTests
         Next
     End Sub
 
+    ' Claims Status by provider: a reassign on Alice's claim adds to her Paid (80 + 10 + 5), as it
+    ' does for patient groups and facilities.
+    <Fact>
+    Public Sub ClaimsStatusProviderReassignPaid()
+        Dim IdReassign As Integer = AddRow(New bsDbfDataset("PAYNADJ"), "IDCLAIMS", IdClaim1, "IDPATIENT", IdPatient1, "PNBTYPE", CN_REASSIGN_8, "PNBTYPE2", CN_PATIENT_3, "AMOUNT", 5D, "PNBDATE", New Date(2023, 3, 24))
+        Try
+            Dim oRun As ReportRun = RunMenu(Of FrRptClaimsStatus)(1006, Sub(fr)
+                                                                            fr.RbProvider.Checked = True
+                                                                            fr.CmProvider.Value = IdProvider
+                                                                            fr.TxFrom.Value = FromDate : fr.TxTo.Value = ToDate
+                                                                            fr.ChIsOpenClaims.Checked = False
+                                                                            fr.BtOK.PerformClick()
+                                                                        End Sub)
+            AssertShows(oRun, "Ashby", "95.00")
+        Finally
+            DM.Execute("delete from PAYNADJ where ID=" & IdReassign.ToString)
+        End Try
+    End Sub
+
     ' Claims Status by facility: Ben's unused copay is listed once, though he has two claims at the
     ' facility (dated outside the range, so only the copay is listed).
     <Fact>
