@@ -1345,6 +1345,7 @@ Imports System.ComponentModel
 				Else
 					MyBase.HeaderText = Value
 				End If
+				_headertext = MyBase.HeaderText
 			End Set
 		End Property
 
@@ -1457,6 +1458,7 @@ Imports System.ComponentModel
 				Else
 					MyBase.HeaderText = Value
 				End If
+				_HeaderText = MyBase.HeaderText
 			End Set
 		End Property
 
@@ -1566,6 +1568,7 @@ Imports System.ComponentModel
 				Else
 					MyBase.HeaderText = Value
 				End If
+				_headertext = Value
 			End Set
 		End Property
 

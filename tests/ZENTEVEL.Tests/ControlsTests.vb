@@ -218,4 +218,22 @@ Public Class ControlsTests
         End Using
         Assert.Equal(90D, CDec(DM.GetDataRow("select RATE1 from FEE where NAME='Typed rate'")("RATE1")))
     End Sub
+
+    ' A list's text, date and number columns, one right-aligned, hidden and shown again: each
+    ' shows its caption again.
+    <Fact>
+    Public Sub GridColumnShownAgainKeepsItsCaption()
+        Using Grid As New bsDataGrid
+            Grid.AddTextColumn("LASTNAME", "Last Name", 80)
+            Grid.AddTextColumn("AMOUNT", "Amount", 60, 60, HorizontalAlignment.Right)
+            Grid.AddDateColumn("DOS", "DoS", 65)
+            Grid.AddIntegerColumn("UNITS", "Units", 40)
+            For Each col As DataGridColumnStyle In Grid.TableStyles(0).GridColumnStyles
+                Dim sCaption As String = col.HeaderText
+                CType(col, bsDataGrid.iBsGridColumn).Visible = False
+                CType(col, bsDataGrid.iBsGridColumn).Visible = True
+                Assert.Equal(sCaption, col.HeaderText)
+            Next
+        End Using
+    End Sub
 End Class
