@@ -955,8 +955,8 @@ Imports System.ComponentModel
 				For i = 0 To dv.Count - 1
 					Dim aRow As DataRow = dv.Item(i).Row
 					' The comparison ignores case and the spaces around the cell value.
-					Dim cValue As String = CType(aRow.Item(nSortIndex), _
-							String).ToUpper().Trim()
+					Dim cValue As String = aRow.Item(nSortIndex).ToString() _
+							.ToUpper().Trim()
 					If cValue.StartsWith(text.ToUpper()) Then
 						nTemp = i
 						Exit For

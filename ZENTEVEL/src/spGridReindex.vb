@@ -414,7 +414,7 @@ done:
             ' is the topmost match. lnCol is reused here as the row index into the view.
             For lnCol = 0 To loView.Count - 1
                 loRow = loView.Item(lnCol).Row
-                lcColText = CStr(loRow.Item(lnFoundCol)).ToUpper
+                lcColText = loRow.Item(lnFoundCol).ToString.ToUpper
                 If lcColText.StartsWith(text.ToUpper) Then
                     lnFoundRow = lnCol
                     Exit For

@@ -236,4 +236,33 @@ Public Class ControlsTests
             Next
         End Using
     End Sub
+
+    ' A list sorted on a name, one row without a name (null): typing "s" goes to Smith. The
+    ' read-only reindex grid searches the same way.
+    <Fact>
+    Public Sub TypedLetterFindsItsRowPastANullName()
+        Dim tb As New DataTable("NAMES")
+        tb.Columns.Add("NAME", GetType(String))
+        tb.Rows.Add(DBNull.Value)
+        tb.Rows.Add("Jones")
+        tb.Rows.Add("Smith")
+        Dim Grid1 As New bsDataGrid
+        Grid1.AddTextColumn("NAME", "Name", 80)
+        Dim bi As New spGridReindex.bsBrowseInfo
+        bi.AddTextColumn("NAME", "Name", 80)
+        Dim Grid2 As New spGridReindex
+        Grid2.InitializeColumns(bi)
+        For Each Grid As DataGrid In New DataGrid() {Grid1, Grid2}
+            Using fr As New Form
+                Grid.TableStyles(0).MappingName = "NAMES"
+                Dim dv As New DataView(tb)
+                dv.Sort = "[NAME]"
+                fr.Controls.Add(Grid)
+                fr.Show()
+                Grid.DataSource = dv
+                Grid.GetType.GetMethod("ProcessDialogChar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Grid, New Object() {"s"c})
+                Assert.Equal(2, Grid.CurrentRowIndex)
+            End Using
+        Next
+    End Sub
 End Class
