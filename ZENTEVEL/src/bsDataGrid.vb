@@ -1974,7 +1974,7 @@ Imports System.ComponentModel
 		Protected Overrides Function Commit(ByVal dataSource As CurrencyManager, ByVal rowNum As Integer) As Boolean
 			' Empty bounds hide the picker after editing.
 			timePicker.Bounds = Rectangle.Empty
-			AddHandler timePicker.ValueChanged, New EventHandler(AddressOf Me.TimePickerValueChanged)
+			RemoveHandler timePicker.ValueChanged, New EventHandler(AddressOf Me.TimePickerValueChanged)
 			' Only a value the picker changed since editing began is written back. Errors are
 			' ignored, and True is always returned, so the grid leaves edit mode.
 			If Not isEditing Then

@@ -1199,7 +1199,7 @@ done:
 
         Protected Overrides Function Commit(ByVal dataSource As CurrencyManager, ByVal rowNum As Integer) As Boolean
             timePicker.Bounds = Rectangle.Empty
-            AddHandler timePicker.ValueChanged, New EventHandler(AddressOf TimePickerValueChanged)
+            RemoveHandler timePicker.ValueChanged, New EventHandler(AddressOf TimePickerValueChanged)
 
             ' Without a change since Edit nothing is written; failures while writing are ignored
             ' and Commit still reports success.

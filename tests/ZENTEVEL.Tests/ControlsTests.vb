@@ -265,4 +265,34 @@ Public Class ControlsTests
             End Using
         Next
     End Sub
+
+    ' A date column edited with the grid's picker: moving from row to row without changing a date
+    ' writes nothing back.
+    <Fact>
+    Public Sub DatePickerColumnLeftUnchangedWritesNothing()
+        Dim tb As New DataTable("VISITS")
+        tb.Columns.Add("DOS", GetType(Date))
+        tb.Rows.Add(#5/3/2006#)
+        tb.Rows.Add(#6/4/2006#)
+        tb.AcceptChanges()
+        Dim Grid1 As New bsDataGrid
+        Grid1.AddTimePickerColumn("DOS", "DoS", 80, 80, False)
+        Dim bi As New spGridReindex.bsBrowseInfo
+        bi.AddTimePickerColumn("DOS", "DoS", 80, 80, False)
+        Dim Grid2 As New spGridReindex
+        Grid2.InitializeColumns(bi)
+        For Each Grid As DataGrid In New DataGrid() {Grid1, Grid2}
+            Using fr As New Form
+                Grid.ReadOnly = False
+                Grid.TableStyles(0).MappingName = "VISITS"
+                fr.Controls.Add(Grid)
+                fr.Show()
+                Grid.DataSource = New DataView(tb)
+                For Each nRow As Integer In {1, 0, 1}
+                    Grid.CurrentCell = New DataGridCell(nRow, 0)
+                Next
+                Assert.Null(tb.GetChanges())
+            End Using
+        Next
+    End Sub
 End Class
