@@ -58,7 +58,7 @@ Friend Module EBFixture
     ''' A patient's two rows (PATIENT1, PATIENT2) under one new ID, inserted as the patient
     ''' dataset inserts them.
     ''' </summary>
-    Private Function AddPatient(ByVal sPAN As String, ByVal sLast As String, ByVal sFirst As String, ByVal IsNoInsur As Boolean, ByVal IdState As Integer) As Integer
+    Friend Function AddPatient(ByVal sPAN As String, ByVal sLast As String, ByVal sFirst As String, ByVal IsNoInsur As Boolean, ByVal IdState As Integer) As Integer
         Dim rw1 As DataRow = New bsDbfDataset("PATIENT1").GetRowAddById(0)
         Dim rw2 As DataRow = New bsDbfDataset("PATIENT2").GetRowAddById(0)
         rw1("LASTNAME") = sLast : rw1("FIRSTNAME") = sFirst : rw1("PAN") = sPAN
@@ -352,6 +352,30 @@ Public Class ElectronicBillingTests
         Assert.Single(aCLM)
         Assert.Equal("100", aCLM(0)(2))
         Assert.Contains(aSeg, Function(a) a(0) = "BHT" AndAlso a(2) = "18")
+    End Sub
+
+    ' Reprocess for the tertiary insurance (EB_Medicare): a sent claim of a patient whose
+    ' tertiary policy is billed electronically is listed among the open claims, and a paid one
+    ' among the closed claims.
+    <Fact>
+    Public Sub SelectTertiaryClaimsForMedicareReprocess()
+        EBFixture.Init()
+        Dim IdPat As Integer = AddPatient("7103", "Third", "Tess", False, 0)
+        ClaimsFixture.AddRow("INSURDETAILS", "IDPATIENT", IdPat, "INSTYPE", "Tertiary", "ISACTIVE", True, "ASSAME", True, "IDINSUR", IdInsurE, "IDNO", "EB557")
+        Dim IdOpen As Integer = AddClaim(IdPat, New Date(2024, 6, 3), New Decimal() {100D})
+        Dim IdClosed As Integer = AddClaim(IdPat, New Date(2024, 6, 4), New Decimal() {100D})
+        DM.UpdateClaimsEProcessedFlag(New Integer() {IdOpen, IdClosed}, True)
+        DM.Execute("update CLAIMS set BALANCE=0 where ID=" & IdClosed.ToString)
+        Dim eb As New EB_Medicare
+        For Each sMethod As String In New String() {"GetClaimsData2", "GetClosedClaimsData"}
+            Assert.True(CBool(CallPrivate(eb, sMethod, TERTIARY, #1/2/0001#, #12/31/9999#)))
+            Dim Claims As arClaimsMedicares = CType(GetPrivate(eb, "ClaimsMedicares"), arClaimsMedicares)
+            Dim Ids As New List(Of Integer)
+            For i As Integer = 0 To Claims.Count - 1
+                If Claims(i).Id = IdMedicare Then Ids = ClaimIdsOf(Claims(i).dvClaims)
+            Next
+            Assert.Equal(New List(Of Integer)({If(sMethod = "GetClaimsData2", IdOpen, IdClosed)}), Ids)
+        Next
     End Sub
 
     ' Import an electronic payment (835) made from the program's own claim: the payment is
