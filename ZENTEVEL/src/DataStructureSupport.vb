@@ -183,7 +183,8 @@ Partial Public Class DataStructure
 
     ''' <summary>
     ''' Links electronic-billing INSUR rows that have IDMEDICARE=0 to a Medicare record. With an
-    ''' empty MEDICARE table, a new id is allocated; otherwise the DEFMED row is used.
+    ''' empty MEDICARE table, a DEFMED record "CH1" is made from the carrier fields of SYSINFO;
+    ''' otherwise the DEFMED row is used.
     ''' </summary>
     Public Function CheckDataMedicareInsur() As Boolean
         Dim nId As Integer = 0
@@ -195,6 +196,10 @@ Partial Public Class DataStructure
             If dv1.Count = 0 Then Return True
             Dim rw1 As DataRow = dv1.Table.Rows(0)
             Dim szInsCode As String = "CH1"
+            Dim rwMed As DataRow = DM.Medicare.GetNewRow
+            rwMed("ID") = IdMedicare : rwMed("CODE") = szInsCode : rwMed("DEFMED") = True : rwMed("TYPE") = rw1("TYPE")
+            rwMed("RECEIVER") = rw1("RECEIVER") : rwMed("RECEIVERID") = rw1("RECEIVERID") : rwMed("SUBMITTER") = rw1("SUBMITTER")
+            DS.GetInsertCommand("MEDICARE", rwMed, IdMedicare, DM.GetConnection).ExecuteNonQuery()
             DM.Execute("update INSUR set IDMEDICARE=" + IdMedicare.ToString + " where IDMEDICARE=0 and BILLTYPE='Electronic'")
             rw1 = Nothing
         Else

@@ -257,6 +257,25 @@ Public Class DataTests
         File.WriteAllBytes(sFile, b)
     End Sub
 
+    ' Reindex with an empty MEDICARE table: an electronic insurance with no carrier is linked to
+    ' a carrier that MEDICARE holds. The carriers other tests made are put back after.
+    <Fact>
+    Public Sub ElectronicInsuranceLinkedToAnExistingCarrier()
+        Dim dvSaved As DataView = DM.GetData("select * from MEDICARE")
+        DM.Execute("delete from MEDICARE")
+        Dim IdInsur As Integer = ClaimsFixture.AddRow("INSUR", "CODE", "DATAEB", "NAME", "Data Check Insurance", "BILLTYPE", "Electronic")
+        Assert.True(Reindex(), ReindexErrors)
+        Dim IdMedicare As Integer = CInt(DM.GetDataRow("select IDMEDICARE from INSUR where ID=" & IdInsur.ToString)("IDMEDICARE"))
+        Assert.NotEqual(0, IdMedicare)
+        Assert.Equal(1, DM.GetData("select ID from MEDICARE where ID=" & IdMedicare.ToString).Count)
+
+        DM.Execute("delete from INSUR where ID=" & IdInsur.ToString)
+        DM.Execute("delete from MEDICARE")
+        For Each rw As DataRow In dvSaved.Table.Rows
+            DS.GetInsertCommand("MEDICARE", rw, CInt(rw("ID")), DM.GetConnection).ExecuteNonQuery()
+        Next
+    End Sub
+
     ' A fee with cents, saved after one of whole dollars, reads back with its cents
     ' once the table is loaded again (the next start; CloseConnection releases the tables).
     <Fact>
