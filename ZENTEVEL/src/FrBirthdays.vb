@@ -117,12 +117,7 @@ Public Class FrBirthdays
 
         ' A range that crosses year end is kept as entered (12/20 to 1/5 stays so, the report
         ' takes it as 12/20..12/31 and 1/1..1/5). Within one month the earlier day goes first.
-        If nMonthFrom > nMonthTo Then
-            Params.FromMonth = nMonthFrom
-            Params.FromDay = nDayFrom
-            Params.ToMonth = nMonthTo
-            Params.ToDay = nDayTo
-        ElseIf nMonthFrom = nMonthTo Then
+        If nMonthFrom = nMonthTo Then
             If nDayFrom > nDayTo Then
                 Params.FromMonth = nMonthTo
                 Params.FromDay = nDayTo
