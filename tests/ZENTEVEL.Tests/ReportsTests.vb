@@ -461,6 +461,22 @@ Public Class ReportsTests
         AssertShowsNone(RunMenu(Of FrRptAging)(1002, Sub(fr) RunProviders(fr.Grid1, fr.BtOk, IdProvEmpty)), "Ashby", "Brook")
     End Sub
 
+    ''' <summary>
+    ''' A patient of its own (PATIENT1 and PATIENT2 under one new ID) with a name, PAN and birthday,
+    ''' inserted as the patient dataset inserts them.
+    ''' </summary>
+    Private Shared Function InsertPatient(ByVal sLastName As String, ByVal sFirstName As String, ByVal sPAN As String, ByVal dDOB As Date) As Integer
+        Dim rw1 As DataRow = New bsDbfDataset("PATIENT1").GetRowAddById(0)
+        Dim rw2 As DataRow = New bsDbfDataset("PATIENT2").GetRowAddById(0)
+        rw1("LASTNAME") = sLastName : rw1("FIRSTNAME") = sFirstName : rw1("PAN") = sPAN : rw1("_DOB") = dDOB.ToString("MM/dd/yyyy")
+        rw2("DOB") = dDOB
+        Dim IdPatient As Integer = PK.GetNewId
+        rw1("ID") = IdPatient : rw2("ID") = IdPatient
+        DS.GetInsertCommand("PATIENT1", rw1, IdPatient, DM.GetConnection).ExecuteNonQuery()
+        DS.GetInsertCommand("PATIENT2", rw2, IdPatient, DM.GetConnection).ExecuteNonQuery()
+        Return IdPatient
+    End Function
+
     ' Aging: two patients of the same name, their claims' dates of service interleaved, get a row
     ' each, each with its own claims' balance.
     <Fact>
@@ -469,15 +485,7 @@ Public Class ReportsTests
         Dim aClaims As New List(Of Integer)
         Try
             For n As Integer = 1 To 2
-                Dim rw1 As DataRow = New bsDbfDataset("PATIENT1").GetRowAddById(0)
-                Dim rw2 As DataRow = New bsDbfDataset("PATIENT2").GetRowAddById(0)
-                rw1("LASTNAME") = "Twin" : rw1("FIRSTNAME") = "Tom" : rw1("PAN") = "920" & n.ToString : rw1("_DOB") = "01/02/1970"
-                rw2("DOB") = New Date(1970, 1, 2)
-                Dim IdPatient As Integer = PK.GetNewId
-                rw1("ID") = IdPatient : rw2("ID") = IdPatient
-                DS.GetInsertCommand("PATIENT1", rw1, IdPatient, DM.GetConnection).ExecuteNonQuery()
-                DS.GetInsertCommand("PATIENT2", rw2, IdPatient, DM.GetConnection).ExecuteNonQuery()
-                aPatients.Add(IdPatient)
+                aPatients.Add(InsertPatient("Twin", "Tom", "920" & n.ToString, New Date(1970, 1, 2)))
             Next
             ' The first patient's claims on the 3rd and the 5th (3.00 and 5.00 due), the second's on the 4th.
             For Each nDay As Integer In New Integer() {3, 4, 5}
@@ -537,15 +545,7 @@ Public Class ReportsTests
         Dim aNames() As String = {"Decker", "Janson", "Junior"}
         Try
             For Each dDOB As Date In New Date() {New Date(1970, 12, 25), New Date(1971, 1, 3), New Date(1972, 6, 15)}
-                Dim rw1 As DataRow = New bsDbfDataset("PATIENT1").GetRowAddById(0)
-                Dim rw2 As DataRow = New bsDbfDataset("PATIENT2").GetRowAddById(0)
-                rw1("LASTNAME") = aNames(aIds.Count) : rw1("FIRSTNAME") = "Bo" : rw1("PAN") = "95" & aIds.Count.ToString : rw1("_DOB") = dDOB.ToString("MM/dd/yyyy")
-                rw2("DOB") = dDOB
-                Dim IdPatient As Integer = PK.GetNewId
-                rw1("ID") = IdPatient : rw2("ID") = IdPatient
-                DS.GetInsertCommand("PATIENT1", rw1, IdPatient, DM.GetConnection).ExecuteNonQuery()
-                DS.GetInsertCommand("PATIENT2", rw2, IdPatient, DM.GetConnection).ExecuteNonQuery()
-                aIds.Add(IdPatient)
+                aIds.Add(InsertPatient(aNames(aIds.Count), "Bo", "95" & aIds.Count.ToString, dDOB))
             Next
             Dim oRun As ReportRun = RunMenu(Of FrBirthdays)(1004, Sub(fr) RunDays(fr, "12/20", "01/05"))
             AssertShows(oRun, "Decker", "Janson", "12/25", "01/03")
