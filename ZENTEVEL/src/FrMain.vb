@@ -330,7 +330,7 @@ Partial Friend Class FrMain
         Dim LenFirstItem As Integer
         Dim IsNotError As Boolean = False
 
-        strPath = "C:\" & C_MED & " Messages.txt"
+        strPath = System.IO.Path.GetTempPath() & C_MED & " Messages.txt"
         ' An empty list returns before the file is opened, so no empty file is written.
         If LvTrace.Items.Count < 1 Then
             Return
@@ -441,10 +441,15 @@ Partial Friend Class FrMain
     End Sub
 
     ''' <summary>
-    ''' Client width less both side toolbar panels and one 3D border on each side. For example, 802
-    ''' - 70 - 0 - 2 - 2 = 728.
+    ''' Client width less both side toolbar panels (none in short-menu mode) and one 3D border on
+    ''' each side. For example, 802 - 70 - 0 - 2 - 2 = 728.
     ''' </summary>
     Friend Function GetClientWidth() As Integer
+        If Me.TbPanelLeft Is Nothing Then
+            Return Me.ClientSize.Width - _
+                             SystemInformation.Border3DSize.Width - _
+                             SystemInformation.Border3DSize.Width
+        End If
         GetClientWidth = Me.ClientSize.Width - _
                          Me.TbPanelLeft.Width - _
                          Me.TbPanelRight.Width - _
@@ -471,12 +476,14 @@ Partial Friend Class FrMain
     End Function
 
     Friend Function GetClientTop() As Integer
+        If TbPanelTop Is Nothing Then Return MnMain.Height + SystemInformation.Border3DSize.Height
         GetClientTop = MnMain.Height + TbPanelTop.Height + _
                        SystemInformation.Border3DSize.Height
 
     End Function
 
     Friend Function GetClientLeft() As Integer
+        If TbPanelLeft Is Nothing Then Return SystemInformation.Border3DSize.Width
         GetClientLeft = TbPanelLeft.Width + _
                        SystemInformation.Border3DSize.Width
 
@@ -669,6 +676,8 @@ Partial Friend Class FrMain
             TbPanelTop.Dispose()
             TbPanelTop = Nothing
         End If
+        ' The menu strip is rebuilt too, so the old one leaves the form.
+        MnMain.Dispose()
 
         ToolbarMenuInit(False)
     End Sub
@@ -676,8 +685,8 @@ Partial Friend Class FrMain
 
     Private Sub ToolbarMenuInit(ByVal IsShortMenu As Boolean)
 
-        ' The short menu, used for ExtAPI runs, builds no tool strip panels. GetClientHeight and
-        ' RePos check for Nothing because of this.
+        ' The short menu, used for ExtAPI runs, builds no tool strip panels. The GetClient
+        ' functions and RePos check for Nothing because of this.
         If IsShortMenu Then
             TbPanelTop = Nothing
             TbPanelBottom = Nothing

@@ -213,4 +213,47 @@ Public Class MainWindowTests
             Assert.Equal(Color.White.ToArgb, bmp.GetPixel(0, 0).ToArgb)
         End Using
     End Sub
+
+    ' The main window as an outside program opens it (the short menu, no tool strip panels) places
+    ' the demo tutorial panel inside its client area.
+    <Fact>
+    Public Sub ShortMenuPlacesDemoTutorial()
+        If oFrMain IsNot Nothing Then oFrMain.Close() : oFrMain.Dispose()
+        oFrMain = Nothing
+        IsRunFromExtAPI = True
+        IsDemoTutorial = True
+        Try
+            StartFixture.OpenMainWindow()
+            Pump()
+            Assert.True(oFrMain.PnDemoTutorial.Visible, "demo tutorial panel")
+            Assert.InRange(oFrMain.PnDemoTutorial.Left, 0, oFrMain.ClientSize.Width - oFrMain.PnDemoTutorial.Width)
+        Finally
+            IsRunFromExtAPI = False
+            oFrMain.Close() : oFrMain.Dispose()
+            oFrMain = Nothing
+        End Try
+    End Sub
+
+    ' Rebuilding the toolbar leaves the main window one menu strip.
+    <Fact>
+    Public Sub ToolbarReloadKeepsOneMenu()
+        StartFixture.OpenMainWindow()
+        oFrMain.ToolbarReLoad()
+        Assert.Single(oFrMain.Controls.OfType(Of MenuStrip))
+    End Sub
+
+    ' Save in the main window's message list writes the messages to a file the user can write.
+    <Fact>
+    Public Sub MessageListSaves()
+        StartFixture.OpenMainWindow()
+        Dim sFile As String = Path.Combine(Path.GetTempPath(), C_MED & " Messages.txt")
+        If File.Exists(sFile) Then File.Delete(sFile)
+        oFrMain.LvTrace.Items.Add("Saved message").SubItems.Add("FrTest")
+        Try
+            oFrMain.GetType.GetMethod("BtTraceSave_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oFrMain, New Object() {Nothing, EventArgs.Empty})
+            Assert.Contains("Saved message", File.ReadAllText(sFile))
+        Finally
+            oFrMain.ListErrorMessagesClear()
+        End Try
+    End Sub
 End Class
