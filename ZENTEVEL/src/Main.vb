@@ -2509,8 +2509,9 @@ Module Main
         Dim sSSNs As String
         sSSNs = sSSN.ToString.Trim
         If sSSNs.Length = 0 Then Return ""
-        If sSSNs.Length < 4 Then Return sSSNs
-        ' Nine digits give "123-45-6789". Fewer than four characters come back unchanged.
+        If sSSNs.Length < 5 Then Return sSSNs
+        ' Nine digits give "123-45-6789". Fewer than five characters, such as the last four digits,
+        ' come back unchanged.
         FieldSSNToString = Left(sSSNs, 3) & "-" & sSSNs.Substring(3, 2) & "-" & sSSNs.Substring(5, sSSNs.Length - 5)
     End Function
 

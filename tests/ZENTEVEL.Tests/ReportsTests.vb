@@ -462,14 +462,14 @@ Public Class ReportsTests
     End Sub
 
     ''' <summary>
-    ''' A patient of its own (PATIENT1 and PATIENT2 under one new ID) with a name, PAN and birthday,
-    ''' inserted as the patient dataset inserts them.
+    ''' A patient of its own (PATIENT1 and PATIENT2 under one new ID) with a name, PAN, birthday and
+    ''' SSN, inserted as the patient dataset inserts them.
     ''' </summary>
-    Private Shared Function InsertPatient(ByVal sLastName As String, ByVal sFirstName As String, ByVal sPAN As String, ByVal dDOB As Date) As Integer
+    Private Shared Function InsertPatient(ByVal sLastName As String, ByVal sFirstName As String, ByVal sPAN As String, ByVal dDOB As Date, Optional ByVal sSSN As String = "") As Integer
         Dim rw1 As DataRow = New bsDbfDataset("PATIENT1").GetRowAddById(0)
         Dim rw2 As DataRow = New bsDbfDataset("PATIENT2").GetRowAddById(0)
         rw1("LASTNAME") = sLastName : rw1("FIRSTNAME") = sFirstName : rw1("PAN") = sPAN : rw1("_DOB") = dDOB.ToString("MM/dd/yyyy")
-        rw2("DOB") = dDOB
+        rw2("DOB") = dDOB : rw2("SSN") = sSSN
         Dim IdPatient As Integer = PK.GetNewId
         rw1("ID") = IdPatient : rw2("ID") = IdPatient
         DS.GetInsertCommand("PATIENT1", rw1, IdPatient, DM.GetConnection).ExecuteNonQuery()
@@ -722,10 +722,18 @@ Public Class ReportsTests
         Next
     End Sub
 
-    ' [1012] Patient Detail: the chosen patient's data, insurance and claims.
+    ' [1012] Patient Detail: the chosen patient's data, insurance and claims; an SSN that holds
+    ' only its last four digits is shown as kept.
     <Fact>
     Public Sub PatientDetail()
         AssertShows(RunMenu(Of Form)(1012, Sub(f) TickAndOK(f, "ID", IdPatient1)), "Ashby", "Report Insurance", "RPT-Ashby")
+        Dim nId As Integer = InsertPatient("Quill", "Quinn", "9401", New Date(1960, 5, 5), "6789")
+        Try
+            AssertShows(RunMenu(Of Form)(1012, Sub(f) TickAndOK(f, "ID", nId)), "Quill", "6789")
+        Finally
+            DM.Execute("delete from PATIENT1 where ID=" & nId.ToString)
+            DM.Execute("delete from PATIENT2 where ID=" & nId.ToString)
+        End Try
     End Sub
 
     ' [1013] Patient Ledger: the chosen patients' charges, payments and balance in the range.
