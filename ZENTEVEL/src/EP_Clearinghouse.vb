@@ -80,9 +80,9 @@ Public Class EP_Clearinghouse
               End Try
             Case "TRN" '__ TRN "Reassociation Trace Number" segment
               Try
-                ' TRN02 must parse as an Integer. A second TRN makes Add throw and rejects the
-                ' file as well.
-                tmpGENERAL.Add(CHECK_NUM, CInt(ar2(2)))
+                ' TRN02 is kept as the text sent, letters and leading zeros included. A second TRN
+                ' makes Add throw and rejects the file as well.
+                tmpGENERAL.Add(CHECK_NUM, ar2(2).Trim)
                 '__ get payment number
 
 
@@ -380,8 +380,8 @@ Public Class EP_Clearinghouse
         iCheck = -1
         arChecks = DM.Checks.GetChecksWithBalance()
         For i As Integer = 0 To arChecks.Count - 1
-          ' Checks are matched by name against the check number. CHECK_NUM was stored with CInt,
-          ' so a TRN value of 000123 is compared as 123.
+          ' Checks are matched by name against the check number as TRN02 gives it, so a TRN value
+          ' of 000123 is compared as 000123.
           If arChecks(i).Name.Equals(CStr(ParamsTable(CHECK_NUM))) Then
             iCheck = i
             Exit For

@@ -419,7 +419,8 @@ Public Class ElectronicBillingTests
 
     ' Import an 835 whose service lines have their own dates, leave out the optional units paid
     ' and carry two adjustment reasons in one CAS: each line is posted to its transaction and
-    ' the adjustment row holds both amounts of a line.
+    ' the adjustment row holds both amounts of a line. Its trace number (an EFT number with
+    ' leading zeros) is the payment's check number as sent.
     <Fact>
     Public Sub ImportElectronicPaymentWithAdjustments()
         EBFixture.Init()
@@ -428,7 +429,7 @@ Public Class ElectronicBillingTests
         File.WriteAllText(sFile, _
             "ISA*00*          *00*          *ZZ*RCV01          *ZZ*SUB01          *240410*1200*U*00401*000000002*0*P*:~" & _
             "GS*HP*RCV01*SUB01*20240410*1200*2*X*004010X091A1~ST*835*0002~" & _
-            "BPR*I*105*C*CHK************20240410~TRN*1*55502*1999999999~REF*2U*PAYER01~" & _
+            "BPR*I*105*C*CHK************20240410~TRN*1*EFT0055502*1999999999~REF*2U*PAYER01~" & _
             "N1*PR*EB Insurance~N1*PE*Stone Eve*FI*361234567~LX*1~" & _
             "CLP*" & PANE & "*1*125*105*0*MC*CLAIM3~NM1*QC*1*BILLING*BELLA****MI*EB555~" & _
             "SVC*HC:99213*100*90~DTM*472*20240401~CAS*CO*45*6*1*253*4~" & _
@@ -445,6 +446,7 @@ Public Class ElectronicBillingTests
         Assert.Equal(20D, CDec(dvAdj(0)("AMOUNT")))
         Assert.Equal(10D, CDec(dvAdj(0)("SUMDET1")))
         Assert.Equal(10D, CDec(dvAdj(0)("SUMDET2")))
+        Assert.Equal("EFT0055502", CStr(DM.GetData("select CHECKNO from PAYNADJ where IDCLAIMS=" & IdClaim.ToString & " and PNBTYPE=" & CN_PAYMENT_1.ToString)(0)("CHECKNO")).Trim)
     End Sub
 
 End Class
