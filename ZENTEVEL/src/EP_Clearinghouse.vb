@@ -376,17 +376,20 @@ Public Class EP_Clearinghouse
         '1. Start: do we really need the new Check ? 
         'If false, check the primary table if this check is already exists, create new check
         'if exists, get check
+        ' The file is one check: it is found or made for the first claim and kept for the rest, even
+        ' once earlier claims have used up its balance.
 
-        iCheck = -1
-        arChecks = DM.Checks.GetChecksWithBalance()
-        For i As Integer = 0 To arChecks.Count - 1
-          ' Checks are matched by name against the check number as TRN02 gives it, so a TRN value
-          ' of 000123 is compared as 000123.
-          If arChecks(i).Name.Equals(CStr(ParamsTable(CHECK_NUM))) Then
-            iCheck = i
-            Exit For
-          End If
-        Next
+        If iCheck = -1 Then
+          arChecks = DM.Checks.GetChecksWithBalance()
+          For i As Integer = 0 To arChecks.Count - 1
+            ' Checks are matched by name against the check number as TRN02 gives it, so a TRN value
+            ' of 000123 is compared as 000123.
+            If arChecks(i).Name.Equals(CStr(ParamsTable(CHECK_NUM))) Then
+              iCheck = i
+              Exit For
+            End If
+          Next
+        End If
 
         '2. if not found, then add new Check based on the check number.
         If iCheck = -1 Then
