@@ -163,8 +163,13 @@ Partial Public Class EB_Medicare
       Else
         insCode = ""
         insSecondary = ""
-        idPIns = CInt(dr("PIIDINSUR"))
-        ' A null secondary is looked up as id 0. If the lookup finds no row, the code stays empty.
+        ' A null primary or secondary (no active policy of that type) is looked up as id 0. If the
+        ' lookup finds no row, the code stays empty.
+        If TypeOf (dr("PIIDINSUR")) Is DBNull Then
+          idPIns = 0
+        Else
+          idPIns = CInt(dr("PIIDINSUR"))
+        End If
         If TypeOf (dr("SIIDINSUR")) Is DBNull Then
           idSIns = 0
         Else
@@ -191,12 +196,16 @@ Partial Public Class EB_Medicare
   End Sub
 
   ''' <summary>
-  ''' Bill-sent type 1 goes to every typeIndex except SECONDARY, which gets 2. Payment and
-  ''' adjustment flags are recalculated for every id, whichever branch runs.
+  ''' Bill-sent type 2 goes to SECONDARY, 6 to TERTIARY, 7 to INDEPENDENT and 1 to the others.
+  ''' Payment and adjustment flags are recalculated for every id, whichever branch runs.
   ''' </summary>
   Private Sub MarkClaimsAsProcessed()
     If IsRecordTransaction Then
-      If typeIndex <> Main.SECONDARY Then
+      If typeIndex = Main.TERTIARY Then
+        Main.DM.AddBillSent(IDs, Now, CN_TERTIARY_6)
+      ElseIf typeIndex = Main.INDEPENDENT Then
+        Main.DM.AddBillSent(IDs, Now, CN_INDEPENDENT_7)
+      ElseIf typeIndex <> Main.SECONDARY Then
         Main.DM.AddBillSent(IDs, Now, 1)
       Else
         Main.DM.AddBillSent(IDs, Now, 2)
