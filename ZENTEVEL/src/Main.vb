@@ -1718,8 +1718,8 @@ Module Main
 
     ''' <summary>
     ''' Cuts characters from the right until the measured width is below nLength. With IsDelimSpace
-    ''' it keeps cutting until the text also ends on a space, "-", ".", ")" or "'", which stays at
-    ''' the end. If none of these is left, it stops at the first length that fits.
+    ''' a text that has to be cut is cut until it also ends on a space, "-", ".", ")" or "'", which
+    ''' stays at the end. If none of these is left, it stops at the first length that fits.
     ''' </summary>
     Friend Function GetStringForPrint(ByVal cString As String, ByVal cFont As System.Drawing.Font, ByVal nLength As Integer, ByVal IsDelimSpace As Boolean) As String
         Dim Str1, Str2 As String
@@ -1730,7 +1730,7 @@ Module Main
             For i = nLen To 0 Step -1
                 If IsDelimSpace Then
                     If GetStringLengthForPrint(Str1, cFont) < nLength Then
-                        If Not (Str1.IndexOf(" ") > -1 Or _
+                        If Str1.Length = nLen OrElse Not (Str1.IndexOf(" ") > -1 Or _
                            Str1.IndexOf("-") > -1 Or _
                            Str1.IndexOf(".") > -1 Or _
                            Str1.IndexOf(")") > -1 Or _

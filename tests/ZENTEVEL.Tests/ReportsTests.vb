@@ -782,19 +782,24 @@ Public Class ReportsTests
         AssertShows(RunMenu(Of Form)(1016, Nothing), "R0001", "Report visit", "100.00", "R0002", "40.00", "3.00")
     End Sub
 
-    ' [1017] Recall: the patients whose last visit was in the month, as a telephone list.
+    ' [1017] Recall: the patients whose last visit was in the month, as a telephone list. The
+    ' letter's text is wrapped for printing, and a line that fits stays whole.
     <Fact>
     Public Sub Recall()
+        Dim sDearShown As String = ""
         For Each nYear As Integer In New Integer() {2023, 2001}
             Dim oRun As ReportRun = RunMenu(Of FrRecall)(1017, Sub(fr)
                                                                    fr.RbLastVisit.PerformClick() : fr.RbTelephoneList.PerformClick()
                                                                    fr.CmMonthFrom.SelectedIndex = 2 : fr.TxYearFrom.Value = nYear
                                                                    fr.BtFind.PerformClick()
+                                                                   fr.TxDearText.Text = "Dear patient,"
                                                                    TickAndOK(fr, "IDPATIENT", IdPatient1, IdPatient2)
+                                                                   If nYear = 2023 Then sDearShown = fr.TxDearText.Text
                                                                    fr.Close()
                                                                End Sub)
             If nYear = 2023 Then AssertShows(oRun, "Ashby", "Brook") Else AssertNoData(oRun, "Please select Patient to print.")
         Next
+        Assert.Equal("Dear patient,", sDearShown.TrimEnd())
     End Sub
 
     ' [1018] Referrals: the provider's patients that came in the range (today), by referring doctor.
