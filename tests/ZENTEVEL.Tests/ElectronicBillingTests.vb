@@ -378,6 +378,58 @@ Public Class ElectronicBillingTests
         Next
     End Sub
 
+    ' A patient whose only active policy is the secondary one (no active primary) is listed for
+    ' Medicare secondary billing, with its secondary code.
+    <Fact>
+    Public Sub SelectSecondaryClaimWithoutActivePrimary()
+        EBFixture.Init()
+        Dim IdPat As Integer = AddPatient("7104", "Second", "Sam", False, 0)
+        ClaimsFixture.AddRow("INSURDETAILS", "IDPATIENT", IdPat, "INSTYPE", "Secondary", "ISACTIVE", True, "ASSAME", True, "IDINSUR", IdInsurE, "IDNO", "EB558")
+        Dim IdClaim As Integer = AddClaim(IdPat, New Date(2024, 6, 10), New Decimal() {100D})
+        DM.UpdateClaimsEProcessedFlag(New Integer() {IdClaim}, True)
+        Dim eb As New EB_Medicare
+        Assert.True(CBool(CallPrivate(eb, "GetClaimsData2", SECONDARY, #1/2/0001#, #12/31/9999#)))
+        Dim Claims As arClaimsMedicares = CType(GetPrivate(eb, "ClaimsMedicares"), arClaimsMedicares)
+        Dim dv As DataView = Nothing
+        For i As Integer = 0 To Claims.Count - 1
+            If Claims(i).Id = IdMedicare Then dv = Claims(i).dvClaims
+        Next
+        Assert.Equal(New List(Of Integer)({IdClaim}), ClaimIdsOf(dv))
+        Assert.Equal("EBINS", CStr(dv(0)("_SECONDARY")))
+    End Sub
+
+    ' Medicare billing of tertiary claims records each bill as sent to the tertiary payer.
+    <Fact>
+    Public Sub TertiaryBillRecordedForTertiaryPayer()
+        EBFixture.Init()
+        Dim IdClaim As Integer = AddClaim(IdPatE, New Date(2024, 8, 12), New Decimal() {100D})
+        Dim eb As New EB_Medicare
+        eb.GetType.GetField("typeIndex", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(eb, TERTIARY)
+        eb.GetType.GetField("IDs", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(eb, New Integer() {IdClaim})
+        CallPrivate(eb, "MarkClaimsAsProcessed")
+        Assert.Equal(CN_TERTIARY_6, DM.GetDataFieldInt("select PNBTYPE2 from PAYNADJ where IDCLAIMS=" & IdClaim.ToString & " and PNBTYPE=" & CN_BILLED_2.ToString))
+    End Sub
+
+    ' An 835 whose second claim is denied (paid 0) after the first has used up the payment: the
+    ' file is posted against one check.
+    <Fact>
+    Public Sub ImportElectronicPaymentWithADeniedClaim()
+        EBFixture.Init()
+        AddClaim(IdPatE, New Date(2024, 8, 5), New Decimal() {100D})
+        AddClaim(IdPatE, New Date(2024, 8, 6), New Decimal() {100D})
+        Dim sFile As String = Path.Combine(StartFixture.DataDir, "ERA835D.TXT")
+        File.WriteAllText(sFile, _
+            "ISA*00*          *00*          *ZZ*RCV01          *ZZ*SUB01          *240810*1200*U*00401*000000003*0*P*:~" & _
+            "GS*HP*RCV01*SUB01*20240810*1200*3*X*004010X091A1~ST*835*0003~" & _
+            "BPR*I*90*C*CHK************20240810~TRN*1*55503*1999999999~REF*2U*PAYER01~" & _
+            "N1*PR*EB Insurance~N1*PE*Stone Eve*FI*361234567~LX*1~" & _
+            "CLP*" & PANE & "*1*100*90*0*MC*CLAIM4~SVC*HC:99213*100*90~DTM*472*20240805~CAS*CO*45*10~" & _
+            "CLP*" & PANE & "*4*100*0*0*MC*CLAIM5~SVC*HC:99213*100*0~DTM*472*20240806~CAS*CO*50*100~" & _
+            "SE*15*0003~GE*1*3~IEA*1*000000003~")
+        Assert.True(EP.SavePayAndAdj(EP.GetClaimsData(sFile, Nothing), EP.GetGeneralData(sFile)))
+        Assert.Equal(1, DM.GetDataCount("select count(*) from CHECKS where NAME='55503'"))
+    End Sub
+
     ' Import an electronic payment (835) made from the program's own claim: the payment is
     ' posted to the claim and its balance goes down by it.
     <Fact>
