@@ -166,6 +166,17 @@ Friend Module EBFixture
         Next
         Return Ids
     End Function
+
+    ''' <summary>
+    ''' The claims that eb's last selection listed for the test carrier (Nothing when it listed none).
+    ''' </summary>
+    Friend Function MedicareClaimsOf(ByVal eb As EB_Medicare) As DataView
+        Dim Claims As arClaimsMedicares = CType(GetPrivate(eb, "ClaimsMedicares"), arClaimsMedicares)
+        For i As Integer = 0 To Claims.Count - 1
+            If Claims(i).Id = IdMedicare Then Return Claims(i).dvClaims
+        Next
+        Return Nothing
+    End Function
 End Module
 
 ''' <summary>
@@ -369,12 +380,7 @@ Public Class ElectronicBillingTests
         Dim eb As New EB_Medicare
         For Each sMethod As String In New String() {"GetClaimsData2", "GetClosedClaimsData"}
             Assert.True(CBool(CallPrivate(eb, sMethod, TERTIARY, #1/2/0001#, #12/31/9999#)))
-            Dim Claims As arClaimsMedicares = CType(GetPrivate(eb, "ClaimsMedicares"), arClaimsMedicares)
-            Dim Ids As New List(Of Integer)
-            For i As Integer = 0 To Claims.Count - 1
-                If Claims(i).Id = IdMedicare Then Ids = ClaimIdsOf(Claims(i).dvClaims)
-            Next
-            Assert.Equal(New List(Of Integer)({If(sMethod = "GetClaimsData2", IdOpen, IdClosed)}), Ids)
+            Assert.Equal(New List(Of Integer)({If(sMethod = "GetClaimsData2", IdOpen, IdClosed)}), ClaimIdsOf(MedicareClaimsOf(eb)))
         Next
     End Sub
 
@@ -389,11 +395,7 @@ Public Class ElectronicBillingTests
         DM.UpdateClaimsEProcessedFlag(New Integer() {IdClaim}, True)
         Dim eb As New EB_Medicare
         Assert.True(CBool(CallPrivate(eb, "GetClaimsData2", SECONDARY, #1/2/0001#, #12/31/9999#)))
-        Dim Claims As arClaimsMedicares = CType(GetPrivate(eb, "ClaimsMedicares"), arClaimsMedicares)
-        Dim dv As DataView = Nothing
-        For i As Integer = 0 To Claims.Count - 1
-            If Claims(i).Id = IdMedicare Then dv = Claims(i).dvClaims
-        Next
+        Dim dv As DataView = MedicareClaimsOf(eb)
         Assert.Equal(New List(Of Integer)({IdClaim}), ClaimIdsOf(dv))
         Assert.Equal("EBINS", CStr(dv(0)("_SECONDARY")))
     End Sub

@@ -477,6 +477,14 @@ Public Class ReportsTests
         Return IdPatient
     End Function
 
+    ''' <summary>
+    ''' Takes out a patient's two rows (PATIENT1 and PATIENT2).
+    ''' </summary>
+    Private Shared Sub DeletePatient(ByVal IdPatient As Integer)
+        DM.Execute("delete from PATIENT1 where ID=" & IdPatient.ToString)
+        DM.Execute("delete from PATIENT2 where ID=" & IdPatient.ToString)
+    End Sub
+
     ' Aging: two patients of the same name, their claims' dates of service interleaved, get a row
     ' each, each with its own claims' balance.
     <Fact>
@@ -499,8 +507,7 @@ Public Class ReportsTests
                 DM.Execute("delete from CLAIMS where ID=" & nId.ToString)
             Next
             For Each nId As Integer In aPatients
-                DM.Execute("delete from PATIENT1 where ID=" & nId.ToString)
-                DM.Execute("delete from PATIENT2 where ID=" & nId.ToString)
+                DeletePatient(nId)
             Next
         End Try
     End Sub
@@ -552,8 +559,7 @@ Public Class ReportsTests
             Assert.False(oRun.Has("Junior"), String.Join(" | ", oRun.Texts))
         Finally
             For Each nId As Integer In aIds
-                DM.Execute("delete from PATIENT1 where ID=" & nId.ToString)
-                DM.Execute("delete from PATIENT2 where ID=" & nId.ToString)
+                DeletePatient(nId)
             Next
         End Try
     End Sub
@@ -731,8 +737,7 @@ Public Class ReportsTests
         Try
             AssertShows(RunMenu(Of Form)(1012, Sub(f) TickAndOK(f, "ID", nId)), "Quill", "6789")
         Finally
-            DM.Execute("delete from PATIENT1 where ID=" & nId.ToString)
-            DM.Execute("delete from PATIENT2 where ID=" & nId.ToString)
+            DeletePatient(nId)
         End Try
     End Sub
 
@@ -855,8 +860,7 @@ Public Class ReportsTests
             Assert.Single(oRun.Texts, Function(s) s IsNot Nothing AndAlso s.StartsWith("R51.9"))
         Finally
             ' The other reports' patients stay as the fixture made them.
-            DM.Execute("delete from PATIENT1 where ID=" & IdPatient.ToString)
-            DM.Execute("delete from PATIENT2 where ID=" & IdPatient.ToString)
+            DeletePatient(IdPatient)
         End Try
     End Sub
 
